@@ -1,0 +1,3 @@
+Public Class frmPrint
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,69 @@
+Imports System.IO
+Imports System.Reflection
+Imports Mono.Data.Sqlite
+
+' Tests share the process's working directory (the program opens ./Database1.sdf), so they run one
+' at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>A fresh folder holding Database1.sdf made from the schema, image\ and image2\, as the working directory.</summary>
+Public Module TestDatabase
+
+    Public Function NewDatabase() As String
+        Dim strFolder As String = Path.Combine(Path.GetTempPath(), "wa8-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Path.Combine(strFolder, "image"))
+        Directory.CreateDirectory(Path.Combine(strFolder, "image2"))
+        Directory.SetCurrentDirectory(strFolder)
+        Execute(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Database1.sql")))
+        ' Today's backup is done, so no test meets the backup dialog unasked.
+        Execute("UPDATE OptionData SET XInsertTime=@p0", DateTime.Now.ToString("yyyy/MM/dd"))
+        Return strFolder
+    End Function
+
+    Private Function Open() As SqliteConnection
+        Dim conn As New SqliteConnection("Data Source=" & Path.GetFullPath("./Database1.sdf") & ";")
+        conn.Open()
+        Return conn
+    End Function
+
+    Public Sub Execute(ByVal strSql As String, ParamArray values() As Object)
+        Using conn As SqliteConnection = Open(), cmd As New SqliteCommand(strSql, conn)
+            For I As Integer = 0 To values.Length - 1
+                cmd.Parameters.AddWithValue("@p" & I, values(I))
+            Next
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    ''' <summary>The rows of a query, each as its columns' text (NULL as Nothing).</summary>
+    Public Function Rows(ByVal strSql As String, ParamArray values() As Object) As List(Of String())
+        Dim result As New List(Of String())
+        Using conn As SqliteConnection = Open(), cmd As New SqliteCommand(strSql, conn)
+            For I As Integer = 0 To values.Length - 1
+                cmd.Parameters.AddWithValue("@p" & I, values(I))
+            Next
+            Using reader As SqliteDataReader = cmd.ExecuteReader()
+                While reader.Read()
+                    Dim row(reader.FieldCount - 1) As String
+                    For I As Integer = 0 To reader.FieldCount - 1
+                        row(I) = If(reader.IsDBNull(I), Nothing, Convert.ToString(reader.GetValue(I)))
+                    Next
+                    result.Add(row)
+                End While
+            End Using
+        End Using
+        Return result
+    End Function
+
+    Public Sub AddCompany(ByVal strName As String, Optional ByVal strLink As String = "１[品名＋図番]")
+        Execute("INSERT INTO CompanyData(XCompany,XLink,XPostNo,XAddress1,XAddress2,XAddress3,XTel,XFax,XMail,XCompanyS) VALUES(@p0,@p1,'100-0001','東京都','千代田区','1-1','03-0000-0000','03-0000-0001','a@example.jp',@p2)",
+                strName, strLink, strName.Substring(0, 1))
+    End Sub
+
+    ''' <summary>Calls a form's own event handler, private as the designer wires it.</summary>
+    Public Sub Handle(ByVal target As Object, ByVal strHandler As String, Optional ByVal e As EventArgs = Nothing)
+        target.GetType().GetMethod(strHandler, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public) _
+            .Invoke(target, New Object() {target, If(e, EventArgs.Empty)})
+    End Sub
+
+End Module
