@@ -29,6 +29,7 @@ Public Class frmMain
         Catch ex As Exception
             WriteLog("会社管理1", ex)
         End Try
+        Timer1.Start()
     End Sub
 
     ''' <summary>
@@ -92,6 +93,97 @@ Public Class frmMain
 
     Private Sub ToolStripComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripComboBox1.SelectedIndexChanged
         ListView1.ListViewItemSorter = New frmInsert.ListViewItemComparer(intSortColumn, ToolStripComboBox1.Text)
+    End Sub
+
+    ''' <summary>会社登録 (menu bar and context menu): frmInsert with the edit lock taken and the backup timer paused.</summary>
+    Private Sub 会社登録_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 会社登録IToolStripMenuItem.Click, 会社登録IToolStripMenuItem1.Click
+        Try
+            If Not TakeEditLock() Then Exit Sub
+            intBackupTimerCheck = 0
+            Dim X As New frmInsert
+            X.ShowDialog()
+        Catch ex As Exception
+            WriteLog("会社管理2", ex)
+        End Try
+    End Sub
+
+    ''' <summary>会社変更: frmUpdate on the selected company, with the edit lock taken and the backup timer paused.</summary>
+    Private Sub 会社変更_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 会社変更UToolStripMenuItem.Click, 会社変更UToolStripMenuItem1.Click
+        Try
+            If Not TakeEditLock() Then Exit Sub
+            intBackupTimerCheck = 0
+            Dim X As New frmUpdate
+            X.ShowDialog()
+        Catch ex As Exception
+            WriteLog("会社管理3", ex)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' 会社削除: after the master password and a Yes/No confirmation, deletes the selected company's
+    ''' rows in CompanyData, DeriveryData, PartsData and ImageData under the edit lock.
+    ''' </summary>
+    Private Sub 会社削除_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 会社削除DToolStripMenuItem.Click, 会社削除DToolStripMenuItem1.Click
+        intBackupTimerCheck = 0
+        intMasterPasswordCheck = 0
+        Dim X As New frmMasterPassword
+        X.ShowDialog()
+        Try
+            If intMasterPasswordCheck = 1 AndAlso TakeEditLock() Then
+                Dim strCompany As String = ListView1.SelectedItems(0).Text
+                Dim sqlConn As New SqlCeConnection()
+                sqlConn.ConnectionString = "Data Source=" & Path.GetFullPath("./Database1.sdf") & ";"
+                sqlConn.Open()
+                If MsgBox(strCompany & "を削除してもよろしいですか？", MsgBoxStyle.YesNo, "メッセージ") = MsgBoxResult.Yes Then
+                    For Each strTable As String In {"CompanyData", "DeriveryData", "PartsData", "ImageData"}
+                        Dim sqlCom As New SqlCeCommand("DELETE FROM " & strTable & " WHERE XCompany=@XCompany", sqlConn)
+                        sqlCom.Parameters.AddWithValue("@XCompany", strCompany)
+                        sqlCom.ExecuteNonQuery()
+                    Next
+                    LoadCompanyList()
+                End If
+                Dim sqlRelease As New SqlCeCommand("UPDATE EDitData SET XEditCheck='0',XPcName='' WHERE XNo='1'", sqlConn)
+                sqlRelease.ExecuteNonQuery()
+                sqlConn.Close()
+                sqlConn.Dispose()
+            End If
+        Catch ex As Exception
+            WriteLog("会社管理4", ex)
+        End Try
+        intBackupTimerCheck = 1
+    End Sub
+
+    Private Sub 納期個別_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 納期個別.Click
+        intfrmMain2BCheck = 1
+        intBackupTimerCheck = 0
+        Dim X As New frmMain2B
+        X.ShowDialog()
+    End Sub
+
+    Private Sub 納期全件_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 納期全件.Click
+        intfrmMain2BCheck = 2
+        intBackupTimerCheck = 0
+        Dim X As New frmMain2B
+        X.ShowDialog()
+    End Sub
+
+    Private Sub 在庫_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 在庫.Click
+        intfrmMain2ACheck = 1
+        intBackupTimerCheck = 0
+        Dim X As New frmMain2A
+        X.ShowDialog()
+    End Sub
+
+    ''' <summary>
+    ''' Opens frmBackup while no dialog is open, when the last backup was not today and today's was
+    ''' not cancelled.
+    ''' </summary>
+    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
+        If intBackupTimerCheck = 1 And strInsertTime <> DateTime.Now.ToString("yyyy/MM/dd") And strInsertTimeCheck <> "キャンセル" Then
+            intBackupTimerCheck = 0
+            Dim X As New frmBackup
+            X.ShowDialog()
+        End If
     End Sub
 
     Private Sub 閉じる_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 閉じる.Click

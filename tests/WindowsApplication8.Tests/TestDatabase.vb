@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Linq
 Imports System.Reflection
 Imports Mono.Data.Sqlite
 
@@ -59,6 +60,41 @@ Public Module TestDatabase
         Execute("INSERT INTO CompanyData(XCompany,XLink,XPostNo,XAddress1,XAddress2,XAddress3,XTel,XFax,XMail,XCompanyS) VALUES(@p0,@p1,'100-0001','東京都','千代田区','1-1','03-0000-0000','03-0000-0001','a@example.jp',@p2)",
                 strName, strLink, strName.Substring(0, 1))
     End Sub
+
+    ''' <summary>
+    ''' Runs action; each modal window it opens (a dialog or a MsgBox) is handed in turn to the next of
+    ''' answers, which must close it. Returns the texts of the MsgBoxes met.
+    ''' </summary>
+    Public Function Answering(ByVal action As Action, ParamArray answers() As Action(Of Form)) As List(Of String)
+        Dim known As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form)())
+        Dim pending As New Queue(Of Action(Of Form))(answers)
+        Dim messages As New List(Of String)
+        Dim ticker As New Timer With {.Interval = 100}
+        AddHandler ticker.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    If known.Add(f) Then
+                        Dim text As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+                        If text IsNot Nothing Then messages.Add(CStr(text.GetValue(f)))
+                        If pending.Count = 0 Then Throw New InvalidOperationException("no answer for " & f.Text)
+                        pending.Dequeue()(f)
+                    End If
+                Next
+            End Sub
+        ticker.Start()
+        Try
+            action()
+        Finally
+            ticker.Stop()
+        End Try
+        Assert.Empty(pending)
+        Return messages
+    End Function
+
+    ''' <summary>An answer that closes a MsgBox with Yes (or OK).</summary>
+    Public ReadOnly Yes As Action(Of Form) = Sub(f) f.DialogResult = DialogResult.Yes
+    Public ReadOnly No As Action(Of Form) = Sub(f) f.DialogResult = DialogResult.No
+    Public ReadOnly OK As Action(Of Form) = Sub(f) f.DialogResult = DialogResult.OK
 
     ''' <summary>Calls a form's own event handler, private as the designer wires it.</summary>
     Public Sub Handle(ByVal target As Object, ByVal strHandler As String, Optional ByVal e As EventArgs = Nothing)

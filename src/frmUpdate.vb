@@ -1,0 +1,3 @@
+Public Class frmUpdate
+    Inherits System.Windows.Forms.Form
+End Class
