@@ -179,7 +179,7 @@ Public Class frmMain
     ''' not cancelled.
     ''' </summary>
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        If intBackupTimerCheck = 1 And strInsertTime <> DateTime.Now.ToString("yyyy/MM/dd") And strInsertTimeCheck <> "キャンセル" Then
+        If intBackupTimerCheck = 1 And strInsertTime <> DateTime.Now.ToString("yyyy\/MM\/dd") And strInsertTimeCheck <> "キャンセル" Then
             intBackupTimerCheck = 0
             Dim X As New frmBackup
             X.ShowDialog()

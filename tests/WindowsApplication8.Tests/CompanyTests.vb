@@ -142,7 +142,7 @@ Public Class CompanyTests
             For Each strFile As String In {"Database1.sdf", Path.Combine("image", "1.jpg"), Path.Combine("image2", "2.jpg")}
                 Assert.True(File.Exists(Path.Combine(strFolder, "backup", strFile)), strFile)
             Next
-            Assert.Equal(DateTime.Now.ToString("yyyy/MM/dd"), Rows("SELECT XInsertTime FROM OptionData")(0)(0))
+            Assert.Equal(DateTime.Now.ToString("yyyy\/MM\/dd"), Rows("SELECT XInsertTime FROM OptionData")(0)(0))
             Assert.Equal(1, intBackupTimerCheck)
         Finally
             f.Close()

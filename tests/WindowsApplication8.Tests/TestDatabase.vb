@@ -17,7 +17,7 @@ Public Module TestDatabase
         Directory.SetCurrentDirectory(strFolder)
         Execute(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Database1.sql")))
         ' Today's backup is done, so no test meets the backup dialog unasked.
-        Execute("UPDATE OptionData SET XInsertTime=@p0", DateTime.Now.ToString("yyyy/MM/dd"))
+        Execute("UPDATE OptionData SET XInsertTime=@p0", DateTime.Now.ToString("yyyy\/MM\/dd"))
         Return strFolder
     End Function
 
