@@ -526,7 +526,7 @@ Partial Public Class frmMain2B
                     ' A lock already held by this same machine is treated as free, and the dialog
                     ' opens again.
                     If sqlread1.GetString(2) <> Environment.MachineName Then
-                        MsgBox("PC名「" & Environment.MachineName & "」が編集中です。しばらくお待ち下さい。", vbOKOnly, "メッセージ")
+                        MsgBox("PC名「" & sqlread1.GetString(2) & "」が編集中です。しばらくお待ち下さい。", vbOKOnly, "メッセージ")
                         sqlread1.Close()
                         sqlconn.Close()
                         sqlconn.Dispose()
@@ -592,7 +592,7 @@ Partial Public Class frmMain2B
                     sqlcmd1.ExecuteNonQuery()
                 Else
                     If sqlread1.GetString(2) <> Environment.MachineName Then
-                        MsgBox("PC名「" & Environment.MachineName & "」が編集中です。しばらくお待ち下さい。", vbOKOnly, "メッセージ")
+                        MsgBox("PC名「" & sqlread1.GetString(2) & "」が編集中です。しばらくお待ち下さい。", vbOKOnly, "メッセージ")
                         sqlread1.Close()
                         sqlconn.Close()
                         sqlconn.Dispose()
