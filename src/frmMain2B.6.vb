@@ -158,7 +158,7 @@ Partial Public Class frmMain2B
     ''' of columns 5 and 6 for that mode, colours due rows and sets the print menus from what was
     ''' loaded. Only the "未納" mode reloads the list here. Every failure is logged and shown.
     ''' </summary>
-    Private Sub ToolStripComboBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripComboBox2.SelectedIndexChanged
+    Friend Sub ToolStripComboBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripComboBox2.SelectedIndexChanged
         Dim RecentCommand As SqlCeCommand
 
         ' The wait cursor is reset below the Try, which the Catch also reaches because it does not
