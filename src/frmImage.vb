@@ -215,9 +215,9 @@ Public Class frmImage
             SqlCnn.Open()
 
             SqlCmd = New System.Data.SqlServerCe.SqlCeCommand("SELECT * FROM ImageData WHERE XCompany=@company ORDER BY XName", SqlCnn)
-            ' The list is filled from the company selected in X_frmMain whatever intfrmMain2ACheck
-            ' holds. The reloads after register, change and delete do the same.
-            SqlCmd.Parameters.AddWithValue("@company", X_frmMain.ListView1.SelectedItems(0).Text)
+            ' The company is the one the stock list shows: frmMain's selection, or in mode 2 that of
+            ' frmMain2B's selected delivery. The reloads after register, change and delete do the same.
+            SqlCmd.Parameters.AddWithValue("@company", If(intfrmMain2ACheck = 2, X_frmMain2B.ListView1.SelectedItems(0).SubItems(1).Text, X_frmMain.ListView1.SelectedItems(0).Text))
 
             SqlReader = SqlCmd.ExecuteReader()
 
@@ -431,7 +431,7 @@ Public Class frmImage
             SqlCnn.Open()
 
             SqlCmd = New System.Data.SqlServerCe.SqlCeCommand("SELECT * FROM ImageData WHERE XCompany=@company ORDER BY XName", SqlCnn)
-            SqlCmd.Parameters.AddWithValue("@company", X_frmMain.ListView1.SelectedItems(0).Text)
+            SqlCmd.Parameters.AddWithValue("@company", If(intfrmMain2ACheck = 2, X_frmMain2B.ListView1.SelectedItems(0).SubItems(1).Text, X_frmMain.ListView1.SelectedItems(0).Text))
             SqlReader = SqlCmd.ExecuteReader()
 
             ListView1.Items.Clear()
@@ -566,7 +566,7 @@ Public Class frmImage
             SqlCnn.Open()
 
             SqlCmd = New System.Data.SqlServerCe.SqlCeCommand("SELECT * FROM ImageData WHERE XCompany=@company ORDER BY XName", SqlCnn)
-            SqlCmd.Parameters.AddWithValue("@company", X_frmMain.ListView1.SelectedItems(0).Text)
+            SqlCmd.Parameters.AddWithValue("@company", If(intfrmMain2ACheck = 2, X_frmMain2B.ListView1.SelectedItems(0).SubItems(1).Text, X_frmMain.ListView1.SelectedItems(0).Text))
             SqlReader = SqlCmd.ExecuteReader()
 
             ListView1.Items.Clear()
@@ -685,7 +685,7 @@ Public Class frmImage
             SqlCnn.Open()
 
             SqlCmd = New System.Data.SqlServerCe.SqlCeCommand("SELECT * FROM ImageData WHERE XCompany=@company ORDER BY XName", SqlCnn)
-            SqlCmd.Parameters.AddWithValue("@company", X_frmMain.ListView1.SelectedItems(0).Text)
+            SqlCmd.Parameters.AddWithValue("@company", If(intfrmMain2ACheck = 2, X_frmMain2B.ListView1.SelectedItems(0).SubItems(1).Text, X_frmMain.ListView1.SelectedItems(0).Text))
             SqlReader = SqlCmd.ExecuteReader()
 
             ListView1.Items.Clear()
