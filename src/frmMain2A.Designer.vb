@@ -161,14 +161,14 @@ Partial Class frmMain2A
         Me.PictureBox1.BackColor = System.Drawing.Color.White
         Me.PictureBox1.Location = New System.Drawing.Point(12, 362)
         Me.PictureBox1.Name = "PictureBox1"
-        Me.PictureBox1.Size = New System.Drawing.Size(185, 103)
+        Me.PictureBox1.Size = New System.Drawing.Size(185, 96)
         Me.PictureBox1.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
         Me.PictureBox1.TabStop = False
         Me.画像.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.画像.Enabled = False
-        Me.画像.Location = New System.Drawing.Point(12, 471)
+        Me.画像.Location = New System.Drawing.Point(12, 464)
         Me.画像.Name = "画像"
-        Me.画像.Size = New System.Drawing.Size(185, 23)
+        Me.画像.Size = New System.Drawing.Size(185, 30)
         Me.画像.TabIndex = 2
         Me.画像.Text = "画像"
         '

@@ -91,6 +91,8 @@ Public Class frmMain2A
         在庫変更UToolStripMenuItem1.Enabled = blnOne
         在庫削除DToolStripMenuItem.Enabled = ListView1.SelectedItems.Count <> 0
         在庫削除DToolStripMenuItem1.Enabled = ListView1.SelectedItems.Count <> 0
+        ' Mono keeps a picture loaded from ImageLocation when the location is cleared, so it is dropped first.
+        PictureBox1.Image = Nothing
         PictureBox1.ImageLocation = If(strImage = "", Nothing, strDirectory & "\image" & strImage)
         画像.Enabled = strImage <> ""
         RichTextBox1.Text = If(blnOne, ListView1.SelectedItems(0).SubItems(7).Text, Nothing)

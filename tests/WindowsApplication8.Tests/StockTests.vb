@@ -89,6 +89,7 @@ Public Class StockTests
                 Assert.True(Shown(s.PictureBox1))
                 SelectRows(s, "ボルト", "ナット")
                 Assert.False(s.在庫変更UToolStripMenuItem.Enabled Or s.画像.Enabled)
+                Assert.Null(s.PictureBox1.Image)
                 Assert.True(s.在庫削除DToolStripMenuItem1.Enabled)
             End Sub)
         Assert.Equal(1, intBackupTimerCheck)
