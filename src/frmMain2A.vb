@@ -195,6 +195,14 @@ Public Class frmMain2A
         If intfrmMain2ACheck = 1 Then intBackupTimerCheck = 1
     End Sub
 
+    ''' <summary>在庫印刷: the list's rows through frmPrint; 保管場所無 leaves out the 保管場所 column (5).</summary>
+    Private Sub 在庫印刷_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 在庫印刷IToolStripMenuItem3.Click, 在庫印刷保管場所無PToolStripMenuItem.Click
+        Dim X As New frmPrint
+        X.PrintListView = ListView1
+        If sender Is 在庫印刷保管場所無PToolStripMenuItem Then X.intSkipColumn = 5
+        X.ShowDialog()
+    End Sub
+
     Private Sub 閉じる_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 閉じる.Click
         Me.Close()
     End Sub

@@ -1,5 +1,6 @@
 Imports System.Drawing
 Imports System.Drawing.Imaging
+Imports System.Drawing.Printing
 Imports System.IO
 Imports System.Linq
 Imports WindowsApplication8
@@ -325,6 +326,34 @@ Public Class StockTests
                     End Sub)
             End Sub)
         Assert.Single(Rows("SELECT * FROM PartsData"))
+    End Sub
+
+    <Fact>
+    Public Sub StockPrintHoldsTheRowsWithAndWithout保管場所()
+        NewDatabase()
+        AddCompany("山田製作所")
+        AddPart("山田製作所", "ボルト", "棚A")
+        AddPart("山田製作所", "ナット", "棚B")
+        InStock("山田製作所",
+            Sub(f)
+                For Each item As ToolStripMenuItem In {f.在庫印刷IToolStripMenuItem3, f.在庫印刷保管場所無PToolStripMenuItem}
+                    Answering(Sub() item.PerformClick(),
+                        Sub(d)
+                            Dim x As frmPrint = CType(d, frmPrint)
+                            x.Refresh()
+                            Dim rows As List(Of String()) = x.PageRows().Single()
+                            Assert.Equal({"ボルト", "ナット"}, rows.Select(Function(cells) cells(1)).OrderByDescending(Function(t) t))
+                            ' No, 品名, 図番, 完, 未, (保管場所,) 日付 and ●: 備考 and the image are hidden.
+                            Assert.Equal(If(item Is f.在庫印刷IToolStripMenuItem3, 8, 7), rows(0).Length)
+                            Assert.Equal(item Is f.在庫印刷IToolStripMenuItem3, rows.Any(Function(cells) cells.Contains("棚A")))
+                            Dim preview As New PreviewPrintController()
+                            x.PrintDocument1.PrintController = preview
+                            x.PrintDocument1.Print()
+                            Assert.Single(preview.GetPreviewPageInfo())
+                            x.Close()
+                        End Sub, Sub(p) p.Close())
+                Next
+            End Sub)
     End Sub
 
 End Class
