@@ -59,12 +59,12 @@ Partial Public Class frmMain2B
                     Me.PictureBox1.ImageLocation = Nothing '画像の初期化
                     Me.画像_.Enabled = False
                 Else  '部品の欄に値が入っている場合
-                    Me.PictureBox1.ImageLocation = strDirectory + "/image" + Me.ListView1.SelectedItems(0).SubItems(16).Text.Replace("\", "/") '画像の位置から呼び出す
+                    Me.PictureBox1.ImageLocation = strDirectory + "\image" + Me.ListView1.SelectedItems(0).SubItems(16).Text '画像の位置から呼び出す
                     Me.画像_.Enabled = True
                 End If
 
             Else '図面の欄に値が入っていた場合
-                Me.PictureBox1.ImageLocation = strDirectory + "/image2" + Me.ListView1.SelectedItems(0).SubItems(15).Text.Replace("\", "/")
+                Me.PictureBox1.ImageLocation = strDirectory + "\image2" + Me.ListView1.SelectedItems(0).SubItems(15).Text
                 Me.画像_.Enabled = True
             End If
 

@@ -76,11 +76,14 @@ Public Class DeliveryTests
         Return strPath
     End Function
 
-    ''' <summary>Selects one row with its picture loaded at once, as the user waits to see it.</summary>
+    ''' <summary>Selects one row and waits, as the user does, for its picture to load.</summary>
     Private Shared Function PictureOf(ByVal f As frmMain2B, ByVal strParts As String) As Image
-        f.PictureBox1.WaitOnLoad = True
         SelectParts(f, strParts)
-        Return f.PictureBox1.Image
+        Dim objEnd As Date = Date.Now.AddSeconds(5)
+        While f.PictureBox1.ImageLocation IsNot Nothing AndAlso (f.PictureBox1.Image Is Nothing OrElse f.PictureBox1.Image Is f.PictureBox1.InitialImage) AndAlso Date.Now < objEnd
+            Application.DoEvents()
+        End While
+        Return If(f.PictureBox1.Image Is f.PictureBox1.ErrorImage, Nothing, f.PictureBox1.Image)
     End Function
 
     Private Shared Sub DoubleClick(ByVal c As Control)
