@@ -62,6 +62,17 @@ Module Module1
         Return True
     End Function
 
+    ''' <summary>Frees the edit lock, as the dialogs that edit do on close.</summary>
+    Public Sub ReleaseEditLock()
+        Dim connection As New SqlCeConnection()
+        connection.ConnectionString = "Data Source=" & Path.GetFullPath("./Database1.sdf") & ";"
+        connection.Open()
+        Dim cmd As New SqlCeCommand("UPDATE EDitData SET XEditCheck='0',XPcName='' WHERE XNo='1'", connection)
+        cmd.ExecuteNonQuery()
+        connection.Close()
+        connection.Dispose()
+    End Sub
+
     ''' <summary>Appends the time, the handler's tag and the message to logu.txt, then shows the message.</summary>
     Public Sub WriteLog(ByVal strTag As String, ByVal ex As Exception)
         Dim TextFile As StreamWriter = File.AppendText(Path.GetFullPath("./logu.txt"))

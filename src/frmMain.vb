@@ -142,10 +142,9 @@ Public Class frmMain
                     Next
                     LoadCompanyList()
                 End If
-                Dim sqlRelease As New SqlCeCommand("UPDATE EDitData SET XEditCheck='0',XPcName='' WHERE XNo='1'", sqlConn)
-                sqlRelease.ExecuteNonQuery()
                 sqlConn.Close()
                 sqlConn.Dispose()
+                ReleaseEditLock()
             End If
         Catch ex As Exception
             WriteLog("会社管理4", ex)

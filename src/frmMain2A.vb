@@ -165,10 +165,9 @@ Public Class frmMain2A
                 If intfrmMain2ACheck = 2 Then intfrmMain2AInsetCheck = 1
                 LoadPartsList()
             End If
-            Dim sqlRelease As New SqlCeCommand("UPDATE EDitData SET XEditCheck='0',XPcName='' WHERE XNo='1'", sqlConn)
-            sqlRelease.ExecuteNonQuery()
             sqlConn.Close()
             sqlConn.Dispose()
+            ReleaseEditLock()
         Catch ex As Exception
             WriteLog("在庫管理5", ex)
         End Try

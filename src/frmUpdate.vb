@@ -18,13 +18,7 @@ Public Class frmUpdate
             If intUpdateCheck = 1 Then
                 X_frmMain.LoadCompanyList()
             End If
-            Dim sqlConn As New SqlCeConnection()
-            sqlConn.ConnectionString = "Data Source=" & Path.GetFullPath("./Database1.sdf") & ";"
-            sqlConn.Open()
-            Dim sqlCom As New SqlCeCommand("UPDATE EDitData SET XEditCheck='0',XPcName='' WHERE XNo='1'", sqlConn)
-            sqlCom.ExecuteNonQuery()
-            sqlConn.Close()
-            sqlConn.Dispose()
+            ReleaseEditLock()
         Catch ex As Exception
             WriteLog("会社変更1", ex)
         End Try

@@ -185,13 +185,7 @@ Public Class frmUpdate3
             If intUpdateCheck = 1 Then
                 X_frmMain2B.ToolStripComboBox2_SelectedIndexChanged(Nothing, Nothing)
             End If
-            Dim sqlConn As New SqlCeConnection()
-            sqlConn.ConnectionString = "Data Source=" & Path.GetFullPath("./Database1.sdf") & ";"
-            sqlConn.Open()
-            Dim sqlCom As New SqlCeCommand("UPDATE EDitData SET XEditCheck='0',XPcName='' WHERE XNo='1'", sqlConn)
-            sqlCom.ExecuteNonQuery()
-            sqlConn.Close()
-            sqlConn.Dispose()
+            ReleaseEditLock()
         Catch ex As Exception
             WriteLog("納期変更3", ex)
         End Try
