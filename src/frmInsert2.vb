@@ -355,6 +355,7 @@ Public Class frmInsert2
         X_frmInsert2 = Me
 
         frmDentaku.ShowDialog()
+        frmDentaku.Dispose()
     End Sub
 
     '電卓
@@ -370,6 +371,7 @@ Public Class frmInsert2
         X_frmInsert2 = Me
 
         frmDentaku.ShowDialog()
+        frmDentaku.Dispose()
     End Sub
 
     'テキストボックスにて、エンターキー押下時の処理

@@ -102,6 +102,7 @@ Public Class frmMain
             intBackupTimerCheck = 0
             Dim X As New frmInsert
             X.ShowDialog()
+            X.Dispose()
         Catch ex As Exception
             WriteLog("会社管理2", ex)
         End Try
@@ -114,6 +115,7 @@ Public Class frmMain
             intBackupTimerCheck = 0
             Dim X As New frmUpdate
             X.ShowDialog()
+            X.Dispose()
         Catch ex As Exception
             WriteLog("会社管理3", ex)
         End Try
@@ -128,6 +130,7 @@ Public Class frmMain
         intMasterPasswordCheck = 0
         Dim X As New frmMasterPassword
         X.ShowDialog()
+        X.Dispose()
         Try
             If intMasterPasswordCheck = 1 AndAlso TakeEditLock() Then
                 Dim strCompany As String = ListView1.SelectedItems(0).Text
@@ -157,6 +160,7 @@ Public Class frmMain
         intBackupTimerCheck = 0
         Dim X As New frmMain2B
         X.ShowDialog()
+        X.Dispose()
     End Sub
 
     Private Sub 納期全件_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 納期全件.Click
@@ -164,6 +168,7 @@ Public Class frmMain
         intBackupTimerCheck = 0
         Dim X As New frmMain2B
         X.ShowDialog()
+        X.Dispose()
     End Sub
 
     Private Sub 在庫_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 在庫.Click
@@ -171,6 +176,7 @@ Public Class frmMain
         intBackupTimerCheck = 0
         Dim X As New frmMain2A
         X.ShowDialog()
+        X.Dispose()
     End Sub
 
     ''' <summary>
@@ -182,6 +188,7 @@ Public Class frmMain
             intBackupTimerCheck = 0
             Dim X As New frmBackup
             X.ShowDialog()
+            X.Dispose()
         End If
     End Sub
 

@@ -117,6 +117,7 @@ Public Class frmMain2A
             If Not TakeEditLock() Then Exit Sub
             Dim X As New frmInsert2
             X.ShowDialog()
+            X.Dispose()
         Catch ex As Exception
             WriteLog("在庫管理2", ex)
         End Try
@@ -128,6 +129,7 @@ Public Class frmMain2A
             If Not TakeEditLock() Then Exit Sub
             Dim X As New frmUpdate2
             X.ShowDialog()
+            X.Dispose()
         Catch ex As Exception
             WriteLog("在庫管理3", ex)
         End Try
@@ -139,6 +141,7 @@ Public Class frmMain2A
             If Not TakeEditLock() Then Exit Sub
             Dim X As New frmImage
             X.ShowDialog()
+            X.Dispose()
         Catch ex As Exception
             WriteLog("在庫管理4", ex)
         End Try
@@ -200,6 +203,7 @@ Public Class frmMain2A
         X.PrintListView = ListView1
         If sender Is 在庫印刷保管場所無PToolStripMenuItem Then X.intSkipColumn = 5
         X.ShowDialog()
+        X.Dispose()
     End Sub
 
     Private Sub 閉じる_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 閉じる.Click

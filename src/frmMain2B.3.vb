@@ -547,6 +547,7 @@ Partial Public Class frmMain2B
             ' dialog runs.
             X_frmMain2B = Me
             frmInsert3.ShowDialog()
+            frmInsert3.Dispose()
 
         Catch ex As Exception
             If System.IO.File.Exists(Path.GetFullPath("./logu.txt")) = True Then
@@ -610,10 +611,12 @@ Partial Public Class frmMain2B
                 Dim frmUpdate3 As New frmUpdate3
                 X_frmMain2B = Me
                 frmUpdate3.ShowDialog()
+                frmUpdate3.Dispose()
             Else
                 Dim frmUpdate3_2 As New frmUpdate3_2
                 X_frmMain2B = Me
                 frmUpdate3_2.ShowDialog()
+                frmUpdate3_2.Dispose()
             End If
 
         Catch ex As Exception

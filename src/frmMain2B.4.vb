@@ -114,6 +114,7 @@ Partial Public Class frmMain2B
         ' Set before ShowDialog so the reference is in place when the dialog opens.
         X_frmMain2B = Me
         x.ShowDialog()
+        x.Dispose()
 
     End Sub
 
@@ -123,6 +124,7 @@ Partial Public Class frmMain2B
 
         X_frmMain2B = Me
         x.ShowDialog()
+        x.Dispose()
 
     End Sub
 
@@ -132,6 +134,7 @@ Partial Public Class frmMain2B
 
         X_frmMain2B = Me
         x.ShowDialog()
+        x.Dispose()
 
     End Sub
 
@@ -141,6 +144,7 @@ Partial Public Class frmMain2B
 
         X_frmMain2B = Me
         x.ShowDialog()
+        x.Dispose()
 
     End Sub
 
@@ -200,6 +204,7 @@ Partial Public Class frmMain2B
 
             X_frmMain2B = Me
             X.ShowDialog()
+            X.Dispose()
 
         Catch ex As Exception
 
@@ -281,12 +286,14 @@ Partial Public Class frmMain2B
 
                 X_frmMain2B = Me
                 Xe.ShowDialog()
+                Xe.Dispose()
 
             Else
                 Dim Ye As New frmUpdate3_2
 
                 X_frmMain2B = Me
                 Ye.ShowDialog()
+                Ye.Dispose()
 
             End If
 

@@ -477,6 +477,7 @@ Partial Public Class frmMain2B
         X_frmMain2B = Me
         intfrmMain2ACheck = 2
         F2A.ShowDialog()
+        F2A.Dispose()
     End Sub
     '--前画像クリック、画像を別のフォームで表示
     Private Sub 画像__Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 画像_.Click

@@ -263,6 +263,7 @@ Public Class frmUpdate2
         intDentaku2Check = 1
         X_frmUpdate2 = Me
         frmDentaku1.ShowDialog()
+        frmDentaku1.Dispose()
 
     End Sub
 
@@ -274,6 +275,7 @@ Public Class frmUpdate2
         intDentaku2Check = 2
         X_frmUpdate2 = Me
         frmDentaku1.ShowDialog()
+        frmDentaku1.Dispose()
 
     End Sub
 

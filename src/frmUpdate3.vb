@@ -105,6 +105,7 @@ Public Class frmUpdate3
         intDentaku2Check = Array.IndexOf(New TextBox() {TextBox4, TextBox6, TextBox5, TextBox7}, sender) + 1
         X_frmUpdate3 = Me
         frmDentaku.ShowDialog()
+        frmDentaku.Dispose()
     End Sub
 
     Private Sub 参照_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 参照.Click

@@ -21,13 +21,17 @@ Public Class CompanyTests
         Dim f As frmMain = MainWindowOn("山田製作所")
         Try
             ' A wrong password is refused and the dialog is cancelled: nothing is deleted.
+            Dim dialog As Form = Nothing
             Answering(Sub() f.会社削除DToolStripMenuItem.PerformClick(),
                 Sub(pw)
+                    dialog = pw
                     CType(pw, frmMasterPassword).TextBox1.Text = "wrong"
                     Assert.Equal({"パスワードが違います。"}, Answering(Sub() Handle(pw, "OK_Click"), OK))
                     pw.Close()
                 End Sub)
             Assert.Equal(2, f.ListView1.Items.Count)
+            ' Disposed once closed, so Mono's finalizer never lays out the closed dialog.
+            Assert.True(dialog.IsDisposed)
 
             Answering(Sub() f.会社削除DToolStripMenuItem.PerformClick(),
                 Sub(pw)

@@ -41,10 +41,13 @@ Public Class DeliveryTests
 
     ''' <summary>Opens frmMain2B by one of frmMain's buttons and hands it to check, which runs while it is open.</summary>
     Private Shared Sub InDeliveries(ByVal button As Button, ByVal check As Action(Of frmMain2B))
+        Dim dialog As Form = Nothing
         Answering(Sub() button.PerformClick(), Sub(f)
+                                                   dialog = f
                                                    check(CType(f, frmMain2B))
                                                    f.Close()
                                                End Sub)
+        Assert.True(dialog.IsDisposed)
     End Sub
 
     Private Shared Function Parts(ByVal lv As ListView) As List(Of String)
@@ -277,6 +280,7 @@ Public Class DeliveryTests
         Try
             InDeliveries(main.納期全件,
                 Sub(f)
+                    Dim dialog As Form = Nothing
                     ' Backspace, a colour key, turns ピン red.
                     SelectParts(f, "ピン")
                     Handle(f, "ListView1_KeyPress", New KeyPressEventArgs(ChrW(8)))
@@ -298,8 +302,10 @@ Public Class DeliveryTests
                             x.PrintDocument1.Print()
                             Assert.Equal(x.PageRows().Count, preview.GetPreviewPageInfo().Length)
                             x.Close()
+                            dialog = x
                         End Sub, Sub(p) p.Close())
                     Assert.Equal(1, intDeriveryPrintCheck)
+                    Assert.True(dialog.IsDisposed)
                 End Sub)
         Finally
             main.Close()

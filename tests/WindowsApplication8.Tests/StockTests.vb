@@ -48,15 +48,18 @@ Public Class StockTests
         For Each item As ListViewItem In main.ListView1.Items
             item.Selected = item.Text = strCompany
         Next
+        Dim stock As Form = Nothing
         Try
             Answering(Sub() main.在庫.PerformClick(),
                 Sub(f)
+                    stock = f
                     Try
                         work(CType(f, frmMain2A))
                     Finally
                         f.Close()
                     End Try
                 End Sub)
+            Assert.True(stock.IsDisposed)
         Finally
             main.Close()
         End Try
