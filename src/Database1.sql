@@ -1,6 +1,6 @@
 -- Schema of Database1.sdf (an SQLite file here). Column order is what the SELECT * readers index.
 CREATE TABLE CompanyData (
-    XCompany TEXT NOT NULL,
+    XCompany TEXT NOT NULL UNIQUE,
     XAutono INTEGER PRIMARY KEY AUTOINCREMENT,
     XLink TEXT NOT NULL,
     XPostNo TEXT,

@@ -144,6 +144,7 @@ Public Class frmImage
                 ' The main list has no selection after the rebuild, so its preview and the edit
                 ' and delete menu items are cleared to match.
                 X_frmMain2A.PictureBox1.ImageLocation = Nothing
+                X_frmMain2A.PictureBox1.Image = Nothing
                 X_frmMain2A.画像.Enabled = False
                 X_frmMain2A.RichTextBox1.Text = Nothing
                 X_frmMain2A.在庫変更UToolStripMenuItem.Enabled = False
@@ -293,7 +294,9 @@ Public Class frmImage
         ' A Count of Nothing is 0, so this branch handles an empty selection.
         If ListView1.SelectedItems.Count = Nothing Then
             PictureBox1.ImageLocation = Nothing
+            PictureBox1.Image = Nothing
             PictureBox2.ImageLocation = Nothing
+            PictureBox2.Image = Nothing
             TextBox1.Text = Nothing
             TextBox2.Text = Nothing
             変更.Enabled = False
@@ -307,7 +310,9 @@ Public Class frmImage
                 PictureBox2.ImageLocation = strDirectory & "\image" & ListView1.SelectedItems(0).SubItems(2).Text
             Else
                 PictureBox1.ImageLocation = Nothing
+                PictureBox1.Image = Nothing
                 PictureBox2.ImageLocation = Nothing
+                PictureBox2.Image = Nothing
             End If
             TextBox1.Text = Nothing
             If ListView1.SelectedItems.Count = 1 Then
@@ -452,7 +457,9 @@ Public Class frmImage
             TextBox1.Text = Nothing
             TextBox2.Text = Nothing
             PictureBox1.ImageLocation = Nothing
+            PictureBox1.Image = Nothing
             PictureBox2.ImageLocation = Nothing
+            PictureBox2.Image = Nothing
 
             変更.Enabled = False
             削除.Enabled = False
@@ -587,7 +594,9 @@ Public Class frmImage
             TextBox1.Text = Nothing
             TextBox2.Text = Nothing
             PictureBox1.ImageLocation = Nothing
+            PictureBox1.Image = Nothing
             PictureBox2.ImageLocation = Nothing
+            PictureBox2.Image = Nothing
 
             変更.Enabled = False
             削除.Enabled = False
@@ -706,7 +715,9 @@ Public Class frmImage
             TextBox1.Text = Nothing
             TextBox2.Text = Nothing
             PictureBox1.ImageLocation = Nothing
+            PictureBox1.Image = Nothing
             PictureBox2.ImageLocation = Nothing
+            PictureBox2.Image = Nothing
 
             変更.Enabled = False
             削除.Enabled = False

@@ -253,6 +253,7 @@ Public Class frmInsert2
                 ' No row is selected after the reload, so the detail view, image button and edit
                 ' and delete menus are cleared or disabled.
                 X_frmMain2A.PictureBox1.ImageLocation = vbNullString
+                X_frmMain2A.PictureBox1.Image = Nothing
 
                 X_frmMain2A.画像.Enabled = False
 

@@ -406,6 +406,7 @@ Partial Public Class frmMain2B
 
             '--画像クリア
             PictureBox1.ImageLocation = Nothing
+            PictureBox1.Image = Nothing
             ' After a reload nothing is selected, so the image, notes, edit, delete and stock
             ' controls are reset until a row is chosen.
             Me.画像_.Enabled = False

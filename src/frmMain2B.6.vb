@@ -21,6 +21,7 @@ Partial Public Class frmMain2B
             Me.納期削除DToolStripMenuItem1.Enabled = False
             Me.在庫.Enabled = False
             Me.PictureBox1.ImageLocation = Nothing '画像の初期化
+            Me.PictureBox1.Image = Nothing
             Me.画像_.Enabled = False
             Me.RichTextBox1.Text = Nothing '編集内容の初期化
             Me.ListView2.Items.Clear() '書類一覧の初期化
@@ -36,6 +37,7 @@ Partial Public Class frmMain2B
             Me.在庫.Enabled = False
 
             Me.PictureBox1.ImageLocation = Nothing '画像の初期化
+            Me.PictureBox1.Image = Nothing
             Me.画像_.Enabled = False
             Me.RichTextBox1.Text = Nothing '編集内容の初期化
             Me.ListView2.Items.Clear() '書類一覧の初期化
@@ -57,6 +59,7 @@ Partial Public Class frmMain2B
             If Me.ListView1.SelectedItems(0).SubItems(15).Text = Nothing Then  '図面の欄になにも入ってない場合
                 If Me.ListView1.SelectedItems(0).SubItems(16).Text = Nothing Then  '部品の欄になにも入ってない場合
                     Me.PictureBox1.ImageLocation = Nothing '画像の初期化
+                    Me.PictureBox1.Image = Nothing
                     Me.画像_.Enabled = False
                 Else  '部品の欄に値が入っている場合
                     Me.PictureBox1.ImageLocation = strDirectory + "\image" + Me.ListView1.SelectedItems(0).SubItems(16).Text '画像の位置から呼び出す
@@ -523,6 +526,7 @@ Partial Public Class frmMain2B
                 ' The reload leaves nothing selected, so the selection-dependent controls are
                 ' reset to their no-selection state.
                 Me.PictureBox1.ImageLocation = Nothing '画像の初期化
+                Me.PictureBox1.Image = Nothing
                 Me.画像_.Enabled = False
                 Me.RichTextBox1.Text = Nothing '編集内容の初期化
                 Me.納期変更UToolStripMenuItem.Enabled = False

@@ -395,6 +395,7 @@ Partial Public Class frmMain2B
                 ' The list was rebuilt with nothing selected, so the image, details, edit, delete
                 ' and stock controls that depend on a selection are reset.
                 PictureBox1.ImageLocation = Nothing
+                PictureBox1.Image = Nothing
                 画像_.Enabled = False
                 RichTextBox1.Text = Nothing
                 納期変更UToolStripMenuItem.Enabled = False

@@ -47,6 +47,7 @@ Partial Public Class frmMain2B
             If strMsgBox = 6 Then
 
             ElseIf strMsgBox = 7 Then
+                ReleaseEditLock()
                 Cursor.Current = Cursors.Arrow
                 Exit Sub
             End If
@@ -467,6 +468,7 @@ Partial Public Class frmMain2B
             ' Reloading leaves nothing selected, so the image, the detail text and the per-row
             ' menus are reset to match.
             PictureBox1.ImageLocation = Nothing
+            PictureBox1.Image = Nothing
             画像_.Enabled = False
             RichTextBox1.Text = Nothing
 

@@ -159,6 +159,7 @@ Public Class frmUpdate2
                 ' that act on a selected row are disabled. Printing is enabled only when at least
                 ' one row was loaded.
                 X_frmMain2A.PictureBox1.ImageLocation = Nothing
+                X_frmMain2A.PictureBox1.Image = Nothing
                 X_frmMain2A.画像.Enabled = False
 
                 X_frmMain2A.RichTextBox1.Text = Nothing

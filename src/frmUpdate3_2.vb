@@ -338,6 +338,7 @@ Public Class frmUpdate3_2
                     ' After the reload nothing is selected, so the image, the text and the per-row
                     ' change and delete menu items are cleared or disabled.
                     X_frmMain2B.PictureBox1.ImageLocation = Nothing                   'PictureBoxの中をクリア
+                    X_frmMain2B.PictureBox1.Image = Nothing
                     X_frmMain2B.画像_.Enabled = False
                     X_frmMain2B.RichTextBox1.Text = Nothing                          'テキストボックスを空にする。
                     X_frmMain2B.納期変更UToolStripMenuItem.Enabled = False
@@ -645,6 +646,7 @@ Public Class frmUpdate3_2
                     End While
                     oSqlCon.Close()
                     X_frmMain2B.PictureBox1.ImageLocation = Nothing                   'PictureBoxの中をクリア
+                    X_frmMain2B.PictureBox1.Image = Nothing
                     X_frmMain2B.画像_.Enabled = False
                     X_frmMain2B.RichTextBox1.Text = Nothing                          'テキストボックスを空にする。
                     X_frmMain2B.納期変更UToolStripMenuItem.Enabled = False

@@ -71,6 +71,25 @@ Public Class CompanyTests
             Assert.Equal("１[品名＋図番]", f.ListView1.Items(0).SubItems(2).Text)
             Assert.Equal("0", Rows("SELECT XEditCheck FROM EDitData")(0)(0))
             Assert.Equal(1, intBackupTimerCheck)
+            ' The same name again is refused by the insert's message, and the dialog stays open.
+            Dim messages As New List(Of String)
+            Dim blnOpen As Boolean
+            Answering(Sub() f.会社登録IToolStripMenuItem.PerformClick(),
+                Sub(dlg)
+                    Dim X As frmInsert = CType(dlg, frmInsert)
+                    X.TextBox1.Text = "山田製作所"
+                    X.TextBox9.Text = "や"
+                    ' Asserted below: a failure in here would meet 会社登録's own error MsgBox.
+                    Try
+                        messages = Answering(Sub() Handle(X, "登録_Click"), OK)
+                        blnOpen = X.Visible
+                    Catch ex As Exception
+                    End Try
+                    X.Close()
+                End Sub)
+            Assert.Single(messages)
+            Assert.True(blnOpen)
+            Assert.Single(Rows("SELECT * FROM CompanyData"))
         Finally
             f.Close()
         End Try

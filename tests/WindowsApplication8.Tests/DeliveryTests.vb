@@ -153,6 +153,8 @@ Public Class DeliveryTests
                     Assert.True(f.在庫.Enabled)
                     Assert.NotNull(PictureOf(f, "ナット"))
                     Assert.False(f.在庫.Enabled)
+                    ' A row without a drawing or a stock picture shows none, not the last row's.
+                    Assert.Null(PictureOf(f, "ワッシャ"))
                 End Sub)
         Finally
             main.Close()
@@ -263,6 +265,10 @@ Public Class DeliveryTests
             InDeliveries(main.納期個別,
                 Sub(f)
                     SelectParts(f, "ナット", "ピン")
+                    ' No deletes nothing and leaves the edit lock free.
+                    Answering(Sub() f.納期削除DToolStripMenuItem.PerformClick(), No)
+                    Assert.Equal(4, f.ListView1.Items.Count)
+                    Assert.Equal("0", Rows("SELECT XEditCheck FROM EDitData")(0)(0))
                     Assert.Equal({"これらの2個のレコードを削除してもよろしいですか？"},
                                  Answering(Sub() f.納期削除DToolStripMenuItem.PerformClick(), Yes))
                     Assert.Equal({"ボルト", "ワッシャ"}, Parts(f.ListView1))

@@ -272,6 +272,9 @@ Public Class StockTests
                 Assert.Equal({"\1.jpg"}, Column(s, 8))
                 SelectRows(s, "ボルト")
                 Assert.True(Shown(s.PictureBox1))
+                ' The list rebuilt after a change has no selection, and so no picture.
+                Answering(Sub() s.在庫変更UToolStripMenuItem.PerformClick(), Sub(d) Handle(d, "変更_Click"))
+                Assert.Null(s.PictureBox1.Image)
             End Sub)
         Assert.True(File.Exists(Path.Combine("image", "1.jpg")))
     End Sub
