@@ -293,7 +293,7 @@ Public Class DeliveryTests
                     Answering(Sub() f.納期印刷納期切れRToolStripMenuItem.PerformClick(),
                         Sub(d)
                             Dim x As frmPrint = CType(d, frmPrint)
-                            ' The preview draws its pages, leaving Mono's hidden 'Printing' window (answered below).
+                            ' The preview draws its pages.
                             x.Refresh()
                             Dim printed As New List(Of String)
                             For Each page As List(Of String()) In x.PageRows()
@@ -309,7 +309,7 @@ Public Class DeliveryTests
                             Assert.Equal(x.PageRows().Count, preview.GetPreviewPageInfo().Length)
                             x.Close()
                             dialog = x
-                        End Sub, Sub(p) p.Close())
+                        End Sub)
                     Assert.Equal(1, intDeriveryPrintCheck)
                     Assert.True(dialog.IsDisposed)
                 End Sub)

@@ -357,7 +357,7 @@ Public Class StockTests
                             x.PrintDocument1.Print()
                             Assert.Single(preview.GetPreviewPageInfo())
                             x.Close()
-                        End Sub, Sub(p) p.Close())
+                        End Sub)
                 Next
             End Sub)
     End Sub

@@ -1,6 +1,7 @@
 Imports System.IO
 Imports System.Linq
 Imports System.Reflection
+Imports System.Runtime.ExceptionServices
 Imports Mono.Data.Sqlite
 
 ' Tests share the process's working directory (the program opens ./Database1.sdf), so they run one
@@ -63,21 +64,30 @@ Public Module TestDatabase
 
     ''' <summary>
     ''' Runs action; each modal window it opens (a dialog or a MsgBox) is handed in turn to the next of
-    ''' answers, which must close it. Returns the texts of the MsgBoxes met.
+    ''' answers, which must close it. Returns the texts of the MsgBoxes met. Mono's 'Printing' status window,
+    ''' which a print or preview shows only at times, is no dialog of the program's: it takes no answer.
+    ''' Mono's message loop drops what a timer throws, so a failing answer's window is answered Cancel and the
+    ''' failure is thrown here once action returns.
     ''' </summary>
     Public Function Answering(ByVal action As Action, ParamArray answers() As Action(Of Form)) As List(Of String)
         Dim known As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form)())
         Dim pending As New Queue(Of Action(Of Form))(answers)
         Dim messages As New List(Of String)
+        Dim failure As ExceptionDispatchInfo = Nothing
         Dim ticker As New Timer With {.Interval = 100}
         AddHandler ticker.Tick,
             Sub()
                 For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                    If known.Add(f) Then
+                    If known.Add(f) AndAlso f.GetType().DeclaringType IsNot GetType(PrintControllerWithStatusDialog) Then
                         Dim text As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
                         If text IsNot Nothing Then messages.Add(CStr(text.GetValue(f)))
-                        If pending.Count = 0 Then Throw New InvalidOperationException("no answer for " & f.Text)
-                        pending.Dequeue()(f)
+                        Try
+                            If pending.Count = 0 Then Throw New InvalidOperationException("no answer for " & f.Text)
+                            pending.Dequeue()(f)
+                        Catch ex As Exception
+                            If failure Is Nothing Then failure = ExceptionDispatchInfo.Capture(ex)
+                            f.DialogResult = DialogResult.Cancel
+                        End Try
                     End If
                 Next
             End Sub
@@ -87,6 +97,7 @@ Public Module TestDatabase
         Finally
             ticker.Stop()
         End Try
+        If failure IsNot Nothing Then failure.Throw()
         Assert.Empty(pending)
         Return messages
     End Function
