@@ -15,9 +15,9 @@ Public Class frmDentaku
     Dim strF As String
     ''' <summary>
     ''' A nonzero intB sends digits to intK2. A result of exactly 0 sends them back to intK1 while
-    ''' strF is still Nothing.
+    ''' strF is still Nothing. A Double, so a quotient keeps its fraction.
     ''' </summary>
-    Dim intB As Long
+    Dim intB As Double
 
 
     Private Sub frmDentaku_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -70,24 +70,27 @@ Public Class frmDentaku
     Private Sub Button15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button15.Click
         If Label1.Text = "Error" Then Exit Sub
         If strF = "-" Then
-            If intB <> 0 Then
+            If intK1 = 0 Then
                 intB = intB - intK2
             Else
                 intB = intK1
             End If
         ElseIf strF = "*" Then
-            ' A zero intK2 skips the multiply or divide and leaves intB as it was, so division by
-            ' 0 never runs. The ElseIf only seeds intB with the first operand.
-            If intB <> 0 And intK2 <> 0 Then
+            ' A zero typed after the operator multiplies, and divides into Error; intB is kept only
+            ' right after "=", while the display still shows it. The last ElseIf only seeds intB with
+            ' the first operand.
+            If intK2 <> 0 Or Label1.Text = "0" Then
                 intB = intB * intK2
             ElseIf intK1 <> 0 Then
                 intB = intK1
             End If
         ElseIf strF = "/" Then
-            If intB <> 0 And intK2 <> 0 Then
-                ' / yields a Double, and storing it in a Long rounds it: 7 / 2 = 3.5 becomes 4,
-                ' and 5 / 2 = 2.5 becomes 2.
+            If intK2 <> 0 Then
+                ' intB is a Double, so 7 / 2 keeps 3.5.
                 intB = intB / intK2
+            ElseIf intB <> 0 And Label1.Text = "0" Then
+                Label1.Text = "Error"
+                Exit Sub
             ElseIf intK1 <> 0 Then
                 intB = intK1
             End If
@@ -95,8 +98,8 @@ Public Class frmDentaku
             '計算値＋ｋ１＋ｋ２
             intB = intB + intK1 + intK2
         End If
-        ' This tests the display, which still shows the operand just typed, not the new intB.
-        If Label1.Text.Length > 8 Then
+        ' A result of more than 8 characters locks the calculator, as an operand does.
+        If CStr(intB).Length > 8 Then
             Label1.Text = "Error"
             Exit Sub
         Else
@@ -118,20 +121,23 @@ Public Class frmDentaku
         ElseIf strF = "-" Then
             Label1.Text = intB - intK2
         ElseIf strF = "*" Then
-            ' With a zero on either side the display is left as it is, and intB then takes
-            ' whatever it shows.
-            If intB <> 0 And intK2 <> 0 Then Label1.Text = intB * intK2
+            ' With no operand since the last "=" the display, and so intB, is left as it is.
+            If intK2 <> 0 Then Label1.Text = intB * intK2
         ElseIf strF = "/" Then
             ' The display shows the Double quotient: 10 / 4 gives "2.5", while 10 / 3 gives more
-            ' than 8 characters and ends in Error.
-            If intB <> 0 And intK2 <> 0 Then Label1.Text = intB / intK2
+            ' than 8 characters and ends in Error, as does a division by a zero typed after "/".
+            If intK2 <> 0 Then
+                Label1.Text = intB / intK2
+            ElseIf intB <> 0 And Label1.Text = "0" Then
+                Label1.Text = "Error"
+                Exit Sub
+            End If
         End If
         If Label1.Text.Length > 8 Then
             Label1.Text = "Error"
             Exit Sub
         Else
-            ' Converting the display back to Long leaves intB a whole number, even when a fraction
-            ' was shown.
+            ' The display converts back to the Double intB, a shown fraction included.
             intB = Label1.Text
             intK1 = 0
             intK2 = 0
@@ -421,25 +427,28 @@ Public Class frmDentaku
             '計算値＋ｋ１＋ｋ２
             intB = intB + intK1 + intK2
         ElseIf strF = "*" Then
-            If intB <> 0 And intK2 <> 0 Then
+            If intK2 <> 0 Or Label1.Text = "0" Then
                 intB = intB * intK2
             ElseIf intK1 <> 0 Then
                 intB = intK1
             End If
         ElseIf strF = "/" Then
-            If intB <> 0 And intK2 <> 0 Then
+            If intK2 <> 0 Then
                 intB = intB / intK2
+            ElseIf intB <> 0 And Label1.Text = "0" Then
+                Label1.Text = "Error"
+                Exit Sub
             ElseIf intK1 <> 0 Then
                 intB = intK1
             End If
         Else
-            If intB <> 0 Then
+            If intK1 = 0 Then
                 intB = intB - intK2
             Else
                 intB = intK1
             End If
         End If
-        If Label1.Text.Length > 8 Then
+        If CStr(intB).Length > 8 Then
             Label1.Text = "Error"
             Exit Sub
         Else
@@ -457,26 +466,29 @@ Public Class frmDentaku
             intB = intB + intK1 + intK2
         ElseIf strF = "-" Then
             '引く
-            If intB <> 0 Then
+            If intK1 = 0 Then
                 intB = intB - intK2
             Else
                 intB = intK1
             End If
         ElseIf strF = "/" Then
-            If intB <> 0 And intK2 <> 0 Then
+            If intK2 <> 0 Then
                 intB = intB / intK2
+            ElseIf intB <> 0 And Label1.Text = "0" Then
+                Label1.Text = "Error"
+                Exit Sub
             ElseIf intK1 <> 0 Then
                 intB = intK1
             End If
         Else
             '掛ける
-            If intB <> 0 And intK2 <> 0 Then
+            If intK2 <> 0 Or Label1.Text = "0" Then
                 intB = intB * intK2
             ElseIf intK1 <> 0 Then
                 intB = intK1
             End If
         End If
-        If Label1.Text.Length > 8 Then
+        If CStr(intB).Length > 8 Then
             Label1.Text = "Error"
             Exit Sub
         Else
@@ -509,26 +521,29 @@ Public Class frmDentaku
             '計算値＋ｋ１＋ｋ２
             intB = intB + intK1 + intK2
         ElseIf strF = "-" Then
-            If intB <> 0 Then
+            If intK1 = 0 Then
                 intB = intB - intK2
             Else
                 intB = intK1
             End If
         ElseIf strF = "*" Then
             '掛ける
-            If intB <> 0 And intK2 <> 0 Then
+            If intK2 <> 0 Or Label1.Text = "0" Then
                 intB = intB * intK2
             ElseIf intK1 <> 0 Then
                 intB = intK1
             End If
         Else
-            If intB <> 0 And intK2 <> 0 Then
+            If intK2 <> 0 Then
                 intB = intB / intK2
+            ElseIf intB <> 0 And Label1.Text = "0" Then
+                Label1.Text = "Error"
+                Exit Sub
             ElseIf intK1 <> 0 Then
                 intB = intK1
             End If
         End If
-        If Label1.Text.Length > 8 Then
+        If CStr(intB).Length > 8 Then
             Label1.Text = "Error"
             Exit Sub
         Else
@@ -567,10 +582,9 @@ Public Class frmDentaku
             ElseIf intDentaku2Check = 4 Then
                 X_frmInsert3.TextBox7.Text = Label1.Text
             End If
-            ' Recomputes TextBox7 as TextBox4 times TextBox5, which overwrites a value just sent
-            ' to slot 4. Val reads a leading number and gives 0 for empty text, so "12" and ""
-            ' give "0".
-            X_frmInsert3.TextBox7.Text = CStr(Val(X_frmInsert3.TextBox4.Text) * Val(X_frmInsert3.TextBox5.Text))
+            ' Recomputes TextBox7 as TextBox4 times TextBox5, unless the value was just sent to
+            ' slot 4. Val reads a leading number and gives 0 for empty text, so "12" and "" give "0".
+            If intDentaku2Check <> 4 Then X_frmInsert3.TextBox7.Text = CStr(Val(X_frmInsert3.TextBox4.Text) * Val(X_frmInsert3.TextBox5.Text))
         ElseIf strDentaku1Check = "frmUpdate3" Then
             If intDentaku2Check = 1 Then
                 X_frmUpdate3.TextBox4.Text = Label1.Text
@@ -581,8 +595,8 @@ Public Class frmDentaku
             ElseIf intDentaku2Check = 4 Then
                 X_frmUpdate3.TextBox7.Text = Label1.Text
             End If
-            ' Same recalculation for frmUpdate3, with the same overwrite of slot 4.
-            X_frmUpdate3.TextBox7.Text = CStr(Val(X_frmUpdate3.TextBox4.Text) * Val(X_frmUpdate3.TextBox5.Text))
+            ' Same recalculation for frmUpdate3, again not over a value sent to slot 4.
+            If intDentaku2Check <> 4 Then X_frmUpdate3.TextBox7.Text = CStr(Val(X_frmUpdate3.TextBox4.Text) * Val(X_frmUpdate3.TextBox5.Text))
         End If
         Me.Close()
     End Sub
