@@ -138,6 +138,19 @@ Public Class frmBackup
         End If
     End Sub
 
+    ''' <summary>
+    ''' A copy that failed ends the work: its message is shown and the dialog can be closed. As after
+    ''' a cancel, the timer does not start the backup again.
+    ''' </summary>
+    Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
+        If e.Error IsNot Nothing Then
+            Label1.Text = e.Error.Message
+            strInsertTimeCheck = "キャンセル"
+            閉じる.Enabled = True
+            キャンセル.Enabled = False
+        End If
+    End Sub
+
     '=====処理を中止する=====
     Private Sub キャンセル_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles キャンセル.Click
         If BackgroundWorker1.IsBusy Then

@@ -172,4 +172,33 @@ Public Class CompanyTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ABackupThatFailsSaysWhyAndTheDialogCloses()
+        Dim strFolder As String = NewDatabase()
+        Execute("UPDATE OptionData SET XInsertTime='2000/01/01'")
+        ' A file in the place of the backup's image folder makes the work fail.
+        Directory.CreateDirectory(Path.Combine(strFolder, "backup"))
+        File.WriteAllText(Path.Combine(strFolder, "backup", "image"), "")
+        Dim f As frmMain = MainWindowOn(Nothing)
+        Try
+            Answering(Sub() Handle(f, "Timer1_Tick"),
+                Sub(dlg)
+                    Dim X As frmBackup = CType(dlg, frmBackup)
+                    Dim limit As DateTime = DateTime.Now.AddSeconds(10)
+                    While Not X.閉じる.Enabled AndAlso DateTime.Now < limit
+                        Application.DoEvents()
+                    End While
+                    Assert.True(X.閉じる.Enabled)
+                    Assert.NotEqual("バックアップが完了しました", X.Label1.Text)
+                    X.閉じる.PerformClick()
+                End Sub)
+            Assert.Equal("2000/01/01", Rows("SELECT XInsertTime FROM OptionData")(0)(0))
+            ' As after a cancel, the timer does not start it again.
+            Answering(Sub() Handle(f, "Timer1_Tick"))
+        Finally
+            strInsertTimeCheck = Nothing
+            f.Close()
+        End Try
+    End Sub
+
 End Class
