@@ -12,8 +12,8 @@ Partial Public Class frmMain2B
     ''' </summary>
     Private Sub frmMain2B_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         Cursor.Current = Cursors.WaitCursor
+        Dim MyConnection As SqlCeConnection
         Try
-            Dim MyConnection As SqlCeConnection
             Dim MyCommand As SqlCeCommand
             Dim MyReader As SqlCeDataReader
             MyConnection = New SqlCeConnection
@@ -66,6 +66,8 @@ Partial Public Class frmMain2B
                 TextFile.Close()
             End If
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "メッセージ")
+        Finally
+            If MyConnection IsNot Nothing Then MyConnection.Dispose()
         End Try
         ' This sits outside the Try, so it runs whether the close check succeeded or failed and
         ' was reported.

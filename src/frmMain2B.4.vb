@@ -16,9 +16,9 @@ Partial Public Class frmMain2B
     ''' Database1.sdf is taken or found to be held by this PC.
     ''' </summary>
     Private Sub 削除DToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 納期削除DToolStripMenuItem.Click
+        Dim connection As New SqlCeConnection()
         Try
 
-            Dim connection As New SqlCeConnection()
             Dim dr As SqlCeDataReader
             Dim cmd As SqlCeCommand
             ' GetFullPath resolves "./" against the current working directory, which is not
@@ -97,6 +97,8 @@ Partial Public Class frmMain2B
             ' The error is shown to the user only after it has been written to logu.txt.
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "メッセージ")
 
+        Finally
+            connection.Dispose()
         End Try
     End Sub
 
@@ -158,9 +160,9 @@ Partial Public Class frmMain2B
     ''' </summary>
     Private Sub 登録IToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 納期登録IToolStripMenuItem.Click
 
+        Dim connection As New SqlCeConnection()
         Try
 
-            Dim connection As New SqlCeConnection()
             Dim dr As SqlCeDataReader
             Dim cmd As SqlCeCommand
             Dim newstr As String = System.IO.Path.GetFullPath("./Database1.sdf")
@@ -226,6 +228,8 @@ Partial Public Class frmMain2B
             End If
 
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "メッセージ")
+        Finally
+            connection.Dispose()
         End Try
     End Sub
 
@@ -238,9 +242,9 @@ Partial Public Class frmMain2B
     ''' </summary>
     Private Sub 変更UToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 納期変更UToolStripMenuItem1.Click
 
+        Dim connection As New SqlCeConnection()
         Try
 
-            Dim connection As New SqlCeConnection()
             Dim dr As SqlCeDataReader
             Dim cmd As SqlCeCommand
             Dim newstr As String = System.IO.Path.GetFullPath("./Database1.sdf")
@@ -318,6 +322,8 @@ Partial Public Class frmMain2B
 
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "メッセージ")
 
+        Finally
+            connection.Dispose()
         End Try
 
     End Sub
@@ -332,9 +338,9 @@ Partial Public Class frmMain2B
     ''' </summary>
     Private Sub 削除DToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 納期削除DToolStripMenuItem1.Click
 
+        Dim connection As New SqlCeConnection()
         Try
 
-            Dim connection As New SqlCeConnection()
             Dim dr As SqlCeDataReader
             Dim cmd As SqlCeCommand
             Dim newstr As String = System.IO.Path.GetFullPath("./Database1.sdf")
@@ -396,6 +402,8 @@ Partial Public Class frmMain2B
 
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "メッセージ")
 
+        Finally
+            connection.Dispose()
         End Try
     End Sub
 

@@ -14,12 +14,12 @@ Public Class frmUpdate3_2
     ''' </summary>
     Private Sub frmUpdate3_2_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Cursor.Current = Cursors.WaitCursor
+        Dim oSqlCon As New SqlCeConnection()      'DataBaseに接続
         Try
             Dim oSqlCmd As SqlCeCommand               'DataBaseへ命令(SQL)を送る準備
             Dim oSqlDataRd As SqlCeDataReader         'DataBaseに働きかける機能
             Dim oSqlDataRd2 As SqlCeDataReader        'DataBaseに働きかける機能
             Dim oSqlDataRd3 As SqlCeDataReader        'DataBaseに働きかける機能
-            Dim oSqlCon As New SqlCeConnection()      'DataBaseに接続
             Dim strConSQL As String                   'Data Source
             Dim intI2 As Integer
             Dim intko As Integer
@@ -104,13 +104,13 @@ Public Class frmUpdate3_2
                             ' follows calendar order. Rows not yet 完納 that are due today or
                             ' tomorrow turn Yellow.
                             If oSqlDataRd.GetString(3) = d1Day.Year & d1Day.Month.ToString.PadLeft(2, "0"c) & d1Day.Day.ToString.PadLeft(2, "0"c) Or oSqlDataRd.GetString(3) = d2Day.Year & d2Day.Month.ToString.PadLeft(2, "0"c) & d2Day.Day.ToString.PadLeft(2, "0"c) Then
-                                If oSqlDataRd.GetString(11) <> "完納" Then
+                                If oSqlDataRd.IsDBNull(11) = True OrElse oSqlDataRd.GetString(11) <> "完納" Then
                                     item.BackColor = Color.Yellow
                                     X_frmMain2B.納期印刷2日前YToolStripMenuItem.Enabled = True
                                     intNouki2 = 1
                                 End If
                             ElseIf oSqlDataRd.GetString(3) <= dPrev1Day.Year & dPrev1Day.Month.ToString.PadLeft(2, "0"c) & dPrev1Day.Day.ToString.PadLeft(2, "0"c) Then
-                                If oSqlDataRd.GetString(11) <> "完納" Then
+                                If oSqlDataRd.IsDBNull(11) = True OrElse oSqlDataRd.GetString(11) <> "完納" Then
                                     item.BackColor = Color.Red
                                     X_frmMain2B.納期印刷納期切れRToolStripMenuItem.Enabled = True
                                     intNouki = 1
@@ -175,31 +175,31 @@ Public Class frmUpdate3_2
                             If X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "３" Then
                                 oSqlCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", oSqlCon)
                                 oSqlCmd.Parameters.AddWithValue("@XCompany", oSqlDataRd.GetString(0))
-                                oSqlCmd.Parameters.AddWithValue("@XDrawno", oSqlDataRd.GetString(2))
+                                oSqlCmd.Parameters.AddWithValue("@XDrawno", If(oSqlDataRd.IsDBNull(2), "", oSqlDataRd.GetString(2)))
                             ElseIf X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "２" Then
                                 oSqlCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", oSqlCon)
                                 oSqlCmd.Parameters.AddWithValue("@XCompany", oSqlDataRd.GetString(0))
-                                oSqlCmd.Parameters.AddWithValue("@XParts", oSqlDataRd.GetString(1))
+                                oSqlCmd.Parameters.AddWithValue("@XParts", If(oSqlDataRd.IsDBNull(1), "", oSqlDataRd.GetString(1)))
                             ElseIf X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "１" Then
                                 oSqlCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", oSqlCon)
                                 oSqlCmd.Parameters.AddWithValue("@XCompany", oSqlDataRd.GetString(0))
-                                oSqlCmd.Parameters.AddWithValue("@XParts", oSqlDataRd.GetString(1))
-                                oSqlCmd.Parameters.AddWithValue("@XDrawno", oSqlDataRd.GetString(2))
+                                oSqlCmd.Parameters.AddWithValue("@XParts", If(oSqlDataRd.IsDBNull(1), "", oSqlDataRd.GetString(1)))
+                                oSqlCmd.Parameters.AddWithValue("@XDrawno", If(oSqlDataRd.IsDBNull(2), "", oSqlDataRd.GetString(2)))
                             End If
                         ElseIf intfrmMain2BCheck = 2 Then
                             If oSqlDataRd.GetString(8).Substring(0, 1) = "３" Then
                                 oSqlCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", oSqlCon)
                                 oSqlCmd.Parameters.AddWithValue("@XCompany", oSqlDataRd.GetString(0))
-                                oSqlCmd.Parameters.AddWithValue("@XDrawno", oSqlDataRd.GetString(2))
+                                oSqlCmd.Parameters.AddWithValue("@XDrawno", If(oSqlDataRd.IsDBNull(2), "", oSqlDataRd.GetString(2)))
                             ElseIf oSqlDataRd.GetString(8).Substring(0, 1) = "２" Then
                                 oSqlCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", oSqlCon)
                                 oSqlCmd.Parameters.AddWithValue("@XCompany", oSqlDataRd.GetString(0))
-                                oSqlCmd.Parameters.AddWithValue("@XParts", oSqlDataRd.GetString(1))
+                                oSqlCmd.Parameters.AddWithValue("@XParts", If(oSqlDataRd.IsDBNull(1), "", oSqlDataRd.GetString(1)))
                             ElseIf oSqlDataRd.GetString(8).Substring(0, 1) = "１" Then
                                 oSqlCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", oSqlCon)
                                 oSqlCmd.Parameters.AddWithValue("@XCompany", oSqlDataRd.GetString(0))
-                                oSqlCmd.Parameters.AddWithValue("@XParts", oSqlDataRd.GetString(1))
-                                oSqlCmd.Parameters.AddWithValue("@XDrawno", oSqlDataRd.GetString(2))
+                                oSqlCmd.Parameters.AddWithValue("@XParts", If(oSqlDataRd.IsDBNull(1), "", oSqlDataRd.GetString(1)))
+                                oSqlCmd.Parameters.AddWithValue("@XDrawno", If(oSqlDataRd.IsDBNull(2), "", oSqlDataRd.GetString(2)))
                             End If
                         End If
                         oSqlDataRd2 = oSqlCmd.ExecuteReader()
@@ -230,6 +230,7 @@ Public Class frmUpdate3_2
                             End If
                             intI2 = intI2 + 1
                         End While
+                        oSqlDataRd2.Close()
                         ' With no parts row, both cells show "-". With one row, they show the
                         ' numbers. With several rows, each shows 有 if any row was non-zero,
                         ' including negative values, and 無 otherwise.
@@ -282,31 +283,31 @@ Public Class frmUpdate3_2
                                 If X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "３" Then
                                     oSqlCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", oSqlCon)
                                     oSqlCmd.Parameters.AddWithValue("@XCompany", oSqlDataRd.GetString(0))
-                                    oSqlCmd.Parameters.AddWithValue("@XDrawno", oSqlDataRd.GetString(2))
+                                    oSqlCmd.Parameters.AddWithValue("@XDrawno", If(oSqlDataRd.IsDBNull(2), "", oSqlDataRd.GetString(2)))
                                 ElseIf X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "２" Then
                                     oSqlCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", oSqlCon)
                                     oSqlCmd.Parameters.AddWithValue("@XCompany", oSqlDataRd.GetString(0))
-                                    oSqlCmd.Parameters.AddWithValue("@XParts", oSqlDataRd.GetString(1))
+                                    oSqlCmd.Parameters.AddWithValue("@XParts", If(oSqlDataRd.IsDBNull(1), "", oSqlDataRd.GetString(1)))
                                 ElseIf X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "１" Then
                                     oSqlCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", oSqlCon)
                                     oSqlCmd.Parameters.AddWithValue("@XCompany", oSqlDataRd.GetString(0))
-                                    oSqlCmd.Parameters.AddWithValue("@XParts", oSqlDataRd.GetString(1))
-                                    oSqlCmd.Parameters.AddWithValue("@XDrawno", oSqlDataRd.GetString(2))
+                                    oSqlCmd.Parameters.AddWithValue("@XParts", If(oSqlDataRd.IsDBNull(1), "", oSqlDataRd.GetString(1)))
+                                    oSqlCmd.Parameters.AddWithValue("@XDrawno", If(oSqlDataRd.IsDBNull(2), "", oSqlDataRd.GetString(2)))
                                 End If
                             ElseIf intfrmMain2BCheck = 2 Then
                                 If oSqlDataRd.GetString(8).Substring(0, 1) = "３" Then
                                     oSqlCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", oSqlCon)
                                     oSqlCmd.Parameters.AddWithValue("@XCompany", oSqlDataRd.GetString(0))
-                                    oSqlCmd.Parameters.AddWithValue("@XDrawno", oSqlDataRd.GetString(2))
+                                    oSqlCmd.Parameters.AddWithValue("@XDrawno", If(oSqlDataRd.IsDBNull(2), "", oSqlDataRd.GetString(2)))
                                 ElseIf oSqlDataRd.GetString(8).Substring(0, 1) = "２" Then
                                     oSqlCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", oSqlCon)
                                     oSqlCmd.Parameters.AddWithValue("@XCompany", oSqlDataRd.GetString(0))
-                                    oSqlCmd.Parameters.AddWithValue("@XParts", oSqlDataRd.GetString(1))
+                                    oSqlCmd.Parameters.AddWithValue("@XParts", If(oSqlDataRd.IsDBNull(1), "", oSqlDataRd.GetString(1)))
                                 ElseIf oSqlDataRd.GetString(8).Substring(0, 1) = "１" Then
                                     oSqlCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", oSqlCon)
                                     oSqlCmd.Parameters.AddWithValue("@XCompany", oSqlDataRd.GetString(0))
-                                    oSqlCmd.Parameters.AddWithValue("@XParts", oSqlDataRd.GetString(1))
-                                    oSqlCmd.Parameters.AddWithValue("@XDrawno", oSqlDataRd.GetString(2))
+                                    oSqlCmd.Parameters.AddWithValue("@XParts", If(oSqlDataRd.IsDBNull(1), "", oSqlDataRd.GetString(1)))
+                                    oSqlCmd.Parameters.AddWithValue("@XDrawno", If(oSqlDataRd.IsDBNull(2), "", oSqlDataRd.GetString(2)))
                                 End If
                             End If
                             oSqlDataRd2 = oSqlCmd.ExecuteReader()
@@ -324,14 +325,20 @@ Public Class frmUpdate3_2
                                     End If
                                     intI2 = 1
                                 End While
+                                oSqlDataRd3.Close()
                             End While
+                            oSqlDataRd2.Close()
                             If intI2 = 0 Then
                                 item.SubItems.Add("")
                             End If
                         Else
                             item.SubItems.Add("")
                         End If
-                        item.ToolTipText = oSqlDataRd.GetString(1)
+                        If oSqlDataRd.IsDBNull(1) = True Then
+                            item.ToolTipText = ""
+                        Else
+                            item.ToolTipText = oSqlDataRd.GetString(1)
+                        End If
                         X_frmMain2B.ListView1.Items.Add(item)
                     End While
                     oSqlCon.Close()
@@ -398,8 +405,9 @@ Public Class frmUpdate3_2
                     While oSqlDataRd.Read()
                         intko = 0
                         ' Keeps a row when its date text equals ToolStripComboBox3 exactly, or
-                        ' when its first four characters, the year, do.
-                        If oSqlDataRd.GetString(3) = X_frmMain2B.ToolStripComboBox3.Text Then
+                        ' when its first four characters, the year, do. A row with no date is left out.
+                        If oSqlDataRd.IsDBNull(3) = True Then
+                        ElseIf oSqlDataRd.GetString(3) = X_frmMain2B.ToolStripComboBox3.Text Then
                             intko = 1
                         Else
                             ' Substring(0, 4) throws on text shorter than four characters. The
@@ -438,13 +446,13 @@ Public Class frmUpdate3_2
                                 Dim d1Day As DateTime = DateTime.Parse(DateTime.Now)                                      '現在の時刻を取得する
                                 Dim d2Day As DateTime = DateTime.Parse(DateTime.Now).AddDays(1)
                                 If oSqlDataRd.GetString(3) = d1Day.Year & d1Day.Month.ToString.PadLeft(2, "0"c) & d1Day.Day.ToString.PadLeft(2, "0"c) Or oSqlDataRd.GetString(3) = d2Day.Year & d2Day.Month.ToString.PadLeft(2, "0"c) & d2Day.Day.ToString.PadLeft(2, "0"c) Then
-                                    If oSqlDataRd.GetString(11) <> "完納" Then
+                                    If oSqlDataRd.IsDBNull(11) = True OrElse oSqlDataRd.GetString(11) <> "完納" Then
                                         item.BackColor = Color.Yellow
                                         X_frmMain2B.納期印刷2日前YToolStripMenuItem.Enabled = True
                                         intNouki2 = 1
                                     End If
                                 ElseIf oSqlDataRd.GetString(3) <= dPrev1Day.Year & dPrev1Day.Month.ToString.PadLeft(2, "0"c) & dPrev1Day.Day.ToString.PadLeft(2, "0"c) Then
-                                    If oSqlDataRd.GetString(11) <> "完納" Then
+                                    If oSqlDataRd.IsDBNull(11) = True OrElse oSqlDataRd.GetString(11) <> "完納" Then
                                         item.BackColor = Color.Red
                                         X_frmMain2B.納期印刷納期切れRToolStripMenuItem.Enabled = True
                                         intNouki = 1
@@ -501,31 +509,31 @@ Public Class frmUpdate3_2
                                 If X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "３" Then
                                     oSqlCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", oSqlCon)
                                     oSqlCmd.Parameters.AddWithValue("@XCompany", oSqlDataRd.GetString(0))
-                                    oSqlCmd.Parameters.AddWithValue("@XDrawno", oSqlDataRd.GetString(2))
+                                    oSqlCmd.Parameters.AddWithValue("@XDrawno", If(oSqlDataRd.IsDBNull(2), "", oSqlDataRd.GetString(2)))
                                 ElseIf X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "２" Then
                                     oSqlCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", oSqlCon)
                                     oSqlCmd.Parameters.AddWithValue("@XCompany", oSqlDataRd.GetString(0))
-                                    oSqlCmd.Parameters.AddWithValue("@XParts", oSqlDataRd.GetString(1))
+                                    oSqlCmd.Parameters.AddWithValue("@XParts", If(oSqlDataRd.IsDBNull(1), "", oSqlDataRd.GetString(1)))
                                 ElseIf X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "１" Then
                                     oSqlCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", oSqlCon)
                                     oSqlCmd.Parameters.AddWithValue("@XCompany", oSqlDataRd.GetString(0))
-                                    oSqlCmd.Parameters.AddWithValue("@XParts", oSqlDataRd.GetString(1))
-                                    oSqlCmd.Parameters.AddWithValue("@XDrawno", oSqlDataRd.GetString(2))
+                                    oSqlCmd.Parameters.AddWithValue("@XParts", If(oSqlDataRd.IsDBNull(1), "", oSqlDataRd.GetString(1)))
+                                    oSqlCmd.Parameters.AddWithValue("@XDrawno", If(oSqlDataRd.IsDBNull(2), "", oSqlDataRd.GetString(2)))
                                 End If
                             ElseIf intfrmMain2BCheck = 2 Then
                                 If oSqlDataRd.GetString(8).Substring(0, 1) = "３" Then
                                     oSqlCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", oSqlCon)
                                     oSqlCmd.Parameters.AddWithValue("@XCompany", oSqlDataRd.GetString(0))
-                                    oSqlCmd.Parameters.AddWithValue("@XDrawno", oSqlDataRd.GetString(2))
+                                    oSqlCmd.Parameters.AddWithValue("@XDrawno", If(oSqlDataRd.IsDBNull(2), "", oSqlDataRd.GetString(2)))
                                 ElseIf oSqlDataRd.GetString(8).Substring(0, 1) = "２" Then
                                     oSqlCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", oSqlCon)
                                     oSqlCmd.Parameters.AddWithValue("@XCompany", oSqlDataRd.GetString(0))
-                                    oSqlCmd.Parameters.AddWithValue("@XParts", oSqlDataRd.GetString(1))
+                                    oSqlCmd.Parameters.AddWithValue("@XParts", If(oSqlDataRd.IsDBNull(1), "", oSqlDataRd.GetString(1)))
                                 ElseIf oSqlDataRd.GetString(8).Substring(0, 1) = "１" Then
                                     oSqlCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", oSqlCon)
                                     oSqlCmd.Parameters.AddWithValue("@XCompany", oSqlDataRd.GetString(0))
-                                    oSqlCmd.Parameters.AddWithValue("@XParts", oSqlDataRd.GetString(1))
-                                    oSqlCmd.Parameters.AddWithValue("@XDrawno", oSqlDataRd.GetString(2))
+                                    oSqlCmd.Parameters.AddWithValue("@XParts", If(oSqlDataRd.IsDBNull(1), "", oSqlDataRd.GetString(1)))
+                                    oSqlCmd.Parameters.AddWithValue("@XDrawno", If(oSqlDataRd.IsDBNull(2), "", oSqlDataRd.GetString(2)))
                                 End If
                             End If
                             oSqlDataRd2 = oSqlCmd.ExecuteReader()
@@ -549,6 +557,7 @@ Public Class frmUpdate3_2
                                 End If
                                 intI2 = intI2 + 1
                             End While
+                            oSqlDataRd2.Close()
                             If intI2 = 0 Then
                                 item.SubItems.Add("-")
                                 item.SubItems.Add("-")
@@ -591,31 +600,31 @@ Public Class frmUpdate3_2
                                     If X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "３" Then
                                         oSqlCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", oSqlCon)
                                         oSqlCmd.Parameters.AddWithValue("@XCompany", oSqlDataRd.GetString(0))
-                                        oSqlCmd.Parameters.AddWithValue("@XDrawno", oSqlDataRd.GetString(2))
+                                        oSqlCmd.Parameters.AddWithValue("@XDrawno", If(oSqlDataRd.IsDBNull(2), "", oSqlDataRd.GetString(2)))
                                     ElseIf X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "２" Then
                                         oSqlCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", oSqlCon)
                                         oSqlCmd.Parameters.AddWithValue("@XCompany", oSqlDataRd.GetString(0))
-                                        oSqlCmd.Parameters.AddWithValue("@XParts", oSqlDataRd.GetString(1))
+                                        oSqlCmd.Parameters.AddWithValue("@XParts", If(oSqlDataRd.IsDBNull(1), "", oSqlDataRd.GetString(1)))
                                     ElseIf X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "１" Then
                                         oSqlCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", oSqlCon)
                                         oSqlCmd.Parameters.AddWithValue("@XCompany", oSqlDataRd.GetString(0))
-                                        oSqlCmd.Parameters.AddWithValue("@XParts", oSqlDataRd.GetString(1))
-                                        oSqlCmd.Parameters.AddWithValue("@XDrawno", oSqlDataRd.GetString(2))
+                                        oSqlCmd.Parameters.AddWithValue("@XParts", If(oSqlDataRd.IsDBNull(1), "", oSqlDataRd.GetString(1)))
+                                        oSqlCmd.Parameters.AddWithValue("@XDrawno", If(oSqlDataRd.IsDBNull(2), "", oSqlDataRd.GetString(2)))
                                     End If
                                 ElseIf intfrmMain2BCheck = 2 Then
                                     If oSqlDataRd.GetString(8).Substring(0, 1) = "３" Then
                                         oSqlCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", oSqlCon)
                                         oSqlCmd.Parameters.AddWithValue("@XCompany", oSqlDataRd.GetString(0))
-                                        oSqlCmd.Parameters.AddWithValue("@XDrawno", oSqlDataRd.GetString(2))
+                                        oSqlCmd.Parameters.AddWithValue("@XDrawno", If(oSqlDataRd.IsDBNull(2), "", oSqlDataRd.GetString(2)))
                                     ElseIf oSqlDataRd.GetString(8).Substring(0, 1) = "２" Then
                                         oSqlCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", oSqlCon)
                                         oSqlCmd.Parameters.AddWithValue("@XCompany", oSqlDataRd.GetString(0))
-                                        oSqlCmd.Parameters.AddWithValue("@XParts", oSqlDataRd.GetString(1))
+                                        oSqlCmd.Parameters.AddWithValue("@XParts", If(oSqlDataRd.IsDBNull(1), "", oSqlDataRd.GetString(1)))
                                     ElseIf oSqlDataRd.GetString(8).Substring(0, 1) = "１" Then
                                         oSqlCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", oSqlCon)
                                         oSqlCmd.Parameters.AddWithValue("@XCompany", oSqlDataRd.GetString(0))
-                                        oSqlCmd.Parameters.AddWithValue("@XParts", oSqlDataRd.GetString(1))
-                                        oSqlCmd.Parameters.AddWithValue("@XDrawno", oSqlDataRd.GetString(2))
+                                        oSqlCmd.Parameters.AddWithValue("@XParts", If(oSqlDataRd.IsDBNull(1), "", oSqlDataRd.GetString(1)))
+                                        oSqlCmd.Parameters.AddWithValue("@XDrawno", If(oSqlDataRd.IsDBNull(2), "", oSqlDataRd.GetString(2)))
                                     End If
                                 End If
                                 oSqlDataRd2 = oSqlCmd.ExecuteReader()
@@ -633,14 +642,20 @@ Public Class frmUpdate3_2
                                         End If
                                         intI2 = 1
                                     End While
+                                    oSqlDataRd3.Close()
                                 End While
+                                oSqlDataRd2.Close()
                                 If intI2 = 0 Then
                                     item.SubItems.Add("")
                                 End If
                             Else
                                 item.SubItems.Add("")
                             End If
-                            item.ToolTipText = oSqlDataRd.GetString(1)
+                            If oSqlDataRd.IsDBNull(1) = True Then
+                                item.ToolTipText = ""
+                            Else
+                                item.ToolTipText = oSqlDataRd.GetString(1)
+                            End If
                             X_frmMain2B.ListView1.Items.Add(item)
                         End If
                     End While
@@ -704,6 +719,8 @@ Public Class frmUpdate3_2
                 TextFile.Close()
             End If
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "メッセージ")
+        Finally
+            oSqlCon.Dispose()
         End Try
         Cursor.Current = Cursors.Arrow
     End Sub
@@ -768,9 +785,9 @@ Public Class frmUpdate3_2
             End If
         End If
         Cursor.Current = Cursors.WaitCursor
+        Dim oSqlCon As New SqlCeConnection()      'DataBaseに接続
         Try
             Dim oSqlCmd As SqlCeCommand               'DataBaseへ命令(SQL)を送る準備
-            Dim oSqlCon As New SqlCeConnection()      'DataBaseに接続
             Dim strConSQL As String                   'Data Source
             Dim i As Integer
             strConSQL = Path.GetFullPath("./Database1.sdf")                  'exeのあるフォルダからの相対パス
@@ -887,6 +904,8 @@ Public Class frmUpdate3_2
                 TextFile.Close()
             End If
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "メッセージ")
+        Finally
+            oSqlCon.Dispose()
         End Try
         Cursor.Current = Cursors.Arrow
     End Sub
