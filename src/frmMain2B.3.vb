@@ -129,31 +129,31 @@ Partial Public Class frmMain2B
                     If X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "３" Then
                         sqlcmd1 = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", sqlconn)
                         sqlcmd1.Parameters.AddWithValue("@XCompany", sqlread1.GetString(0))
-                        sqlcmd1.Parameters.AddWithValue("@XDrawno", sqlread1.GetString(2))
+                        sqlcmd1.Parameters.AddWithValue("@XDrawno", If(sqlread1.IsDBNull(2), "", sqlread1.GetString(2)))
                     ElseIf X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "２" Then
                         sqlcmd1 = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", sqlconn)
                         sqlcmd1.Parameters.AddWithValue("@XCompany", sqlread1.GetString(0))
-                        sqlcmd1.Parameters.AddWithValue("@XParts", sqlread1.GetString(1))
+                        sqlcmd1.Parameters.AddWithValue("@XParts", If(sqlread1.IsDBNull(1), "", sqlread1.GetString(1)))
                     ElseIf X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "１" Then
                         sqlcmd1 = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", sqlconn)
                         sqlcmd1.Parameters.AddWithValue("@XCompany", sqlread1.GetString(0))
-                        sqlcmd1.Parameters.AddWithValue("@XParts", sqlread1.GetString(1))
-                        sqlcmd1.Parameters.AddWithValue("@XDrawno", sqlread1.GetString(2))
+                        sqlcmd1.Parameters.AddWithValue("@XParts", If(sqlread1.IsDBNull(1), "", sqlread1.GetString(1)))
+                        sqlcmd1.Parameters.AddWithValue("@XDrawno", If(sqlread1.IsDBNull(2), "", sqlread1.GetString(2)))
                     End If
                 ElseIf intfrmMain2BCheck = 2 Then
                     If sqlread1.GetString(8).Substring(0, 1) = "３" Then
                         sqlcmd1 = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", sqlconn)
                         sqlcmd1.Parameters.AddWithValue("@XCompany", sqlread1.GetString(0))
-                        sqlcmd1.Parameters.AddWithValue("@XDrawno", sqlread1.GetString(2))
+                        sqlcmd1.Parameters.AddWithValue("@XDrawno", If(sqlread1.IsDBNull(2), "", sqlread1.GetString(2)))
                     ElseIf sqlread1.GetString(8).Substring(0, 1) = "２" Then
                         sqlcmd1 = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", sqlconn)
                         sqlcmd1.Parameters.AddWithValue("@XCompany", sqlread1.GetString(0))
-                        sqlcmd1.Parameters.AddWithValue("@XParts", sqlread1.GetString(1))
+                        sqlcmd1.Parameters.AddWithValue("@XParts", If(sqlread1.IsDBNull(1), "", sqlread1.GetString(1)))
                     ElseIf sqlread1.GetString(8).Substring(0, 1) = "１" Then
                         sqlcmd1 = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", sqlconn)
                         sqlcmd1.Parameters.AddWithValue("@XCompany", sqlread1.GetString(0))
-                        sqlcmd1.Parameters.AddWithValue("@XParts", sqlread1.GetString(1))
-                        sqlcmd1.Parameters.AddWithValue("@XDrawno", sqlread1.GetString(2))
+                        sqlcmd1.Parameters.AddWithValue("@XParts", If(sqlread1.IsDBNull(1), "", sqlread1.GetString(1)))
+                        sqlcmd1.Parameters.AddWithValue("@XDrawno", If(sqlread1.IsDBNull(2), "", sqlread1.GetString(2)))
                     End If
                 End If
 
@@ -237,31 +237,31 @@ Partial Public Class frmMain2B
                         If X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "３" Then
                             sqlcmd1 = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", sqlconn)
                             sqlcmd1.Parameters.AddWithValue("@XCompany", sqlread1.GetString(0))
-                            sqlcmd1.Parameters.AddWithValue("@XDrawno", sqlread1.GetString(2))
+                            sqlcmd1.Parameters.AddWithValue("@XDrawno", If(sqlread1.IsDBNull(2), "", sqlread1.GetString(2)))
                         ElseIf X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "２" Then
                             sqlcmd1 = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", sqlconn)
                             sqlcmd1.Parameters.AddWithValue("@XCompany", sqlread1.GetString(0))
-                            sqlcmd1.Parameters.AddWithValue("@XParts", sqlread1.GetString(1))
+                            sqlcmd1.Parameters.AddWithValue("@XParts", If(sqlread1.IsDBNull(1), "", sqlread1.GetString(1)))
                         ElseIf X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "１" Then
                             sqlcmd1 = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", sqlconn)
                             sqlcmd1.Parameters.AddWithValue("@XCompany", sqlread1.GetString(0))
-                            sqlcmd1.Parameters.AddWithValue("@XParts", sqlread1.GetString(1))
-                            sqlcmd1.Parameters.AddWithValue("@XDrawno", sqlread1.GetString(2))
+                            sqlcmd1.Parameters.AddWithValue("@XParts", If(sqlread1.IsDBNull(1), "", sqlread1.GetString(1)))
+                            sqlcmd1.Parameters.AddWithValue("@XDrawno", If(sqlread1.IsDBNull(2), "", sqlread1.GetString(2)))
                         End If
                     ElseIf intfrmMain2BCheck = 2 Then
                         If sqlread1.GetString(8).Substring(0, 1) = "３" Then
                             sqlcmd1 = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", sqlconn)
                             sqlcmd1.Parameters.AddWithValue("@XCompany", sqlread1.GetString(0))
-                            sqlcmd1.Parameters.AddWithValue("@XDrawno", sqlread1.GetString(2))
+                            sqlcmd1.Parameters.AddWithValue("@XDrawno", If(sqlread1.IsDBNull(2), "", sqlread1.GetString(2)))
                         ElseIf sqlread1.GetString(8).Substring(0, 1) = "２" Then
                             sqlcmd1 = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", sqlconn)
                             sqlcmd1.Parameters.AddWithValue("@XCompany", sqlread1.GetString(0))
-                            sqlcmd1.Parameters.AddWithValue("@XParts", sqlread1.GetString(1))
+                            sqlcmd1.Parameters.AddWithValue("@XParts", If(sqlread1.IsDBNull(1), "", sqlread1.GetString(1)))
                         ElseIf sqlread1.GetString(8).Substring(0, 1) = "１" Then
                             sqlcmd1 = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", sqlconn)
                             sqlcmd1.Parameters.AddWithValue("@XCompany", sqlread1.GetString(0))
-                            sqlcmd1.Parameters.AddWithValue("@XParts", sqlread1.GetString(1))
-                            sqlcmd1.Parameters.AddWithValue("@XDrawno", sqlread1.GetString(2))
+                            sqlcmd1.Parameters.AddWithValue("@XParts", If(sqlread1.IsDBNull(1), "", sqlread1.GetString(1)))
+                            sqlcmd1.Parameters.AddWithValue("@XDrawno", If(sqlread1.IsDBNull(2), "", sqlread1.GetString(2)))
                         End If
                     End If
                     sqlread2 = sqlcmd1.ExecuteReader
@@ -292,7 +292,11 @@ Partial Public Class frmMain2B
                 Else
                     itm.SubItems.Add("")
                 End If
-                itm.ToolTipText = sqlread1.GetString(1)
+                If sqlread1.IsDBNull(1) = True Then
+                    itm.ToolTipText = ""
+                Else
+                    itm.ToolTipText = sqlread1.GetString(1)
+                End If
 
                 ListView1.Items.Add(itm)                    'レコード１つのデータを表示
             End While

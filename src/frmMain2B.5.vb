@@ -73,9 +73,17 @@ Partial Public Class frmMain2B
                 If ComboBox1.Text = "会社名" Then
                     strCD = da.GetString(0).ToLower   '検索をしやすいように、すべて、小文字に置き換え
                 ElseIf ComboBox1.Text = "品名" Then
-                    strCD = da.GetString(1).ToLower  '検索をしやすいように、すべて、小文字に置き換え
+                    If da.IsDBNull(1) Then
+                        strCD = Nothing
+                    Else
+                        strCD = da.GetString(1).ToLower  '検索をしやすいように、すべて、小文字に置き換え
+                    End If
                 ElseIf ComboBox1.Text = "図番" Then
-                    strCD = da.GetString(2).ToLower  '検索をしやすいように、すべて、小文字に置き換え
+                    If da.IsDBNull(2) Then
+                        strCD = Nothing
+                    Else
+                        strCD = da.GetString(2).ToLower  '検索をしやすいように、すべて、小文字に置き換え
+                    End If
                 End If
                 ' Split() with no arguments breaks on any whitespace character. An empty box gives
                 ' one empty word, so the loop still runs once and the blank-box test in the
@@ -141,7 +149,7 @@ Partial Public Class frmMain2B
                                 ' and day 5 end in 0305. A record due today or tomorrow turns
                                 ' yellow unless it is 完納.
                                 If (da.GetString(3) = DateOne.Year & DateOne.Month.ToString.PadLeft(2, "0") & DateOne.Day.ToString.PadLeft(2, "0")) Or (da.GetString(3) = DateTomorrow.Year & DateTomorrow.Month.ToString.PadLeft(2, "0") & DateTomorrow.Day.ToString.PadLeft(2, "0")) Then   '納期当日？
-                                    If da.GetString(11) <> "完納" Then
+                                    If da.IsDBNull(11) OrElse da.GetString(11) <> "完納" Then
                                         li.BackColor = System.Drawing.Color.Yellow
                                         納期印刷2日前YToolStripMenuItem.Enabled = True
                                         N11 = 1   '納期当日のデータ
@@ -150,7 +158,7 @@ Partial Public Class frmMain2B
                                     ' Fixed-width yyyyMMdd text sorts the same way as the dates.
                                     ' Today has already been caught above, so this branch marks
                                     ' rows due strictly before today that are not 完納.
-                                    If (da.GetString(3) <= DateNow.Year & DateNow.Month.ToString.PadLeft(2, "0") & DateNow.Day.ToString.PadLeft(2, "0")) AndAlso (da.GetString(11) <> "完納") Then  '納期切れかどうか
+                                    If (da.GetString(3) <= DateNow.Year & DateNow.Month.ToString.PadLeft(2, "0") & DateNow.Day.ToString.PadLeft(2, "0")) AndAlso (da.IsDBNull(11) OrElse da.GetString(11) <> "完納") Then  '納期切れかどうか
                                         li.BackColor = System.Drawing.Color.Red
                                         納期印刷納期切れRToolStripMenuItem.Enabled = True
                                         N10 = 1   '納期切れのデータ
@@ -229,31 +237,31 @@ Partial Public Class frmMain2B
                                 If X_frmMain.ListView1.SelectedItems.Item(0).SubItems(2).Text.Substring(0, 1) = "３" Then
                                     sqlcmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", cn)
                                     sqlcmd.Parameters.AddWithValue("@XCompany", da.GetString(0))
-                                    sqlcmd.Parameters.AddWithValue("@XDrawno", da.GetString(2))
+                                    sqlcmd.Parameters.AddWithValue("@XDrawno", If(da.IsDBNull(2), "", da.GetString(2)))
                                 ElseIf X_frmMain.ListView1.SelectedItems.Item(0).SubItems(2).Text.Substring(0, 1) = "２" Then                                 'フォーカスがあたっている部品のデータを取得('左リストビューの検索文字検索'上のコードを下記に入れこみ）
                                     sqlcmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", cn)
                                     sqlcmd.Parameters.AddWithValue("@XCompany", da.GetString(0))
-                                    sqlcmd.Parameters.AddWithValue("@XParts", da.GetString(1))
+                                    sqlcmd.Parameters.AddWithValue("@XParts", If(da.IsDBNull(1), "", da.GetString(1)))
                                 ElseIf X_frmMain.ListView1.SelectedItems.Item(0).SubItems(2).Text.Substring(0, 1) = "１" Then
                                     sqlcmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", cn)
                                     sqlcmd.Parameters.AddWithValue("@XCompany", da.GetString(0))
-                                    sqlcmd.Parameters.AddWithValue("@XParts", da.GetString(1))
-                                    sqlcmd.Parameters.AddWithValue("@XDrawno", da.GetString(2))
+                                    sqlcmd.Parameters.AddWithValue("@XParts", If(da.IsDBNull(1), "", da.GetString(1)))
+                                    sqlcmd.Parameters.AddWithValue("@XDrawno", If(da.IsDBNull(2), "", da.GetString(2)))
                                 End If
                             ElseIf intfrmMain2BCheck = 2 Then
                                 If da.GetString(8).Substring(0, 1) = "３" Then
                                     sqlcmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", cn)
                                     sqlcmd.Parameters.AddWithValue("@XCompany", da.GetString(0))
-                                    sqlcmd.Parameters.AddWithValue("@XDrawno", da.GetString(2))
+                                    sqlcmd.Parameters.AddWithValue("@XDrawno", If(da.IsDBNull(2), "", da.GetString(2)))
                                 ElseIf da.GetString(8).Substring(0, 1) = "２" Then                                 'フォーカスがあたっている部品のデータを取得('左リストビューの検索文字検索'上のコードを下記に入れこみ）
                                     sqlcmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", cn)
                                     sqlcmd.Parameters.AddWithValue("@XCompany", da.GetString(0))
-                                    sqlcmd.Parameters.AddWithValue("@XParts", da.GetString(1))
+                                    sqlcmd.Parameters.AddWithValue("@XParts", If(da.IsDBNull(1), "", da.GetString(1)))
                                 ElseIf da.GetString(8).Substring(0, 1) = "１" Then
                                     sqlcmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", cn)
                                     sqlcmd.Parameters.AddWithValue("@XCompany", da.GetString(0))
-                                    sqlcmd.Parameters.AddWithValue("@XParts", da.GetString(1))
-                                    sqlcmd.Parameters.AddWithValue("@XDrawno", da.GetString(2))
+                                    sqlcmd.Parameters.AddWithValue("@XParts", If(da.IsDBNull(1), "", da.GetString(1)))
+                                    sqlcmd.Parameters.AddWithValue("@XDrawno", If(da.IsDBNull(2), "", da.GetString(2)))
                                 End If
                             End If
                             da1 = sqlcmd.ExecuteReader()
@@ -339,31 +347,31 @@ Partial Public Class frmMain2B
                                     If X_frmMain.ListView1.SelectedItems.Item(0).SubItems(2).Text.Substring(0, 1) = "３" Then
                                         sqlcmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", cn)
                                         sqlcmd.Parameters.AddWithValue("@XCompany", da.GetString(0))
-                                        sqlcmd.Parameters.AddWithValue("@XDrawno", da.GetString(2))
+                                        sqlcmd.Parameters.AddWithValue("@XDrawno", If(da.IsDBNull(2), "", da.GetString(2)))
                                     ElseIf X_frmMain.ListView1.SelectedItems.Item(0).SubItems(2).Text.Substring(0, 1) = "２" Then
                                         sqlcmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", cn)
                                         sqlcmd.Parameters.AddWithValue("@XCompany", da.GetString(0))
-                                        sqlcmd.Parameters.AddWithValue("@XParts", da.GetString(1))
+                                        sqlcmd.Parameters.AddWithValue("@XParts", If(da.IsDBNull(1), "", da.GetString(1)))
                                     ElseIf X_frmMain.ListView1.SelectedItems.Item(0).SubItems(2).Text.Substring(0, 1) = "１" Then
                                         sqlcmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", cn)
                                         sqlcmd.Parameters.AddWithValue("@XCompany", da.GetString(0))
-                                        sqlcmd.Parameters.AddWithValue("@XParts", da.GetString(1))
-                                        sqlcmd.Parameters.AddWithValue("@XDrawno", da.GetString(2))
+                                        sqlcmd.Parameters.AddWithValue("@XParts", If(da.IsDBNull(1), "", da.GetString(1)))
+                                        sqlcmd.Parameters.AddWithValue("@XDrawno", If(da.IsDBNull(2), "", da.GetString(2)))
                                     End If
                                 ElseIf intfrmMain2BCheck = 2 Then
                                     If da.GetString(8).Substring(0, 1) = "３" Then
                                         sqlcmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", cn)
                                         sqlcmd.Parameters.AddWithValue("@XCompany", da.GetString(0))
-                                        sqlcmd.Parameters.AddWithValue("@XDrawno", da.GetString(2))
+                                        sqlcmd.Parameters.AddWithValue("@XDrawno", If(da.IsDBNull(2), "", da.GetString(2)))
                                     ElseIf da.GetString(8).Substring(0, 1) = "２" Then
                                         sqlcmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", cn)
                                         sqlcmd.Parameters.AddWithValue("@XCompany", da.GetString(0))
-                                        sqlcmd.Parameters.AddWithValue("@XParts", da.GetString(1))
+                                        sqlcmd.Parameters.AddWithValue("@XParts", If(da.IsDBNull(1), "", da.GetString(1)))
                                     ElseIf da.GetString(8).Substring(0, 1) = "１" Then
                                         sqlcmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", cn)
                                         sqlcmd.Parameters.AddWithValue("@XCompany", da.GetString(0))
-                                        sqlcmd.Parameters.AddWithValue("@XParts", da.GetString(1))
-                                        sqlcmd.Parameters.AddWithValue("@XDrawno", da.GetString(2))
+                                        sqlcmd.Parameters.AddWithValue("@XParts", If(da.IsDBNull(1), "", da.GetString(1)))
+                                        sqlcmd.Parameters.AddWithValue("@XDrawno", If(da.IsDBNull(2), "", da.GetString(2)))
                                     End If
                                 End If
                                 da1 = sqlcmd.ExecuteReader()
@@ -394,7 +402,11 @@ Partial Public Class frmMain2B
                             End If
                             ' The part name is also kept as the tooltip so it can still be read
                             ' when the column is narrow.
-                            li.ToolTipText = da.GetString(1)  '部品名称をToolTipTextに入れとく
+                            If da.IsDBNull(1) Then
+                                li.ToolTipText = ""
+                            Else
+                                li.ToolTipText = da.GetString(1)  '部品名称をToolTipTextに入れとく
+                            End If
                             ListView1.Items.Add(li)    '行を確定
                         End If
 

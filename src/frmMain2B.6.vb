@@ -121,13 +121,21 @@ Partial Public Class frmMain2B
                     '一度でも出ない場合は戻る
                     While database1Reader1.Read()
                         Dim listitem As ListViewItem = New ListViewItem
-                        listitem.Text() = database1Reader1.GetString(11)
+                        If database1Reader1.IsDBNull(11) Then
+                            listitem.Text() = ""
+                        Else
+                            listitem.Text() = database1Reader1.GetString(11)
+                        End If
                         If database1Reader1.IsDBNull(3) Then
                             listitem.SubItems.Add("")
                         Else
                             listitem.SubItems.Add(database1Reader1.GetString(3))
                         End If
-                        listitem.SubItems.Add(database1Reader1.GetString(12))
+                        If database1Reader1.IsDBNull(12) Then
+                            listitem.SubItems.Add("")
+                        Else
+                            listitem.SubItems.Add(database1Reader1.GetString(12))
+                        End If
                         If database1Reader1.IsDBNull(4) Then
                             listitem.SubItems.Add("")
                         Else
@@ -356,31 +364,31 @@ Partial Public Class frmMain2B
                         If X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "３" Then
                             RecentCommand = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", database1Connection)
                             RecentCommand.Parameters.AddWithValue("@XCompany", database1Reader.GetString(0))
-                            RecentCommand.Parameters.AddWithValue("@XDrawno", database1Reader.GetString(2))
+                            RecentCommand.Parameters.AddWithValue("@XDrawno", If(database1Reader.IsDBNull(2), "", database1Reader.GetString(2)))
                         ElseIf X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "２" Then
                             RecentCommand = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", database1Connection)
                             RecentCommand.Parameters.AddWithValue("@XCompany", database1Reader.GetString(0))
-                            RecentCommand.Parameters.AddWithValue("@XParts", database1Reader.GetString(1))
+                            RecentCommand.Parameters.AddWithValue("@XParts", If(database1Reader.IsDBNull(1), "", database1Reader.GetString(1)))
                         ElseIf X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "１" Then
                             RecentCommand = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", database1Connection)
                             RecentCommand.Parameters.AddWithValue("@XCompany", database1Reader.GetString(0))
-                            RecentCommand.Parameters.AddWithValue("@XParts", database1Reader.GetString(1))
-                            RecentCommand.Parameters.AddWithValue("@XDrawno", database1Reader.GetString(2))
+                            RecentCommand.Parameters.AddWithValue("@XParts", If(database1Reader.IsDBNull(1), "", database1Reader.GetString(1)))
+                            RecentCommand.Parameters.AddWithValue("@XDrawno", If(database1Reader.IsDBNull(2), "", database1Reader.GetString(2)))
                         End If
                     ElseIf intfrmMain2BCheck = 2 Then
                         If database1Reader.GetString(8).Substring(0, 1) = "３" Then
                             RecentCommand = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", database1Connection)
                             RecentCommand.Parameters.AddWithValue("@XCompany", database1Reader.GetString(0))
-                            RecentCommand.Parameters.AddWithValue("@XDrawno", database1Reader.GetString(2))
+                            RecentCommand.Parameters.AddWithValue("@XDrawno", If(database1Reader.IsDBNull(2), "", database1Reader.GetString(2)))
                         ElseIf database1Reader.GetString(8).Substring(0, 1) = "２" Then
                             RecentCommand = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", database1Connection)
                             RecentCommand.Parameters.AddWithValue("@XCompany", database1Reader.GetString(0))
-                            RecentCommand.Parameters.AddWithValue("@XParts", database1Reader.GetString(1))
+                            RecentCommand.Parameters.AddWithValue("@XParts", If(database1Reader.IsDBNull(1), "", database1Reader.GetString(1)))
                         ElseIf database1Reader.GetString(8).Substring(0, 1) = "１" Then
                             RecentCommand = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", database1Connection)
                             RecentCommand.Parameters.AddWithValue("@XCompany", database1Reader.GetString(0))
-                            RecentCommand.Parameters.AddWithValue("@XParts", database1Reader.GetString(1))
-                            RecentCommand.Parameters.AddWithValue("@XDrawno", database1Reader.GetString(2))
+                            RecentCommand.Parameters.AddWithValue("@XParts", If(database1Reader.IsDBNull(1), "", database1Reader.GetString(1)))
+                            RecentCommand.Parameters.AddWithValue("@XDrawno", If(database1Reader.IsDBNull(2), "", database1Reader.GetString(2)))
                         End If
                     End If
                     ' count2 counts the matching parts rows. nyuuko1 and nyuuko2 end up holding
@@ -467,31 +475,31 @@ Partial Public Class frmMain2B
                             If X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "３" Then
                                 RecentCommand = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", database1Connection)
                                 RecentCommand.Parameters.AddWithValue("@XCompany", database1Reader.GetString(0))
-                                RecentCommand.Parameters.AddWithValue("@XDrawno", database1Reader.GetString(2))
+                                RecentCommand.Parameters.AddWithValue("@XDrawno", If(database1Reader.IsDBNull(2), "", database1Reader.GetString(2)))
                             ElseIf X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "２" Then
                                 RecentCommand = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", database1Connection)
                                 RecentCommand.Parameters.AddWithValue("@XCompany", database1Reader.GetString(0))
-                                RecentCommand.Parameters.AddWithValue("@XParts", database1Reader.GetString(1))
+                                RecentCommand.Parameters.AddWithValue("@XParts", If(database1Reader.IsDBNull(1), "", database1Reader.GetString(1)))
                             ElseIf X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "１" Then
                                 RecentCommand = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", database1Connection)
                                 RecentCommand.Parameters.AddWithValue("@XCompany", database1Reader.GetString(0))
-                                RecentCommand.Parameters.AddWithValue("@XParts", database1Reader.GetString(1))
-                                RecentCommand.Parameters.AddWithValue("@XDrawno", database1Reader.GetString(2))
+                                RecentCommand.Parameters.AddWithValue("@XParts", If(database1Reader.IsDBNull(1), "", database1Reader.GetString(1)))
+                                RecentCommand.Parameters.AddWithValue("@XDrawno", If(database1Reader.IsDBNull(2), "", database1Reader.GetString(2)))
                             End If
                         ElseIf intfrmMain2BCheck = 2 Then
                             If database1Reader.GetString(8).Substring(0, 1) = "３" Then
                                 RecentCommand = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", database1Connection)
                                 RecentCommand.Parameters.AddWithValue("@XCompany", database1Reader.GetString(0))
-                                RecentCommand.Parameters.AddWithValue("@XDrawno", database1Reader.GetString(2))
+                                RecentCommand.Parameters.AddWithValue("@XDrawno", If(database1Reader.IsDBNull(2), "", database1Reader.GetString(2)))
                             ElseIf database1Reader.GetString(8).Substring(0, 1) = "２" Then
                                 RecentCommand = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", database1Connection)
                                 RecentCommand.Parameters.AddWithValue("@XCompany", database1Reader.GetString(0))
-                                RecentCommand.Parameters.AddWithValue("@XParts", database1Reader.GetString(1))
+                                RecentCommand.Parameters.AddWithValue("@XParts", If(database1Reader.IsDBNull(1), "", database1Reader.GetString(1)))
                             ElseIf database1Reader.GetString(8).Substring(0, 1) = "１" Then
                                 RecentCommand = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", database1Connection)
                                 RecentCommand.Parameters.AddWithValue("@XCompany", database1Reader.GetString(0))
-                                RecentCommand.Parameters.AddWithValue("@XParts", database1Reader.GetString(1))
-                                RecentCommand.Parameters.AddWithValue("@XDrawno", database1Reader.GetString(2))
+                                RecentCommand.Parameters.AddWithValue("@XParts", If(database1Reader.IsDBNull(1), "", database1Reader.GetString(1)))
+                                RecentCommand.Parameters.AddWithValue("@XDrawno", If(database1Reader.IsDBNull(2), "", database1Reader.GetString(2)))
                             End If
                         End If
                         Dim database1Reader3 As SqlCeDataReader = RecentCommand.ExecuteReader()
@@ -517,7 +525,11 @@ Partial Public Class frmMain2B
                         listitem.SubItems.Add("")
                     End If
                     ' The tooltip repeats DeriveryData column 1, the same value as column 2.
-                    listitem.ToolTipText = database1Reader.GetString(1)
+                    If database1Reader.IsDBNull(1) Then
+                        listitem.ToolTipText = ""
+                    Else
+                        listitem.ToolTipText = database1Reader.GetString(1)
+                    End If
                     Me.ListView1.Items.Add(listitem)
                 End While
                 database1Connection.Close()

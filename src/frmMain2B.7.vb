@@ -71,7 +71,8 @@ Partial Public Class frmMain2B
                     ' or when its first four characters (the year in yyyyMMdd) equal it. A value
                     ' shorter than four characters throws in Substring, and the inner Catch drops
                     ' just that row.
-                    If Dr.GetString(3) = ToolStripComboBox3.Text Then
+                    If Dr.IsDBNull(3) Then
+                    ElseIf Dr.GetString(3) = ToolStripComboBox3.Text Then
                         intCheck = 1
                     Else
                         Try
@@ -124,14 +125,14 @@ Partial Public Class frmMain2B
                             ' before today turns red, which here can only mean earlier than today.
                             ' Fixed-width digits make text order match date order.
                             If Dr.GetString(3) = outDTnow1.Year & outDTnow1.Month.ToString.PadLeft(2, "0"c) & outDTnow1.Day.ToString.PadLeft(2, "0"c) Or Dr.GetString(3) = outDTnow2.Year & outDTnow2.Month.ToString.PadLeft(2, "0"c) & outDTnow2.Day.ToString.PadLeft(2, "0"c) Then
-                                If Dr.GetString(11) <> "完納" Then
+                                If Dr.IsDBNull(11) OrElse Dr.GetString(11) <> "完納" Then
                                     Lvuiki.BackColor = Color.Yellow
                                     納期印刷2日前YToolStripMenuItem.Enabled = True
                                     intYoko = 1
                                 End If
 
                             ElseIf Dr.GetString(3) <= outDTnow.Year & outDTnow.Month.ToString.PadLeft(2, "0"c) & outDTnow.Day.ToString.PadLeft(2, "0"c) Then
-                                If Dr.GetString(11) <> "完納" Then
+                                If Dr.IsDBNull(11) OrElse Dr.GetString(11) <> "完納" Then
                                     Lvuiki.BackColor = Color.Red
                                     納期印刷納期切れRToolStripMenuItem.Enabled = True
                                     intNouki = 1
@@ -209,16 +210,16 @@ Partial Public Class frmMain2B
                             If X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "３" Then
                                 Cm = New SqlServerCe.SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", Cn)
                                 Cm.Parameters.AddWithValue("@XCompany", Dr.GetString(0))
-                                Cm.Parameters.AddWithValue("@XDrawno", Dr.GetString(2))
+                                Cm.Parameters.AddWithValue("@XDrawno", If(Dr.IsDBNull(2), "", Dr.GetString(2)))
                             ElseIf X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "２" Then
                                 Cm = New SqlServerCe.SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", Cn)
                                 Cm.Parameters.AddWithValue("@XCompany", Dr.GetString(0))
-                                Cm.Parameters.AddWithValue("@XParts", Dr.GetString(1))
+                                Cm.Parameters.AddWithValue("@XParts", If(Dr.IsDBNull(1), "", Dr.GetString(1)))
                             ElseIf X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "１" Then
                                 Cm = New SqlServerCe.SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", Cn)
                                 Cm.Parameters.AddWithValue("@XCompany", Dr.GetString(0))
-                                Cm.Parameters.AddWithValue("@XParts", Dr.GetString(1))
-                                Cm.Parameters.AddWithValue("@XDrawno", Dr.GetString(2))
+                                Cm.Parameters.AddWithValue("@XParts", If(Dr.IsDBNull(1), "", Dr.GetString(1)))
+                                Cm.Parameters.AddWithValue("@XDrawno", If(Dr.IsDBNull(2), "", Dr.GetString(2)))
                             End If
 
                         ElseIf intfrmMain2BCheck = 2 Then
@@ -226,16 +227,16 @@ Partial Public Class frmMain2B
                             If Dr.GetString(8).Substring(0, 1) = "３" Then
                                 Cm = New SqlServerCe.SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", Cn)
                                 Cm.Parameters.AddWithValue("@XCompany", Dr.GetString(0))
-                                Cm.Parameters.AddWithValue("@XDrawno", Dr.GetString(2))
+                                Cm.Parameters.AddWithValue("@XDrawno", If(Dr.IsDBNull(2), "", Dr.GetString(2)))
                             ElseIf Dr.GetString(8).Substring(0, 1) = "２" Then
                                 Cm = New SqlServerCe.SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", Cn)
                                 Cm.Parameters.AddWithValue("@XCompany", Dr.GetString(0))
-                                Cm.Parameters.AddWithValue("@XParts", Dr.GetString(1))
+                                Cm.Parameters.AddWithValue("@XParts", If(Dr.IsDBNull(1), "", Dr.GetString(1)))
                             ElseIf Dr.GetString(8).Substring(0, 1) = "１" Then
                                 Cm = New SqlServerCe.SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", Cn)
                                 Cm.Parameters.AddWithValue("@XCompany", Dr.GetString(0))
-                                Cm.Parameters.AddWithValue("@XParts", Dr.GetString(1))
-                                Cm.Parameters.AddWithValue("@XDrawno", Dr.GetString(2))
+                                Cm.Parameters.AddWithValue("@XParts", If(Dr.IsDBNull(1), "", Dr.GetString(1)))
+                                Cm.Parameters.AddWithValue("@XDrawno", If(Dr.IsDBNull(2), "", Dr.GetString(2)))
                             End If
                         End If
 
@@ -322,16 +323,16 @@ Partial Public Class frmMain2B
                                 If X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "３" Then
                                     Cm = New SqlServerCe.SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", Cn)
                                     Cm.Parameters.AddWithValue("@XCompany", Dr.GetString(0))
-                                    Cm.Parameters.AddWithValue("@XDrawno", Dr.GetString(2))
+                                    Cm.Parameters.AddWithValue("@XDrawno", If(Dr.IsDBNull(2), "", Dr.GetString(2)))
                                 ElseIf X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "２" Then
                                     Cm = New SqlServerCe.SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", Cn)
                                     Cm.Parameters.AddWithValue("@XCompany", Dr.GetString(0))
-                                    Cm.Parameters.AddWithValue("@XParts", Dr.GetString(1))
+                                    Cm.Parameters.AddWithValue("@XParts", If(Dr.IsDBNull(1), "", Dr.GetString(1)))
                                 ElseIf X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "１" Then
                                     Cm = New SqlServerCe.SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", Cn)
                                     Cm.Parameters.AddWithValue("@XCompany", Dr.GetString(0))
-                                    Cm.Parameters.AddWithValue("@XParts", Dr.GetString(1))
-                                    Cm.Parameters.AddWithValue("@XDrawno", Dr.GetString(2))
+                                    Cm.Parameters.AddWithValue("@XParts", If(Dr.IsDBNull(1), "", Dr.GetString(1)))
+                                    Cm.Parameters.AddWithValue("@XDrawno", If(Dr.IsDBNull(2), "", Dr.GetString(2)))
                                 End If
 
                             ElseIf intfrmMain2BCheck = 2 Then
@@ -339,16 +340,16 @@ Partial Public Class frmMain2B
                                 If Dr.GetString(8).Substring(0, 1) = "３" Then
                                     Cm = New SqlServerCe.SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", Cn)
                                     Cm.Parameters.AddWithValue("@XCompany", Dr.GetString(0))
-                                    Cm.Parameters.AddWithValue("@XDrawno", Dr.GetString(2))
+                                    Cm.Parameters.AddWithValue("@XDrawno", If(Dr.IsDBNull(2), "", Dr.GetString(2)))
                                 ElseIf Dr.GetString(8).Substring(0, 1) = "２" Then
                                     Cm = New SqlServerCe.SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", Cn)
                                     Cm.Parameters.AddWithValue("@XCompany", Dr.GetString(0))
-                                    Cm.Parameters.AddWithValue("@XParts", Dr.GetString(1))
+                                    Cm.Parameters.AddWithValue("@XParts", If(Dr.IsDBNull(1), "", Dr.GetString(1)))
                                 ElseIf Dr.GetString(8).Substring(0, 1) = "１" Then
                                     Cm = New SqlServerCe.SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", Cn)
                                     Cm.Parameters.AddWithValue("@XCompany", Dr.GetString(0))
-                                    Cm.Parameters.AddWithValue("@XParts", Dr.GetString(1))
-                                    Cm.Parameters.AddWithValue("@XDrawno", Dr.GetString(2))
+                                    Cm.Parameters.AddWithValue("@XParts", If(Dr.IsDBNull(1), "", Dr.GetString(1)))
+                                    Cm.Parameters.AddWithValue("@XDrawno", If(Dr.IsDBNull(2), "", Dr.GetString(2)))
                                 End If
                             End If
 
@@ -381,7 +382,11 @@ Partial Public Class frmMain2B
                             Lvuiki.SubItems.Add("")
                         End If
 
-                        Lvuiki.ToolTipText = Dr.GetString(1)
+                        If Dr.IsDBNull(1) Then
+                            Lvuiki.ToolTipText = ""
+                        Else
+                            Lvuiki.ToolTipText = Dr.GetString(1)
+                        End If
 
                         ListView1.Items.Add(Lvuiki)
                     End If

@@ -147,7 +147,8 @@ Partial Public Class frmMain2B
                 ' A row passes the filter when column 3 equals the combo text exactly, or when its
                 ' first four characters equal it. A value shorter than four characters throws in
                 ' Substring, and that exception only means no match.
-                If SearchRec.GetString(3) = ToolStripComboBox3.Text Then
+                If SearchRec.IsDBNull(3) = True Then
+                ElseIf SearchRec.GetString(3) = ToolStripComboBox3.Text Then
                     intRCheck = 1
                 Else
                     Try
@@ -206,13 +207,13 @@ Partial Public Class frmMain2B
                         ' first, red means a string that sorts before today. Rows marked 完納 are
                         ' never coloured.
                         If (SearchRec.GetString(3) = dtMydate.Year & dtMydate.Month.ToString.PadLeft(2, "0"c) & dtMydate.Day.ToString.PadLeft(2, "0"c)) Or (SearchRec.GetString(3) = dtToday.Year & dtToday.Month.ToString.PadLeft(2, "0"c) & dtToday.Day.ToString.PadLeft(2, "0"c)) Then
-                            If SearchRec.GetString(11) <> "完納" Then
+                            If SearchRec.IsDBNull(11) = True OrElse SearchRec.GetString(11) <> "完納" Then
                                 LI.BackColor = Color.Yellow
                                 納期印刷2日前YToolStripMenuItem.Enabled = True
                                 intI = 1
                             End If
                         ElseIf SearchRec.GetString(3) <= dtBefore2.Year & dtBefore2.Month.ToString.PadLeft(2, "0"c) & dtBefore2.Day.ToString.PadLeft(2, "0"c) Then
-                            If SearchRec.GetString(11) <> "完納" Then
+                            If SearchRec.IsDBNull(11) = True OrElse SearchRec.GetString(11) <> "完納" Then
                                 LI.BackColor = Color.Red
                                 納期印刷納期切れRToolStripMenuItem.Enabled = True
                                 intY = 1
@@ -284,32 +285,32 @@ Partial Public Class frmMain2B
                         If X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "３" Then '図面番号再表示
                             SearchCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", SearchCn)
                             SearchCmd.Parameters.AddWithValue("@XCompany", SearchRec.GetString(0))
-                            SearchCmd.Parameters.AddWithValue("@XDrawno", SearchRec.GetString(2))
+                            SearchCmd.Parameters.AddWithValue("@XDrawno", If(SearchRec.IsDBNull(2), "", SearchRec.GetString(2)))
                         ElseIf X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "２" Then '部品名再表示
                             SearchCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", SearchCn)
                             SearchCmd.Parameters.AddWithValue("@XCompany", SearchRec.GetString(0))
-                            SearchCmd.Parameters.AddWithValue("@XParts", SearchRec.GetString(1))
+                            SearchCmd.Parameters.AddWithValue("@XParts", If(SearchRec.IsDBNull(1), "", SearchRec.GetString(1)))
                         ElseIf X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "１" Then '会社別再表示
                             SearchCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", SearchCn)
                             SearchCmd.Parameters.AddWithValue("@XCompany", SearchRec.GetString(0))
-                            SearchCmd.Parameters.AddWithValue("@XParts", SearchRec.GetString(1))
-                            SearchCmd.Parameters.AddWithValue("@XDrawno", SearchRec.GetString(2))
+                            SearchCmd.Parameters.AddWithValue("@XParts", If(SearchRec.IsDBNull(1), "", SearchRec.GetString(1)))
+                            SearchCmd.Parameters.AddWithValue("@XDrawno", If(SearchRec.IsDBNull(2), "", SearchRec.GetString(2)))
                         End If
 
                     ElseIf intfrmMain2BCheck = 2 Then '検索
                         If SearchRec.GetString(8).Substring(0, 1) = "３" Then '図面番号再表示
                             SearchCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", SearchCn)
                             SearchCmd.Parameters.AddWithValue("@XCompany", SearchRec.GetString(0))
-                            SearchCmd.Parameters.AddWithValue("@XDrawno", SearchRec.GetString(2))
+                            SearchCmd.Parameters.AddWithValue("@XDrawno", If(SearchRec.IsDBNull(2), "", SearchRec.GetString(2)))
                         ElseIf SearchRec.GetString(8).Substring(0, 1) = "２" Then '部品名再表示
                             SearchCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", SearchCn)
                             SearchCmd.Parameters.AddWithValue("@XCompany", SearchRec.GetString(0))
-                            SearchCmd.Parameters.AddWithValue("@XParts", SearchRec.GetString(1))
+                            SearchCmd.Parameters.AddWithValue("@XParts", If(SearchRec.IsDBNull(1), "", SearchRec.GetString(1)))
                         ElseIf SearchRec.GetString(8).Substring(0, 1) = "１" Then '会社別再表示
                             SearchCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", SearchCn)
                             SearchCmd.Parameters.AddWithValue("@XCompany", SearchRec.GetString(0))
-                            SearchCmd.Parameters.AddWithValue("@XParts", SearchRec.GetString(1))
-                            SearchCmd.Parameters.AddWithValue("@XDrawno", SearchRec.GetString(2))
+                            SearchCmd.Parameters.AddWithValue("@XParts", If(SearchRec.IsDBNull(1), "", SearchRec.GetString(1)))
+                            SearchCmd.Parameters.AddWithValue("@XDrawno", If(SearchRec.IsDBNull(2), "", SearchRec.GetString(2)))
                         End If
 
                     End If
@@ -398,31 +399,31 @@ Partial Public Class frmMain2B
                             If X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "３" Then '図面番号再表示
                                 SearchCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", SearchCn)
                                 SearchCmd.Parameters.AddWithValue("@XCompany", SearchRec.GetString(0))
-                                SearchCmd.Parameters.AddWithValue("@XDrawno", SearchRec.GetString(2))
+                                SearchCmd.Parameters.AddWithValue("@XDrawno", If(SearchRec.IsDBNull(2), "", SearchRec.GetString(2)))
                             ElseIf X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "２" Then '部品名再表示
                                 SearchCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", SearchCn)
                                 SearchCmd.Parameters.AddWithValue("@XCompany", SearchRec.GetString(0))
-                                SearchCmd.Parameters.AddWithValue("@XParts", SearchRec.GetString(1))
+                                SearchCmd.Parameters.AddWithValue("@XParts", If(SearchRec.IsDBNull(1), "", SearchRec.GetString(1)))
                             ElseIf X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "１" Then '会社別再表示
                                 SearchCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", SearchCn)
                                 SearchCmd.Parameters.AddWithValue("@XCompany", SearchRec.GetString(0))
-                                SearchCmd.Parameters.AddWithValue("@XParts", SearchRec.GetString(1))
-                                SearchCmd.Parameters.AddWithValue("@XDrawno", SearchRec.GetString(2))
+                                SearchCmd.Parameters.AddWithValue("@XParts", If(SearchRec.IsDBNull(1), "", SearchRec.GetString(1)))
+                                SearchCmd.Parameters.AddWithValue("@XDrawno", If(SearchRec.IsDBNull(2), "", SearchRec.GetString(2)))
                             End If
                         ElseIf intfrmMain2BCheck = 2 Then '検索
                             If SearchRec.GetString(8).Substring(0, 1) = "３" Then '図面番号再表示
                                 SearchCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", SearchCn)
                                 SearchCmd.Parameters.AddWithValue("@XCompany", SearchRec.GetString(0))
-                                SearchCmd.Parameters.AddWithValue("@XDrawno", SearchRec.GetString(2))
+                                SearchCmd.Parameters.AddWithValue("@XDrawno", If(SearchRec.IsDBNull(2), "", SearchRec.GetString(2)))
                             ElseIf SearchRec.GetString(8).Substring(0, 1) = "２" Then '部品名再表示
                                 SearchCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", SearchCn)
                                 SearchCmd.Parameters.AddWithValue("@XCompany", SearchRec.GetString(0))
-                                SearchCmd.Parameters.AddWithValue("@XParts", SearchRec.GetString(1))
+                                SearchCmd.Parameters.AddWithValue("@XParts", If(SearchRec.IsDBNull(1), "", SearchRec.GetString(1)))
                             ElseIf SearchRec.GetString(8).Substring(0, 1) = "１" Then '会社別再表示
                                 SearchCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", SearchCn)
                                 SearchCmd.Parameters.AddWithValue("@XCompany", SearchRec.GetString(0))
-                                SearchCmd.Parameters.AddWithValue("@XParts", SearchRec.GetString(1))
-                                SearchCmd.Parameters.AddWithValue("@XDrawno", SearchRec.GetString(2))
+                                SearchCmd.Parameters.AddWithValue("@XParts", If(SearchRec.IsDBNull(1), "", SearchRec.GetString(1)))
+                                SearchCmd.Parameters.AddWithValue("@XDrawno", If(SearchRec.IsDBNull(2), "", SearchRec.GetString(2)))
                             End If
                         End If
 
@@ -457,7 +458,11 @@ Partial Public Class frmMain2B
                         LI.SubItems.Add("")
                     End If
 
-                    LI.ToolTipText = SearchRec.GetString(1)
+                    If SearchRec.IsDBNull(1) = True Then
+                        LI.ToolTipText = ""
+                    Else
+                        LI.ToolTipText = SearchRec.GetString(1)
+                    End If
                     ListView1.Items.Add(LI)
                 End If
             Loop

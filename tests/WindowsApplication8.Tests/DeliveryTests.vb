@@ -389,6 +389,58 @@ Public Class DeliveryTests
     End Sub
 
     <Fact>
+    Public Sub RowsWithEmptyColumnsAreListedByEveryLoadSearchAndHistory()
+        Dim main As frmMain = Seeded()
+        For Each strParts As String In {"品名無", "図番無", "納期無", "状態無", "出荷無"}
+            AddDelivery("山田製作所", strParts, Due(0))
+        Next
+        AddDelivery("山田製作所", "出荷無", "20200101", "完納")
+        Execute("UPDATE DeriveryData SET XParts=NULL WHERE XParts='品名無'")
+        Execute("UPDATE DeriveryData SET XDrawno=NULL WHERE XParts='図番無'")
+        Execute("UPDATE DeriveryData SET XDerivery=NULL WHERE XParts='納期無'")
+        Execute("UPDATE DeriveryData SET XState=NULL WHERE XParts='状態無'")
+        Execute("UPDATE DeriveryData SET XShipment=NULL WHERE XParts='出荷無' AND XState='未納'")
+        ' Each load runs in Answering with no answer, so an error box fails the test.
+        Dim Quietly = Sub(action As Action) Answering(action)
+        Try
+            InDeliveries(main.納期個別,
+                Sub(f)
+                    Assert.Equal(8, f.ListView1.Items.Count)
+                    Assert.Contains("", Parts(f.ListView1))
+                    Assert.Contains("図番無", Parts(f.ListView1))
+                    Quietly(Sub() SelectParts(f, "出荷無"))
+                    Assert.Equal(2, f.ListView2.Items.Count)
+                    ' 全て lists this year's rows, the one without a state as due.
+                    Quietly(Sub() f.ToolStripComboBox2.SelectedIndex = 2)
+                    Assert.Contains("", Parts(f.ListView1))
+                    Assert.Equal(Color.Yellow, ColourOf(f, "状態無"))
+                    Quietly(Sub() SelectParts(f, "状態無"))
+                    Assert.Equal(1, f.ListView2.Items.Count)
+                    SelectParts(f, "ナット")
+                    Answering(Sub() f.納期削除DToolStripMenuItem.PerformClick(), Yes)
+                    Assert.Contains("", Parts(f.ListView1))
+                    Assert.DoesNotContain("ナット", Parts(f.ListView1))
+                    f.ComboBox1.Text = "会社名"
+                    f.TextBox1.Text = "山田"
+                    Quietly(Sub() f.検索.PerformClick())
+                    Assert.Equal(10, f.ListView1.Items.Count)
+                    Assert.Equal(Color.Yellow, ColourOf(f, "状態無"))
+                    f.ComboBox1.Text = "品名"
+                    f.TextBox1.Text = "無"
+                    Quietly(Sub() f.検索.PerformClick())
+                    Assert.Equal(5, f.ListView1.Items.Count)
+                    f.ComboBox1.Text = "図番"
+                    Quietly(Sub() f.検索.PerformClick())
+                    Assert.Equal(5, f.ListView1.Items.Count)
+                    Quietly(Sub() f.ToolStripComboBox2.SelectedIndex = 0)
+                    Assert.Equal(7, f.ListView1.Items.Count)
+                End Sub)
+        Finally
+            main.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AnEditHeldByAnotherPcNamesThatPc()
         Dim main As frmMain = Seeded()
         Execute("UPDATE EDitData SET XEditCheck='1',XPcName='OTHERPC'")
