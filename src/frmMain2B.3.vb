@@ -16,9 +16,9 @@ Partial Public Class frmMain2B
             Me.Text = "納期[全件]"
         End If
 
+        Dim sqlconn As New SqlCeConnection
         Try
 
-            Dim sqlconn As New SqlCeConnection
             ' GetFullPath resolves "./" against the current working directory. That directory need
             ' not be the folder of the executable.
             Dim Strdbconn As String = Path.GetFullPath("./Database1.sdf")
@@ -183,6 +183,7 @@ Partial Public Class frmMain2B
                     End If
                     number = number + 1
                 End While
+                sqlread2.Close()
 
                 ' With no matching parts row, both cells show "-". With one row, they show its
                 ' values. With several rows, each cell shows "有" if any row has a nonzero value,
@@ -283,7 +284,9 @@ Partial Public Class frmMain2B
                             intImageNumber = 1
 
                         End While
+                        sqlread3.Close()
                     End While
+                    sqlread2.Close()
                     ' If no image row was found, one empty cell is still added, so the image
                     ' column exists on every row.
                     If intImageNumber = 0 Then
@@ -332,6 +335,8 @@ Partial Public Class frmMain2B
                 TextFile.Close()
             End If
             MsgBox(ex.Message, vbExclamation + vbOKOnly, "メッセージ")
+        Finally
+            sqlconn.Dispose()
         End Try
 
         ' This runs after the Catch, so the cursor is restored even when loading fails.
@@ -507,8 +512,8 @@ Partial Public Class frmMain2B
     ''' </summary>
     Private Sub 登録IToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 納期登録IToolStripMenuItem1.Click
 
+        Dim sqlconn As New SqlCeConnection
         Try
-            Dim sqlconn As New SqlCeConnection
             Dim Strdbconn As String = Path.GetFullPath("./Database1.sdf")
             Dim sqlcmd1 As SqlCeCommand
             Dim sqlread1 As SqlCeDataReader
@@ -568,6 +573,8 @@ Partial Public Class frmMain2B
                 TextFile.Close()
             End If
             MsgBox(ex.Message, vbExclamation + vbOKOnly, "メッセージ")
+        Finally
+            sqlconn.Dispose()
         End Try
 
     End Sub

@@ -7,6 +7,7 @@ Partial Public Class frmMain2B
     '--検索ボタンを押したらリストビュー１に表示
     Private Sub 検索_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 検索.Click
         Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
+        Dim cn As New SqlCeConnection
         Try
             ' Column 4 is the due-date column, so the list is ordered by due date from the start
             ' of each search.
@@ -29,7 +30,6 @@ Partial Public Class frmMain2B
             Dim N10, N11, N12, N13 As Integer
 
 
-            Dim cn As New SqlCeConnection
             strDir = System.IO.Path.GetFullPath("./Database1.sdf")
             Dim constr As String = "Data Source=" & strDir & ";"
             cn.ConnectionString = constr
@@ -293,6 +293,7 @@ Partial Public Class frmMain2B
 
                                 k = k + 1
                             End While
+                            da1.Close()
                             '1層目の時′
                             If k = 0 Then
                                 li.SubItems.Add("-") '在庫数』
@@ -392,8 +393,10 @@ Partial Public Class frmMain2B
                                         End If
                                         l = 1
                                     End While
+                                    da2.Close()
 
                                 End While
+                                da1.Close()
                                 If l = 0 Then
                                     li.SubItems.Add("") 'ImagePath
                                 End If
@@ -475,6 +478,8 @@ Partial Public Class frmMain2B
                 TextFile.Close()
             End If
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "メッセージ")
+        Finally
+            cn.Dispose()
         End Try
         Cursor.Current = System.Windows.Forms.Cursors.Arrow
     End Sub

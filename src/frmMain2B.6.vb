@@ -80,6 +80,7 @@ Partial Public Class frmMain2B
             If Me.ListView1.SelectedItems(0).SubItems(9).Text = "有" Or Me.ListView1.SelectedItems(0).SubItems(9).Text = "無" Then
 
             Else
+                Dim database1Connection As New SqlCeConnection()
                 ' Any exception in this block is dropped without logging, so a failed lookup
                 ' leaves the history list with whatever rows were added before it.
                 Try
@@ -89,7 +90,6 @@ Partial Public Class frmMain2B
                     '書類の欄のクリア
                     Me.ListView2.Items.Clear()
 
-                    Dim database1Connection As New SqlCeConnection()
                     ' GetFullPath resolves "./" against the process's current directory, not the
                     ' folder of the executable.
                     Dim DBPath As String = System.IO.Path.GetFullPath("./Database1.sdf") 'フォルダを選択
@@ -159,6 +159,8 @@ Partial Public Class frmMain2B
                     database1Connection.Close()
                     database1Connection.Dispose()
                 Catch ex As Exception
+                Finally
+                    database1Connection.Dispose()
                 End Try
             End If
         End If
@@ -176,6 +178,7 @@ Partial Public Class frmMain2B
         ' rethrow.
         Cursor.Current = Cursors.WaitCursor
 
+        Dim database1Connection As New SqlCeConnection()
         Try
             Dim intWidth As Integer
             ' Widths follow the primary screen's width, not the screen the form is on.
@@ -222,7 +225,6 @@ Partial Public Class frmMain2B
                 Me.ListView1.ListViewItemSorter = New ListViewItemComparer(4, ToolStripComboBox1.Text)
                 ListView1.Items.Clear()
                 ListView2.Items.Clear()
-                Dim database1Connection As New SqlCeConnection()
                 Dim DBPath As String = System.IO.Path.GetFullPath("./Database1.sdf") 'フォルダを選択
                 database1Connection.ConnectionString = "Data Source=" & DBPath & ";" 'データベースパスの指定
                 database1Connection.Open()
@@ -420,6 +422,7 @@ Partial Public Class frmMain2B
                             End If
                         End If
                     End While
+                    database1Reader2.Close()
 
                     ' No match gives "-" in both columns, one match gives the numbers themselves,
                     ' and more matches give "有" or "無". For example, three rows with column 3
@@ -517,7 +520,9 @@ Partial Public Class frmMain2B
                                 End If
                                 exist = 1
                             End While
+                            database1Reader4.Close()
                         End While
+                        database1Reader3.Close()
                         If exist = 0 Then
                             listitem.SubItems.Add("")
                         End If
@@ -626,6 +631,8 @@ Partial Public Class frmMain2B
             End If
             ' The message box appears only after the log is written and closed.
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "メッセージ")
+        Finally
+            database1Connection.Dispose()
         End Try
         Cursor.Current = Cursors.Arrow
     End Sub

@@ -12,6 +12,7 @@ Partial Public Class frmMain2B
             Cursor.Current = Cursors.WaitCursor
 
 
+            Dim Cn = New SqlServerCe.SqlCeConnection 'Database1.sdfに接続する
             Try
                 ' Column 4 of each item holds the XDerivery value, so the comparer works on the
                 ' due date.
@@ -21,7 +22,6 @@ Partial Public Class frmMain2B
                 ListView2.Items.Clear()
 
 
-                Dim Cn = New SqlServerCe.SqlCeConnection 'Database1.sdfに接続する
                 ' GetFullPath resolves "./" against the process's current directory, which is not
                 ' always the executable's folder. The log file path resolves the same way.
                 Dim strPath As String = System.IO.Path.GetFullPath("./Database1.sdf")
@@ -268,6 +268,7 @@ Partial Public Class frmMain2B
                             End If
                             intCount2 = intCount2 + 1
                         Loop
+                        Dr2.Close()
                         ' No match shows "-" twice. One match shows its two numbers, with 0 when
                         ' that column was null. Several matches show 有 or 無 by whether any row was
                         ' nonzero, so rows holding 0 and 5 give 有.
@@ -373,8 +374,10 @@ Partial Public Class frmMain2B
                                     End If
                                     intCount3 = 1
                                 Loop
+                                Dr3.Close()
 
                             Loop
+                            Dr2.Close()
                             If intCount3 = 0 Then
                                 Lvuiki.SubItems.Add("")
                             End If
@@ -456,6 +459,8 @@ Partial Public Class frmMain2B
 
 
                 MsgBox(ex.Message, MsgBoxStyle.Exclamation, "メッセージ")
+            Finally
+                Cn.Dispose()
             End Try
 
 

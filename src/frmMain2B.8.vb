@@ -8,9 +8,9 @@ Partial Public Class frmMain2B
     '削除ルーチン
     Private Sub Delete()
         Cursor.Current = Cursors.WaitCursor
+        Dim SearchCn As SqlCeConnection
         Try
             Dim SearchCmd As SqlCeCommand
-            Dim SearchCn As SqlCeConnection
             Dim SearchRec As SqlCeDataReader
             Dim SearchRec3 As SqlCeDataReader
             Dim SearchRec2 As SqlCeDataReader
@@ -339,6 +339,7 @@ Partial Public Class frmMain2B
                         End If
                         intK = intK + 1
                     Loop
+                    SearchRec3.Close()
 
                     ' No matching parts row shows "-". One row shows its two numbers. Several rows
                     ' show 有 or 無 for whether any of them was non-zero, so counts of 0 and 5 give
@@ -448,7 +449,9 @@ Partial Public Class frmMain2B
                                 intImageFlag = 1
 
                             Loop
+                            SearchRec2.Close()
                         Loop
+                        SearchRec3.Close()
                         ' intImageFlag stays 0 when neither the parts rows nor the image rows
                         ' produced anything, and then an empty placeholder is added.
                         If intImageFlag = 0 Then
@@ -535,6 +538,8 @@ Partial Public Class frmMain2B
             End If
 
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "メッセージ")
+        Finally
+            If SearchCn IsNot Nothing Then SearchCn.Dispose()
         End Try
         Cursor.Current = Cursors.Arrow
     End Sub
