@@ -16,9 +16,9 @@ Partial Public Class frmMain2B
             Me.Text = "納期[全件]"
         End If
 
+        Dim sqlconn As New SqlCeConnection
         Try
 
-            Dim sqlconn As New SqlCeConnection
             ' GetFullPath resolves "./" against the current working directory. That directory need
             ' not be the folder of the executable.
             Dim Strdbconn As String = Path.GetFullPath("./Database1.sdf")
@@ -129,31 +129,31 @@ Partial Public Class frmMain2B
                     If X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "３" Then
                         sqlcmd1 = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", sqlconn)
                         sqlcmd1.Parameters.AddWithValue("@XCompany", sqlread1.GetString(0))
-                        sqlcmd1.Parameters.AddWithValue("@XDrawno", sqlread1.GetString(2))
+                        sqlcmd1.Parameters.AddWithValue("@XDrawno", If(sqlread1.IsDBNull(2), "", sqlread1.GetString(2)))
                     ElseIf X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "２" Then
                         sqlcmd1 = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", sqlconn)
                         sqlcmd1.Parameters.AddWithValue("@XCompany", sqlread1.GetString(0))
-                        sqlcmd1.Parameters.AddWithValue("@XParts", sqlread1.GetString(1))
+                        sqlcmd1.Parameters.AddWithValue("@XParts", If(sqlread1.IsDBNull(1), "", sqlread1.GetString(1)))
                     ElseIf X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "１" Then
                         sqlcmd1 = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", sqlconn)
                         sqlcmd1.Parameters.AddWithValue("@XCompany", sqlread1.GetString(0))
-                        sqlcmd1.Parameters.AddWithValue("@XParts", sqlread1.GetString(1))
-                        sqlcmd1.Parameters.AddWithValue("@XDrawno", sqlread1.GetString(2))
+                        sqlcmd1.Parameters.AddWithValue("@XParts", If(sqlread1.IsDBNull(1), "", sqlread1.GetString(1)))
+                        sqlcmd1.Parameters.AddWithValue("@XDrawno", If(sqlread1.IsDBNull(2), "", sqlread1.GetString(2)))
                     End If
                 ElseIf intfrmMain2BCheck = 2 Then
                     If sqlread1.GetString(8).Substring(0, 1) = "３" Then
                         sqlcmd1 = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", sqlconn)
                         sqlcmd1.Parameters.AddWithValue("@XCompany", sqlread1.GetString(0))
-                        sqlcmd1.Parameters.AddWithValue("@XDrawno", sqlread1.GetString(2))
+                        sqlcmd1.Parameters.AddWithValue("@XDrawno", If(sqlread1.IsDBNull(2), "", sqlread1.GetString(2)))
                     ElseIf sqlread1.GetString(8).Substring(0, 1) = "２" Then
                         sqlcmd1 = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", sqlconn)
                         sqlcmd1.Parameters.AddWithValue("@XCompany", sqlread1.GetString(0))
-                        sqlcmd1.Parameters.AddWithValue("@XParts", sqlread1.GetString(1))
+                        sqlcmd1.Parameters.AddWithValue("@XParts", If(sqlread1.IsDBNull(1), "", sqlread1.GetString(1)))
                     ElseIf sqlread1.GetString(8).Substring(0, 1) = "１" Then
                         sqlcmd1 = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", sqlconn)
                         sqlcmd1.Parameters.AddWithValue("@XCompany", sqlread1.GetString(0))
-                        sqlcmd1.Parameters.AddWithValue("@XParts", sqlread1.GetString(1))
-                        sqlcmd1.Parameters.AddWithValue("@XDrawno", sqlread1.GetString(2))
+                        sqlcmd1.Parameters.AddWithValue("@XParts", If(sqlread1.IsDBNull(1), "", sqlread1.GetString(1)))
+                        sqlcmd1.Parameters.AddWithValue("@XDrawno", If(sqlread1.IsDBNull(2), "", sqlread1.GetString(2)))
                     End If
                 End If
 
@@ -183,6 +183,7 @@ Partial Public Class frmMain2B
                     End If
                     number = number + 1
                 End While
+                sqlread2.Close()
 
                 ' With no matching parts row, both cells show "-". With one row, they show its
                 ' values. With several rows, each cell shows "有" if any row has a nonzero value,
@@ -237,31 +238,31 @@ Partial Public Class frmMain2B
                         If X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "３" Then
                             sqlcmd1 = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", sqlconn)
                             sqlcmd1.Parameters.AddWithValue("@XCompany", sqlread1.GetString(0))
-                            sqlcmd1.Parameters.AddWithValue("@XDrawno", sqlread1.GetString(2))
+                            sqlcmd1.Parameters.AddWithValue("@XDrawno", If(sqlread1.IsDBNull(2), "", sqlread1.GetString(2)))
                         ElseIf X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "２" Then
                             sqlcmd1 = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", sqlconn)
                             sqlcmd1.Parameters.AddWithValue("@XCompany", sqlread1.GetString(0))
-                            sqlcmd1.Parameters.AddWithValue("@XParts", sqlread1.GetString(1))
+                            sqlcmd1.Parameters.AddWithValue("@XParts", If(sqlread1.IsDBNull(1), "", sqlread1.GetString(1)))
                         ElseIf X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "１" Then
                             sqlcmd1 = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", sqlconn)
                             sqlcmd1.Parameters.AddWithValue("@XCompany", sqlread1.GetString(0))
-                            sqlcmd1.Parameters.AddWithValue("@XParts", sqlread1.GetString(1))
-                            sqlcmd1.Parameters.AddWithValue("@XDrawno", sqlread1.GetString(2))
+                            sqlcmd1.Parameters.AddWithValue("@XParts", If(sqlread1.IsDBNull(1), "", sqlread1.GetString(1)))
+                            sqlcmd1.Parameters.AddWithValue("@XDrawno", If(sqlread1.IsDBNull(2), "", sqlread1.GetString(2)))
                         End If
                     ElseIf intfrmMain2BCheck = 2 Then
                         If sqlread1.GetString(8).Substring(0, 1) = "３" Then
                             sqlcmd1 = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", sqlconn)
                             sqlcmd1.Parameters.AddWithValue("@XCompany", sqlread1.GetString(0))
-                            sqlcmd1.Parameters.AddWithValue("@XDrawno", sqlread1.GetString(2))
+                            sqlcmd1.Parameters.AddWithValue("@XDrawno", If(sqlread1.IsDBNull(2), "", sqlread1.GetString(2)))
                         ElseIf sqlread1.GetString(8).Substring(0, 1) = "２" Then
                             sqlcmd1 = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", sqlconn)
                             sqlcmd1.Parameters.AddWithValue("@XCompany", sqlread1.GetString(0))
-                            sqlcmd1.Parameters.AddWithValue("@XParts", sqlread1.GetString(1))
+                            sqlcmd1.Parameters.AddWithValue("@XParts", If(sqlread1.IsDBNull(1), "", sqlread1.GetString(1)))
                         ElseIf sqlread1.GetString(8).Substring(0, 1) = "１" Then
                             sqlcmd1 = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", sqlconn)
                             sqlcmd1.Parameters.AddWithValue("@XCompany", sqlread1.GetString(0))
-                            sqlcmd1.Parameters.AddWithValue("@XParts", sqlread1.GetString(1))
-                            sqlcmd1.Parameters.AddWithValue("@XDrawno", sqlread1.GetString(2))
+                            sqlcmd1.Parameters.AddWithValue("@XParts", If(sqlread1.IsDBNull(1), "", sqlread1.GetString(1)))
+                            sqlcmd1.Parameters.AddWithValue("@XDrawno", If(sqlread1.IsDBNull(2), "", sqlread1.GetString(2)))
                         End If
                     End If
                     sqlread2 = sqlcmd1.ExecuteReader
@@ -283,7 +284,9 @@ Partial Public Class frmMain2B
                             intImageNumber = 1
 
                         End While
+                        sqlread3.Close()
                     End While
+                    sqlread2.Close()
                     ' If no image row was found, one empty cell is still added, so the image
                     ' column exists on every row.
                     If intImageNumber = 0 Then
@@ -292,7 +295,11 @@ Partial Public Class frmMain2B
                 Else
                     itm.SubItems.Add("")
                 End If
-                itm.ToolTipText = sqlread1.GetString(1)
+                If sqlread1.IsDBNull(1) = True Then
+                    itm.ToolTipText = ""
+                Else
+                    itm.ToolTipText = sqlread1.GetString(1)
+                End If
 
                 ListView1.Items.Add(itm)                    'レコード１つのデータを表示
             End While
@@ -328,6 +335,8 @@ Partial Public Class frmMain2B
                 TextFile.Close()
             End If
             MsgBox(ex.Message, vbExclamation + vbOKOnly, "メッセージ")
+        Finally
+            sqlconn.Dispose()
         End Try
 
         ' This runs after the Catch, so the cursor is restored even when loading fails.
@@ -503,8 +512,8 @@ Partial Public Class frmMain2B
     ''' </summary>
     Private Sub 登録IToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 納期登録IToolStripMenuItem1.Click
 
+        Dim sqlconn As New SqlCeConnection
         Try
-            Dim sqlconn As New SqlCeConnection
             Dim Strdbconn As String = Path.GetFullPath("./Database1.sdf")
             Dim sqlcmd1 As SqlCeCommand
             Dim sqlread1 As SqlCeDataReader
@@ -564,6 +573,8 @@ Partial Public Class frmMain2B
                 TextFile.Close()
             End If
             MsgBox(ex.Message, vbExclamation + vbOKOnly, "メッセージ")
+        Finally
+            sqlconn.Dispose()
         End Try
 
     End Sub

@@ -80,6 +80,7 @@ Partial Public Class frmMain2B
             If Me.ListView1.SelectedItems(0).SubItems(9).Text = "有" Or Me.ListView1.SelectedItems(0).SubItems(9).Text = "無" Then
 
             Else
+                Dim database1Connection As New SqlCeConnection()
                 ' Any exception in this block is dropped without logging, so a failed lookup
                 ' leaves the history list with whatever rows were added before it.
                 Try
@@ -89,7 +90,6 @@ Partial Public Class frmMain2B
                     '書類の欄のクリア
                     Me.ListView2.Items.Clear()
 
-                    Dim database1Connection As New SqlCeConnection()
                     ' GetFullPath resolves "./" against the process's current directory, not the
                     ' folder of the executable.
                     Dim DBPath As String = System.IO.Path.GetFullPath("./Database1.sdf") 'フォルダを選択
@@ -121,13 +121,21 @@ Partial Public Class frmMain2B
                     '一度でも出ない場合は戻る
                     While database1Reader1.Read()
                         Dim listitem As ListViewItem = New ListViewItem
-                        listitem.Text() = database1Reader1.GetString(11)
+                        If database1Reader1.IsDBNull(11) Then
+                            listitem.Text() = ""
+                        Else
+                            listitem.Text() = database1Reader1.GetString(11)
+                        End If
                         If database1Reader1.IsDBNull(3) Then
                             listitem.SubItems.Add("")
                         Else
                             listitem.SubItems.Add(database1Reader1.GetString(3))
                         End If
-                        listitem.SubItems.Add(database1Reader1.GetString(12))
+                        If database1Reader1.IsDBNull(12) Then
+                            listitem.SubItems.Add("")
+                        Else
+                            listitem.SubItems.Add(database1Reader1.GetString(12))
+                        End If
                         If database1Reader1.IsDBNull(4) Then
                             listitem.SubItems.Add("")
                         Else
@@ -151,6 +159,8 @@ Partial Public Class frmMain2B
                     database1Connection.Close()
                     database1Connection.Dispose()
                 Catch ex As Exception
+                Finally
+                    database1Connection.Dispose()
                 End Try
             End If
         End If
@@ -168,6 +178,7 @@ Partial Public Class frmMain2B
         ' rethrow.
         Cursor.Current = Cursors.WaitCursor
 
+        Dim database1Connection As New SqlCeConnection()
         Try
             Dim intWidth As Integer
             ' Widths follow the primary screen's width, not the screen the form is on.
@@ -214,7 +225,6 @@ Partial Public Class frmMain2B
                 Me.ListView1.ListViewItemSorter = New ListViewItemComparer(4, ToolStripComboBox1.Text)
                 ListView1.Items.Clear()
                 ListView2.Items.Clear()
-                Dim database1Connection As New SqlCeConnection()
                 Dim DBPath As String = System.IO.Path.GetFullPath("./Database1.sdf") 'フォルダを選択
                 database1Connection.ConnectionString = "Data Source=" & DBPath & ";" 'データベースパスの指定
                 database1Connection.Open()
@@ -356,31 +366,31 @@ Partial Public Class frmMain2B
                         If X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "３" Then
                             RecentCommand = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", database1Connection)
                             RecentCommand.Parameters.AddWithValue("@XCompany", database1Reader.GetString(0))
-                            RecentCommand.Parameters.AddWithValue("@XDrawno", database1Reader.GetString(2))
+                            RecentCommand.Parameters.AddWithValue("@XDrawno", If(database1Reader.IsDBNull(2), "", database1Reader.GetString(2)))
                         ElseIf X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "２" Then
                             RecentCommand = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", database1Connection)
                             RecentCommand.Parameters.AddWithValue("@XCompany", database1Reader.GetString(0))
-                            RecentCommand.Parameters.AddWithValue("@XParts", database1Reader.GetString(1))
+                            RecentCommand.Parameters.AddWithValue("@XParts", If(database1Reader.IsDBNull(1), "", database1Reader.GetString(1)))
                         ElseIf X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "１" Then
                             RecentCommand = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", database1Connection)
                             RecentCommand.Parameters.AddWithValue("@XCompany", database1Reader.GetString(0))
-                            RecentCommand.Parameters.AddWithValue("@XParts", database1Reader.GetString(1))
-                            RecentCommand.Parameters.AddWithValue("@XDrawno", database1Reader.GetString(2))
+                            RecentCommand.Parameters.AddWithValue("@XParts", If(database1Reader.IsDBNull(1), "", database1Reader.GetString(1)))
+                            RecentCommand.Parameters.AddWithValue("@XDrawno", If(database1Reader.IsDBNull(2), "", database1Reader.GetString(2)))
                         End If
                     ElseIf intfrmMain2BCheck = 2 Then
                         If database1Reader.GetString(8).Substring(0, 1) = "３" Then
                             RecentCommand = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", database1Connection)
                             RecentCommand.Parameters.AddWithValue("@XCompany", database1Reader.GetString(0))
-                            RecentCommand.Parameters.AddWithValue("@XDrawno", database1Reader.GetString(2))
+                            RecentCommand.Parameters.AddWithValue("@XDrawno", If(database1Reader.IsDBNull(2), "", database1Reader.GetString(2)))
                         ElseIf database1Reader.GetString(8).Substring(0, 1) = "２" Then
                             RecentCommand = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", database1Connection)
                             RecentCommand.Parameters.AddWithValue("@XCompany", database1Reader.GetString(0))
-                            RecentCommand.Parameters.AddWithValue("@XParts", database1Reader.GetString(1))
+                            RecentCommand.Parameters.AddWithValue("@XParts", If(database1Reader.IsDBNull(1), "", database1Reader.GetString(1)))
                         ElseIf database1Reader.GetString(8).Substring(0, 1) = "１" Then
                             RecentCommand = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", database1Connection)
                             RecentCommand.Parameters.AddWithValue("@XCompany", database1Reader.GetString(0))
-                            RecentCommand.Parameters.AddWithValue("@XParts", database1Reader.GetString(1))
-                            RecentCommand.Parameters.AddWithValue("@XDrawno", database1Reader.GetString(2))
+                            RecentCommand.Parameters.AddWithValue("@XParts", If(database1Reader.IsDBNull(1), "", database1Reader.GetString(1)))
+                            RecentCommand.Parameters.AddWithValue("@XDrawno", If(database1Reader.IsDBNull(2), "", database1Reader.GetString(2)))
                         End If
                     End If
                     ' count2 counts the matching parts rows. nyuuko1 and nyuuko2 end up holding
@@ -412,6 +422,7 @@ Partial Public Class frmMain2B
                             End If
                         End If
                     End While
+                    database1Reader2.Close()
 
                     ' No match gives "-" in both columns, one match gives the numbers themselves,
                     ' and more matches give "有" or "無". For example, three rows with column 3
@@ -467,31 +478,31 @@ Partial Public Class frmMain2B
                             If X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "３" Then
                                 RecentCommand = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", database1Connection)
                                 RecentCommand.Parameters.AddWithValue("@XCompany", database1Reader.GetString(0))
-                                RecentCommand.Parameters.AddWithValue("@XDrawno", database1Reader.GetString(2))
+                                RecentCommand.Parameters.AddWithValue("@XDrawno", If(database1Reader.IsDBNull(2), "", database1Reader.GetString(2)))
                             ElseIf X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "２" Then
                                 RecentCommand = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", database1Connection)
                                 RecentCommand.Parameters.AddWithValue("@XCompany", database1Reader.GetString(0))
-                                RecentCommand.Parameters.AddWithValue("@XParts", database1Reader.GetString(1))
+                                RecentCommand.Parameters.AddWithValue("@XParts", If(database1Reader.IsDBNull(1), "", database1Reader.GetString(1)))
                             ElseIf X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "１" Then
                                 RecentCommand = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", database1Connection)
                                 RecentCommand.Parameters.AddWithValue("@XCompany", database1Reader.GetString(0))
-                                RecentCommand.Parameters.AddWithValue("@XParts", database1Reader.GetString(1))
-                                RecentCommand.Parameters.AddWithValue("@XDrawno", database1Reader.GetString(2))
+                                RecentCommand.Parameters.AddWithValue("@XParts", If(database1Reader.IsDBNull(1), "", database1Reader.GetString(1)))
+                                RecentCommand.Parameters.AddWithValue("@XDrawno", If(database1Reader.IsDBNull(2), "", database1Reader.GetString(2)))
                             End If
                         ElseIf intfrmMain2BCheck = 2 Then
                             If database1Reader.GetString(8).Substring(0, 1) = "３" Then
                                 RecentCommand = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", database1Connection)
                                 RecentCommand.Parameters.AddWithValue("@XCompany", database1Reader.GetString(0))
-                                RecentCommand.Parameters.AddWithValue("@XDrawno", database1Reader.GetString(2))
+                                RecentCommand.Parameters.AddWithValue("@XDrawno", If(database1Reader.IsDBNull(2), "", database1Reader.GetString(2)))
                             ElseIf database1Reader.GetString(8).Substring(0, 1) = "２" Then
                                 RecentCommand = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", database1Connection)
                                 RecentCommand.Parameters.AddWithValue("@XCompany", database1Reader.GetString(0))
-                                RecentCommand.Parameters.AddWithValue("@XParts", database1Reader.GetString(1))
+                                RecentCommand.Parameters.AddWithValue("@XParts", If(database1Reader.IsDBNull(1), "", database1Reader.GetString(1)))
                             ElseIf database1Reader.GetString(8).Substring(0, 1) = "１" Then
                                 RecentCommand = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", database1Connection)
                                 RecentCommand.Parameters.AddWithValue("@XCompany", database1Reader.GetString(0))
-                                RecentCommand.Parameters.AddWithValue("@XParts", database1Reader.GetString(1))
-                                RecentCommand.Parameters.AddWithValue("@XDrawno", database1Reader.GetString(2))
+                                RecentCommand.Parameters.AddWithValue("@XParts", If(database1Reader.IsDBNull(1), "", database1Reader.GetString(1)))
+                                RecentCommand.Parameters.AddWithValue("@XDrawno", If(database1Reader.IsDBNull(2), "", database1Reader.GetString(2)))
                             End If
                         End If
                         Dim database1Reader3 As SqlCeDataReader = RecentCommand.ExecuteReader()
@@ -509,7 +520,9 @@ Partial Public Class frmMain2B
                                 End If
                                 exist = 1
                             End While
+                            database1Reader4.Close()
                         End While
+                        database1Reader3.Close()
                         If exist = 0 Then
                             listitem.SubItems.Add("")
                         End If
@@ -517,7 +530,11 @@ Partial Public Class frmMain2B
                         listitem.SubItems.Add("")
                     End If
                     ' The tooltip repeats DeriveryData column 1, the same value as column 2.
-                    listitem.ToolTipText = database1Reader.GetString(1)
+                    If database1Reader.IsDBNull(1) Then
+                        listitem.ToolTipText = ""
+                    Else
+                        listitem.ToolTipText = database1Reader.GetString(1)
+                    End If
                     Me.ListView1.Items.Add(listitem)
                 End While
                 database1Connection.Close()
@@ -614,6 +631,8 @@ Partial Public Class frmMain2B
             End If
             ' The message box appears only after the log is written and closed.
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "メッセージ")
+        Finally
+            database1Connection.Dispose()
         End Try
         Cursor.Current = Cursors.Arrow
     End Sub

@@ -12,6 +12,7 @@ Partial Public Class frmMain2B
             Cursor.Current = Cursors.WaitCursor
 
 
+            Dim Cn = New SqlServerCe.SqlCeConnection 'Database1.sdfに接続する
             Try
                 ' Column 4 of each item holds the XDerivery value, so the comparer works on the
                 ' due date.
@@ -21,7 +22,6 @@ Partial Public Class frmMain2B
                 ListView2.Items.Clear()
 
 
-                Dim Cn = New SqlServerCe.SqlCeConnection 'Database1.sdfに接続する
                 ' GetFullPath resolves "./" against the process's current directory, which is not
                 ' always the executable's folder. The log file path resolves the same way.
                 Dim strPath As String = System.IO.Path.GetFullPath("./Database1.sdf")
@@ -71,7 +71,8 @@ Partial Public Class frmMain2B
                     ' or when its first four characters (the year in yyyyMMdd) equal it. A value
                     ' shorter than four characters throws in Substring, and the inner Catch drops
                     ' just that row.
-                    If Dr.GetString(3) = ToolStripComboBox3.Text Then
+                    If Dr.IsDBNull(3) Then
+                    ElseIf Dr.GetString(3) = ToolStripComboBox3.Text Then
                         intCheck = 1
                     Else
                         Try
@@ -124,14 +125,14 @@ Partial Public Class frmMain2B
                             ' before today turns red, which here can only mean earlier than today.
                             ' Fixed-width digits make text order match date order.
                             If Dr.GetString(3) = outDTnow1.Year & outDTnow1.Month.ToString.PadLeft(2, "0"c) & outDTnow1.Day.ToString.PadLeft(2, "0"c) Or Dr.GetString(3) = outDTnow2.Year & outDTnow2.Month.ToString.PadLeft(2, "0"c) & outDTnow2.Day.ToString.PadLeft(2, "0"c) Then
-                                If Dr.GetString(11) <> "完納" Then
+                                If Dr.IsDBNull(11) OrElse Dr.GetString(11) <> "完納" Then
                                     Lvuiki.BackColor = Color.Yellow
                                     納期印刷2日前YToolStripMenuItem.Enabled = True
                                     intYoko = 1
                                 End If
 
                             ElseIf Dr.GetString(3) <= outDTnow.Year & outDTnow.Month.ToString.PadLeft(2, "0"c) & outDTnow.Day.ToString.PadLeft(2, "0"c) Then
-                                If Dr.GetString(11) <> "完納" Then
+                                If Dr.IsDBNull(11) OrElse Dr.GetString(11) <> "完納" Then
                                     Lvuiki.BackColor = Color.Red
                                     納期印刷納期切れRToolStripMenuItem.Enabled = True
                                     intNouki = 1
@@ -209,16 +210,16 @@ Partial Public Class frmMain2B
                             If X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "３" Then
                                 Cm = New SqlServerCe.SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", Cn)
                                 Cm.Parameters.AddWithValue("@XCompany", Dr.GetString(0))
-                                Cm.Parameters.AddWithValue("@XDrawno", Dr.GetString(2))
+                                Cm.Parameters.AddWithValue("@XDrawno", If(Dr.IsDBNull(2), "", Dr.GetString(2)))
                             ElseIf X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "２" Then
                                 Cm = New SqlServerCe.SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", Cn)
                                 Cm.Parameters.AddWithValue("@XCompany", Dr.GetString(0))
-                                Cm.Parameters.AddWithValue("@XParts", Dr.GetString(1))
+                                Cm.Parameters.AddWithValue("@XParts", If(Dr.IsDBNull(1), "", Dr.GetString(1)))
                             ElseIf X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "１" Then
                                 Cm = New SqlServerCe.SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", Cn)
                                 Cm.Parameters.AddWithValue("@XCompany", Dr.GetString(0))
-                                Cm.Parameters.AddWithValue("@XParts", Dr.GetString(1))
-                                Cm.Parameters.AddWithValue("@XDrawno", Dr.GetString(2))
+                                Cm.Parameters.AddWithValue("@XParts", If(Dr.IsDBNull(1), "", Dr.GetString(1)))
+                                Cm.Parameters.AddWithValue("@XDrawno", If(Dr.IsDBNull(2), "", Dr.GetString(2)))
                             End If
 
                         ElseIf intfrmMain2BCheck = 2 Then
@@ -226,16 +227,16 @@ Partial Public Class frmMain2B
                             If Dr.GetString(8).Substring(0, 1) = "３" Then
                                 Cm = New SqlServerCe.SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", Cn)
                                 Cm.Parameters.AddWithValue("@XCompany", Dr.GetString(0))
-                                Cm.Parameters.AddWithValue("@XDrawno", Dr.GetString(2))
+                                Cm.Parameters.AddWithValue("@XDrawno", If(Dr.IsDBNull(2), "", Dr.GetString(2)))
                             ElseIf Dr.GetString(8).Substring(0, 1) = "２" Then
                                 Cm = New SqlServerCe.SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", Cn)
                                 Cm.Parameters.AddWithValue("@XCompany", Dr.GetString(0))
-                                Cm.Parameters.AddWithValue("@XParts", Dr.GetString(1))
+                                Cm.Parameters.AddWithValue("@XParts", If(Dr.IsDBNull(1), "", Dr.GetString(1)))
                             ElseIf Dr.GetString(8).Substring(0, 1) = "１" Then
                                 Cm = New SqlServerCe.SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", Cn)
                                 Cm.Parameters.AddWithValue("@XCompany", Dr.GetString(0))
-                                Cm.Parameters.AddWithValue("@XParts", Dr.GetString(1))
-                                Cm.Parameters.AddWithValue("@XDrawno", Dr.GetString(2))
+                                Cm.Parameters.AddWithValue("@XParts", If(Dr.IsDBNull(1), "", Dr.GetString(1)))
+                                Cm.Parameters.AddWithValue("@XDrawno", If(Dr.IsDBNull(2), "", Dr.GetString(2)))
                             End If
                         End If
 
@@ -267,6 +268,7 @@ Partial Public Class frmMain2B
                             End If
                             intCount2 = intCount2 + 1
                         Loop
+                        Dr2.Close()
                         ' No match shows "-" twice. One match shows its two numbers, with 0 when
                         ' that column was null. Several matches show 有 or 無 by whether any row was
                         ' nonzero, so rows holding 0 and 5 give 有.
@@ -322,16 +324,16 @@ Partial Public Class frmMain2B
                                 If X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "３" Then
                                     Cm = New SqlServerCe.SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", Cn)
                                     Cm.Parameters.AddWithValue("@XCompany", Dr.GetString(0))
-                                    Cm.Parameters.AddWithValue("@XDrawno", Dr.GetString(2))
+                                    Cm.Parameters.AddWithValue("@XDrawno", If(Dr.IsDBNull(2), "", Dr.GetString(2)))
                                 ElseIf X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "２" Then
                                     Cm = New SqlServerCe.SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", Cn)
                                     Cm.Parameters.AddWithValue("@XCompany", Dr.GetString(0))
-                                    Cm.Parameters.AddWithValue("@XParts", Dr.GetString(1))
+                                    Cm.Parameters.AddWithValue("@XParts", If(Dr.IsDBNull(1), "", Dr.GetString(1)))
                                 ElseIf X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "１" Then
                                     Cm = New SqlServerCe.SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", Cn)
                                     Cm.Parameters.AddWithValue("@XCompany", Dr.GetString(0))
-                                    Cm.Parameters.AddWithValue("@XParts", Dr.GetString(1))
-                                    Cm.Parameters.AddWithValue("@XDrawno", Dr.GetString(2))
+                                    Cm.Parameters.AddWithValue("@XParts", If(Dr.IsDBNull(1), "", Dr.GetString(1)))
+                                    Cm.Parameters.AddWithValue("@XDrawno", If(Dr.IsDBNull(2), "", Dr.GetString(2)))
                                 End If
 
                             ElseIf intfrmMain2BCheck = 2 Then
@@ -339,16 +341,16 @@ Partial Public Class frmMain2B
                                 If Dr.GetString(8).Substring(0, 1) = "３" Then
                                     Cm = New SqlServerCe.SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", Cn)
                                     Cm.Parameters.AddWithValue("@XCompany", Dr.GetString(0))
-                                    Cm.Parameters.AddWithValue("@XDrawno", Dr.GetString(2))
+                                    Cm.Parameters.AddWithValue("@XDrawno", If(Dr.IsDBNull(2), "", Dr.GetString(2)))
                                 ElseIf Dr.GetString(8).Substring(0, 1) = "２" Then
                                     Cm = New SqlServerCe.SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts", Cn)
                                     Cm.Parameters.AddWithValue("@XCompany", Dr.GetString(0))
-                                    Cm.Parameters.AddWithValue("@XParts", Dr.GetString(1))
+                                    Cm.Parameters.AddWithValue("@XParts", If(Dr.IsDBNull(1), "", Dr.GetString(1)))
                                 ElseIf Dr.GetString(8).Substring(0, 1) = "１" Then
                                     Cm = New SqlServerCe.SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XParts=@XParts AND XDrawno=@XDrawno", Cn)
                                     Cm.Parameters.AddWithValue("@XCompany", Dr.GetString(0))
-                                    Cm.Parameters.AddWithValue("@XParts", Dr.GetString(1))
-                                    Cm.Parameters.AddWithValue("@XDrawno", Dr.GetString(2))
+                                    Cm.Parameters.AddWithValue("@XParts", If(Dr.IsDBNull(1), "", Dr.GetString(1)))
+                                    Cm.Parameters.AddWithValue("@XDrawno", If(Dr.IsDBNull(2), "", Dr.GetString(2)))
                                 End If
                             End If
 
@@ -372,8 +374,10 @@ Partial Public Class frmMain2B
                                     End If
                                     intCount3 = 1
                                 Loop
+                                Dr3.Close()
 
                             Loop
+                            Dr2.Close()
                             If intCount3 = 0 Then
                                 Lvuiki.SubItems.Add("")
                             End If
@@ -381,7 +385,11 @@ Partial Public Class frmMain2B
                             Lvuiki.SubItems.Add("")
                         End If
 
-                        Lvuiki.ToolTipText = Dr.GetString(1)
+                        If Dr.IsDBNull(1) Then
+                            Lvuiki.ToolTipText = ""
+                        Else
+                            Lvuiki.ToolTipText = Dr.GetString(1)
+                        End If
 
                         ListView1.Items.Add(Lvuiki)
                     End If
@@ -451,6 +459,8 @@ Partial Public Class frmMain2B
 
 
                 MsgBox(ex.Message, MsgBoxStyle.Exclamation, "メッセージ")
+            Finally
+                Cn.Dispose()
             End Try
 
 
