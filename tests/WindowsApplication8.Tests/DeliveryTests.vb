@@ -434,6 +434,16 @@ Public Class DeliveryTests
                     Assert.Equal(5, f.ListView1.Items.Count)
                     Quietly(Sub() f.ToolStripComboBox2.SelectedIndex = 0)
                     Assert.Equal(7, f.ListView1.Items.Count)
+                    ' 納期変更 of several rows rebuilds the 未納 list, then the 全て list, over the same rows.
+                    For Each intList As Integer In {0, 2}
+                        Quietly(Sub() f.ToolStripComboBox2.SelectedIndex = intList)
+                        Dim intCount As Integer = f.ListView1.Items.Count
+                        SelectParts(f, "図番無", "ワッシャ")
+                        ' 変更 runs after the answer, so an error box on close meets Answering, not this answer.
+                        Answering(Sub() f.納期変更UToolStripMenuItem.PerformClick(), Sub(d) d.BeginInvoke(New Action(Sub() Handle(d, "変更_Click"))))
+                        Assert.Equal(intCount, f.ListView1.Items.Count)
+                    Next
+                    Assert.Equal("0", Rows("SELECT XEditCheck FROM EDitData")(0)(0))
                 End Sub)
         Finally
             main.Close()
