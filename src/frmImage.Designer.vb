@@ -196,8 +196,8 @@ Partial Class frmImage
         '
         'OpenFileDialog1
         '
-        Me.OpenFileDialog1.Filter = """JPEGファイル(*.jpg)|*.jpg|GIFファイル(*.gif)|*.gif|PNGファイル(*.png)|*.pn" & _
-            "g|BMPファイル(*.bmp)|*.bmp"""
+        Me.OpenFileDialog1.Filter = "JPEGファイル(*.jpg)|*.jpg|GIFファイル(*.gif)|*.gif|PNGファイル(*.png)|*.pn" & _
+            "g|BMPファイル(*.bmp)|*.bmp"
         '
         'PictureBox2
         '

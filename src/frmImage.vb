@@ -8,10 +8,10 @@ Public Class frmImage
 
     Private Sub frmImage_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyClass.FormClosed
         Cursor.Current = Cursors.WaitCursor
+        Dim SqlCnn As New System.Data.SqlServerCe.SqlCeConnection
 
         Try
 
-            Dim SqlCnn As New System.Data.SqlServerCe.SqlCeConnection
             Dim SqlCmd As System.Data.SqlServerCe.SqlCeCommand
             Dim SqlReader, SqlReader2 As System.Data.SqlServerCe.SqlCeDataReader
             Dim StrPath As String
@@ -88,7 +88,11 @@ Public Class frmImage
                     Else
                         li.SubItems.Add(SqlReader.GetString(5))
                     End If
-                    li.SubItems.Add(SqlReader.GetString(6))
+                    If SqlReader.IsDBNull(6) = True Then
+                        li.SubItems.Add("")
+                    Else
+                        li.SubItems.Add(SqlReader.GetString(6))
+                    End If
                     If SqlReader.IsDBNull(7) = True Then
                         li.SubItems.Add("")
                     Else
@@ -98,11 +102,11 @@ Public Class frmImage
                     If intfrmMain2ACheck = 1 Then
                         SqlCmd = New System.Data.SqlServerCe.SqlCeCommand("SELECT * FROM ImageData WHERE XCompany=@company AND XName=@name", SqlCnn)
                         SqlCmd.Parameters.AddWithValue("@company", X_frmMain.ListView1.SelectedItems(0).Text)
-                        SqlCmd.Parameters.AddWithValue("@name", SqlReader.GetString(5))
+                        SqlCmd.Parameters.AddWithValue("@name", If(SqlReader.IsDBNull(5), "", SqlReader.GetString(5)))
                     ElseIf intfrmMain2ACheck = 2 Then
                         SqlCmd = New System.Data.SqlServerCe.SqlCeCommand("SELECT * FROM ImageData WHERE XCompany=@company AND XName=@name", SqlCnn)
                         SqlCmd.Parameters.AddWithValue("@company", X_frmMain2B.ListView1.SelectedItems(0).SubItems(1).Text)
-                        SqlCmd.Parameters.AddWithValue("@name", SqlReader.GetString(5))
+                        SqlCmd.Parameters.AddWithValue("@name", If(SqlReader.IsDBNull(5), "", SqlReader.GetString(5)))
                     End If
 
                     SqlReader2 = SqlCmd.ExecuteReader()
@@ -117,6 +121,7 @@ Public Class frmImage
                         li.SubItems.Add(SqlReader2.GetString(3))
                         intImageCheck = 1
                     Loop
+                    SqlReader2.Close()
                     If intImageCheck = 0 Then
                         li.SubItems.Add("")
                     End If
@@ -133,7 +138,7 @@ Public Class frmImage
                         End If
                     End If
 
-                    li.ToolTipText = SqlReader.GetString(1)
+                    li.ToolTipText = If(SqlReader.IsDBNull(1), "", SqlReader.GetString(1))
 
                     X_frmMain2A.ListView1.Items.Add(li)
 
@@ -157,7 +162,7 @@ Public Class frmImage
             SqlCnn.Open()
 
             ' Runs on every close, after the optional refresh, and clears the edit flag and PC
-            ' name in row 1. An exception earlier in the Try skips it.
+            ' name in row 1. After an exception the Catch clears them.
             SqlCmd = New System.Data.SqlServerCe.SqlCeCommand("UPDATE EDitData SET XEditCheck='0',XPcName='' WHERE XNo='1'", SqlCnn)
             SqlCmd.ExecuteNonQuery()
 
@@ -183,6 +188,8 @@ Public Class frmImage
             End If
 
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "メッセージ")
+            SqlCnn.Close()
+            ReleaseEditLock()
 
         End Try
         Cursor.Current = Cursors.Arrow
@@ -347,10 +354,10 @@ Public Class frmImage
 
 
         Cursor.Current = Cursors.WaitCursor
+        Dim SqlCnn As New System.Data.SqlServerCe.SqlCeConnection
 
         Try
 
-            Dim SqlCnn As New System.Data.SqlServerCe.SqlCeConnection
             Dim SqlCmd As System.Data.SqlServerCe.SqlCeCommand
             Dim SqlReader As System.Data.SqlServerCe.SqlCeDataReader
             Dim StrPath As String
@@ -488,6 +495,13 @@ Public Class frmImage
             End If
 
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "メッセージ")
+            ' A copy that failed leaves the row the insert made without number, name and image;
+            ' it is deleted again.
+            SqlCnn.Close()
+            SqlCnn.Open()
+            Dim SqlCmd2 As New System.Data.SqlServerCe.SqlCeCommand("DELETE FROM ImageData WHERE XNo IS NULL", SqlCnn)
+            SqlCmd2.ExecuteNonQuery()
+            SqlCnn.Close()
 
         End Try
 
@@ -513,10 +527,10 @@ Public Class frmImage
         End If
 
         Cursor.Current = Cursors.WaitCursor
+        Dim SqlCnn As New System.Data.SqlServerCe.SqlCeConnection
 
         Try
 
-            Dim SqlCnn As New System.Data.SqlServerCe.SqlCeConnection
             Dim SqlCmd As System.Data.SqlServerCe.SqlCeCommand
             Dim SqlReader As System.Data.SqlServerCe.SqlCeDataReader
             Dim StrPath As String
@@ -624,6 +638,7 @@ Public Class frmImage
             End If
 
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "メッセージ")
+            SqlCnn.Close()
 
         End Try
 
@@ -644,10 +659,10 @@ Public Class frmImage
         End If
 
         Cursor.Current = Cursors.WaitCursor
+        Dim SqlCnn As System.Data.SqlServerCe.SqlCeConnection
 
         Try
 
-            Dim SqlCnn As System.Data.SqlServerCe.SqlCeConnection
             Dim SqlCmd As System.Data.SqlServerCe.SqlCeCommand
             Dim SqlReader As System.Data.SqlServerCe.SqlCeDataReader
             Dim StrPath As String
@@ -745,6 +760,7 @@ Public Class frmImage
             End If
 
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "メッセージ")
+            If SqlCnn IsNot Nothing Then SqlCnn.Close()
 
         End Try
 

@@ -48,8 +48,8 @@ Partial Class frmInsert
         '
         'OpenFileDialog1
         '
-        Me.OpenFileDialog1.Filter = """BMPファイル(*.bmp)|*.bmp|JPEGファイル(*.jpg)|*.jpg|GIFファイル(*.gif)|*.gif|PNGファイル(*.png)|*.p" & _
-            "ng"""
+        Me.OpenFileDialog1.Filter = "BMPファイル(*.bmp)|*.bmp|JPEGファイル(*.jpg)|*.jpg|GIFファイル(*.gif)|*.gif|PNGファイル(*.png)|*.p" & _
+            "ng"
         Me.OpenFileDialog1.Title = "参照"
         '
         'Label1

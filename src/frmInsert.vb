@@ -15,10 +15,10 @@ Public Class frmInsert
     ''' </summary>
     Private Sub frmInsert_FormClosed(sender As Object, e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
+        Dim sqlConn As System.Data.SqlServerCe.SqlCeConnection = New System.Data.SqlServerCe.SqlCeConnection()
 
         Try
             Dim sqlCom As System.Data.SqlServerCe.SqlCeCommand
-            Dim sqlConn As System.Data.SqlServerCe.SqlCeConnection = New System.Data.SqlServerCe.SqlCeConnection()
             Dim sqlData As System.Data.SqlServerCe.SqlCeDataReader
             Dim fName As String = System.IO.Path.GetFullPath("./Database1.sdf")
             If intInsertCheck = 1 Then
@@ -142,6 +142,7 @@ Public Class frmInsert
 
             End If
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "メッセージ")
+            sqlConn.Close()
         End Try
 
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Arrow
@@ -347,6 +348,7 @@ Public Class frmInsert
 
     Private Sub 住所入力_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 住所入力.Click
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
+        Dim sqlConn As System.Data.SqlServerCe.SqlCeConnection = New System.Data.SqlServerCe.SqlCeConnection()
         Try
             Dim strYusubinnBangou As String = TextBox2.Text.Trim
             Dim strNo As String = Nothing
@@ -362,7 +364,6 @@ Public Class frmInsert
                 End If
             Next
 
-            Dim sqlConn As System.Data.SqlServerCe.SqlCeConnection = New System.Data.SqlServerCe.SqlCeConnection()
             Dim sqlData As System.Data.SqlServerCe.SqlCeDataReader
             Dim sqlCom As System.Data.SqlServerCe.SqlCeCommand
             Dim fName As String = System.IO.Path.GetFullPath("./Database1.sdf")
@@ -439,6 +440,7 @@ Public Class frmInsert
 
             End If
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "メッセージ")
+            sqlConn.Close()
         End Try
 
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Arrow

@@ -60,9 +60,9 @@ Public Class frmInsert2
     ''' </summary>
     Private Sub frmInsert2_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Cursor.Current = Cursors.WaitCursor
+        Dim myConnection As New SqlCeConnection
         Try
             Dim cmd As SqlCeCommand
-            Dim myConnection As New SqlCeConnection
 
             Dim strDBPass As String
 
@@ -171,9 +171,12 @@ Public Class frmInsert2
                         Item1.SubItems.Add(reader.GetString(5))
                     End If
 
-                    ' No null check here, unlike its neighbours. This value becomes list column 6,
-                    ' the one the comparer parses as a date.
-                    Item1.SubItems.Add(reader.GetString(6))
+                    ' This value becomes list column 6, the one the comparer parses as a date.
+                    If reader.IsDBNull(6) = True Then
+                        Item1.SubItems.Add("")
+                    Else
+                        Item1.SubItems.Add(reader.GetString(6))
+                    End If
 
 
                     If reader.IsDBNull(7) = True Then
@@ -190,14 +193,14 @@ Public Class frmInsert2
                         cmd = New SqlCeCommand("SELECT * FROM ImageData WHERE XCompany=@XCompany" _
                                                & " AND XName=@XName", myConnection)
                         cmd.Parameters.AddWithValue("@XCompany", X_frmMain.ListView1.SelectedItems(0).Text)
-                        cmd.Parameters.AddWithValue("@XName", reader.GetString(5))
+                        cmd.Parameters.AddWithValue("@XName", If(reader.IsDBNull(5), "", reader.GetString(5)))
 
                     ElseIf intfrmMain2ACheck = 2 Then
 
                         cmd = New SqlCeCommand("SELECT * FROM ImageData WHERE XCompany=@XCompany" _
                                                & " AND XName=@XName", myConnection)
                         cmd.Parameters.AddWithValue("@XCompany", X_frmMain2B.ListView1.SelectedItems(0).SubItems(1).Text)
-                        cmd.Parameters.AddWithValue("@XName", reader.GetString(5))
+                        cmd.Parameters.AddWithValue("@XName", If(reader.IsDBNull(5), "", reader.GetString(5)))
 
                     End If
 
@@ -214,6 +217,7 @@ Public Class frmInsert2
                         intImageCheck = 1
 
                     End While
+                    reader2.Close()
 
                     If intImageCheck = 0 Then
 
@@ -237,7 +241,7 @@ Public Class frmInsert2
 
                     End If
 
-                    Item1.ToolTipText = reader.GetString(1)
+                    Item1.ToolTipText = If(reader.IsDBNull(1), "", reader.GetString(1))
 
                     ' ListView 要素にアイテムの追加
                     X_frmMain2A.ListView1.Items.Add(Item1)
@@ -282,8 +286,8 @@ Public Class frmInsert2
             'データベース接続
             myConnection.Open()
 
-            ' Releases the shared edit lock held in row XNo='1'. It sits in the same Try after the
-            ' reload, so it runs only if the reload did not throw.
+            ' Releases the shared edit lock held in row XNo='1'. When the reload throws, the Catch
+            ' releases it instead.
             cmd = New SqlCeCommand("UPDATE EDitData SET XEditCheck='0',XPcName='' WHERE XNo='1'", myConnection)
             cmd.ExecuteNonQuery()
             'データベース切断
@@ -319,6 +323,8 @@ Public Class frmInsert2
             End If
 
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "メッセージ")
+            myConnection.Close()
+            ReleaseEditLock()
 
         End Try
 
@@ -471,10 +477,10 @@ Public Class frmInsert2
         End If
 
         Cursor.Current = Cursors.WaitCursor
+        Dim myConnection As New SqlCeConnection
 
         Try
             Dim cmd As SqlCeCommand
-            Dim myConnection As New SqlCeConnection
 
             Dim strDBPass As String
 
@@ -568,6 +574,7 @@ Public Class frmInsert2
             End If
 
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "メッセージ")
+            myConnection.Close()
 
         End Try
 

@@ -17,11 +17,11 @@ Public Class frmUpdate2
     Private Sub frmUpdate2_FormClosed(sender As Object, e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
 
         Cursor.Current = Cursors.WaitCursor
+        Dim sqlcon1 As SqlCeConnection = New SqlCeConnection
 
         Try
 
             Dim sqlcmd2 As SqlCeCommand
-            Dim sqlcon1 As SqlCeConnection = New SqlCeConnection
             Dim sqldtr1 As SqlCeDataReader
             Dim sqldtr2 As SqlCeDataReader
             Dim strfilename As String
@@ -103,9 +103,11 @@ Public Class frmUpdate2
                     Else
                         litem.SubItems.Add(sqldtr1.GetString(5))
                     End If
-                    ' Column 6 is read without a null check, so XDate must never be null; 変更
-                    ' always writes it.
-                    litem.SubItems.Add(sqldtr1.GetString(6))    '作成日
+                    If sqldtr1.IsDBNull(6) = True Then
+                        litem.SubItems.Add("")                  '作成日
+                    Else
+                        litem.SubItems.Add(sqldtr1.GetString(6))
+                    End If
                     If sqldtr1.IsDBNull(7) = True Then
                         litem.SubItems.Add("")                  '備考
                     Else
@@ -119,13 +121,13 @@ Public Class frmUpdate2
                         ' keeps the note marker at index 9.
                         sqlcmd2 = New SqlCeCommand("SELECT * FROM ImageData WHERE XCompany=@XCompany AND XName=@XName", sqlcon1)
                         sqlcmd2.Parameters.AddWithValue("@XCompany", X_frmMain.ListView1.SelectedItems(0).Text)
-                        sqlcmd2.Parameters.AddWithValue("@XName", sqldtr1.GetString(5))
+                        sqlcmd2.Parameters.AddWithValue("@XName", If(sqldtr1.IsDBNull(5), "", sqldtr1.GetString(5)))
 
                     ElseIf intfrmMain2ACheck = 2 Then
 
                         sqlcmd2 = New SqlCeCommand("SELECT * FROM ImageData WHERE XCompany=@XCompany AND XName=@XName", sqlcon1)
                         sqlcmd2.Parameters.AddWithValue("@XCompany", X_frmMain2B.ListView1.SelectedItems(0).SubItems(1).Text)
-                        sqlcmd2.Parameters.AddWithValue("@XName", sqldtr1.GetString(5))
+                        sqlcmd2.Parameters.AddWithValue("@XName", If(sqldtr1.IsDBNull(5), "", sqldtr1.GetString(5)))
 
                     End If
 
@@ -136,6 +138,7 @@ Public Class frmUpdate2
                         litem.SubItems.Add(sqldtr2.GetString(3))    '画像
                         intImageCheck = 1
                     Loop
+                    sqldtr2.Close()
 
                     If intImageCheck = 0 Then
                         litem.SubItems.Add("")
@@ -149,7 +152,7 @@ Public Class frmUpdate2
                         litem.SubItems.Add("")
                     End If
 
-                    litem.ToolTipText = sqldtr1.GetString(1)
+                    litem.ToolTipText = If(sqldtr1.IsDBNull(1), "", sqldtr1.GetString(1))
                     X_frmMain2A.ListView1.Items.Add(litem)
                 Loop
 
@@ -177,8 +180,7 @@ Public Class frmUpdate2
             End If
 
             ' This runs on every close, changed or not, and clears the shared edit lock row (XNo
-            ' '1'). It sits after the refresh inside the same Try, so an exception during the
-            ' refresh skips it and leaves the lock row unchanged.
+            ' '1'). When the refresh throws, the Catch clears it instead.
             sqlcon1.ConnectionString = "Data Source=" & strfilename & ";"
             sqlcon1.Open()
 
@@ -206,6 +208,8 @@ Public Class frmUpdate2
                 TextFile.Close()
             End If
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "メッセージ")
+            sqlcon1.Close()
+            ReleaseEditLock()
         End Try
 
         Cursor.Current = Cursors.Arrow

@@ -335,6 +335,67 @@ Public Class StockTests
     End Sub
 
     <Fact>
+    Public Sub APartWithNullColumnsIsListedAgainAfterEachDialogAndTheLockIsReleased()
+        NewDatabase()
+        AddCompany("山田製作所")
+        AddPart("山田製作所", "ボルト", "棚A")
+        InStock("山田製作所",
+            Sub(s)
+                ' A row with no 品名, 保管場所 or 日付, as the rebuilds' NULL checks allow.
+                Execute("INSERT INTO PartsData(XCompany,XDrawno,XNumber1,XNumber2) VALUES('山田製作所','D-2','1','0')")
+                Answering(Sub() s.在庫登録IToolStripMenuItem.PerformClick(),
+                    Sub(d)
+                        Dim dialog As frmInsert2 = CType(d, frmInsert2)
+                        dialog.TextBox1.Text = "ナット"
+                        dialog.TextBox2.Text = "N-1"
+                        dialog.TextBox3.Text = "1"
+                        dialog.TextBox4.Text = "0"
+                        dialog.TextBox5.Text = "棚B"
+                        ' No MsgBox: a failing rebuild would show its error.
+                        Assert.Empty(Answering(Sub() Handle(dialog, "登録_Click")))
+                    End Sub)
+                Assert.Equal({"", "ボルト", "ナット"}, Column(s, 1))
+                Assert.Equal("0", Rows("SELECT XEditCheck FROM EDitData")(0)(0))
+                SelectRows(s, "ボルト")
+                Answering(Sub() s.在庫変更UToolStripMenuItem.PerformClick(), Sub(d) Assert.Empty(Answering(Sub() Handle(d, "変更_Click"))))
+                Assert.Equal({"", "ボルト", "ナット"}, Column(s, 1))
+                Assert.Equal("0", Rows("SELECT XEditCheck FROM EDitData")(0)(0))
+                Answering(Sub() s.画像登録GToolStripMenuItem.PerformClick(),
+                    Sub(d)
+                        Dim dialog As frmImage = CType(d, frmImage)
+                        Assert.Equal("*.bmp", dialog.OpenFileDialog1.Filter.Split("|"c).Last())
+                        dialog.PictureBox1.ImageLocation = NewJpeg()
+                        dialog.TextBox2.Text = "棚A"
+                        Handle(dialog, "登録_Click")
+                        Assert.Empty(Answering(Sub() d.Close()))
+                    End Sub)
+                Assert.Equal({"", "ボルト", "ナット"}, Column(s, 1))
+                Assert.Equal({"", "\1.jpg", ""}, Column(s, 8))
+            End Sub)
+        Assert.Equal("0", Rows("SELECT XEditCheck FROM EDitData")(0)(0))
+    End Sub
+
+    <Fact>
+    Public Sub AnImageWhoseFileCannotBeCopiedIsNotRegistered()
+        NewDatabase()
+        AddCompany("山田製作所")
+        InStock("山田製作所",
+            Sub(s)
+                Answering(Sub() s.画像登録GToolStripMenuItem.PerformClick(),
+                    Sub(d)
+                        Dim dialog As frmImage = CType(d, frmImage)
+                        dialog.PictureBox1.ImageLocation = NewJpeg()
+                        File.Delete(dialog.PictureBox1.ImageLocation)
+                        dialog.TextBox2.Text = "棚C"
+                        Assert.Single(Answering(Sub() Handle(dialog, "登録_Click"), OK))
+                        Assert.Empty(Answering(Sub() d.Close()))
+                    End Sub)
+            End Sub)
+        Assert.Empty(Rows("SELECT * FROM ImageData"))
+        Assert.Equal("0", Rows("SELECT XEditCheck FROM EDitData")(0)(0))
+    End Sub
+
+    <Fact>
     Public Sub StockPrintHoldsTheRowsWithAndWithout保管場所()
         NewDatabase()
         AddCompany("山田製作所")
