@@ -24,11 +24,12 @@ Public Class frmInsert2
             Dim itemx As ListViewItem = DirectCast(x, ListViewItem)
             Dim itemy As ListViewItem = DirectCast(y, ListViewItem)
 
-            ' Column 6 must hold text that Date.Parse accepts in the current culture, or sorting
-            ' throws. Column 0 must hold integer text; the reload fills it from GetInt32(8).
+            ' Column 6 holds text that Date.Parse accepts in the current culture, or "" for a
+            ' NULL date, which sorts as the earliest. Column 0 must hold integer text; the reload
+            ' fills it from GetInt32(8).
             If _column = 6 Then
-                result = Date.Compare(Date.Parse(itemx.SubItems(_column).Text),
-                    Date.Parse(itemy.SubItems(_column).Text))
+                result = Date.Compare(If(itemx.SubItems(_column).Text = "", Date.MinValue, Date.Parse(itemx.SubItems(_column).Text)),
+                    If(itemy.SubItems(_column).Text = "", Date.MinValue, Date.Parse(itemy.SubItems(_column).Text)))
 
             ElseIf _column = 1 Or _column = 2 Or _column = 3 Or _column = 4 Or _column = 5 Or _column = 7 Or _column = 8 Then
 

@@ -356,6 +356,8 @@ Public Class StockTests
                     End Sub)
                 Assert.Equal({"", "ボルト", "ナット"}, Column(s, 1))
                 Assert.Equal("0", Rows("SELECT XEditCheck FROM EDitData")(0)(0))
+                Handle(s, "ListView1_ColumnClick", New ColumnClickEventArgs(6))
+                Assert.Equal("", Column(s, 1)(0))
                 SelectRows(s, "ボルト")
                 Answering(Sub() s.在庫変更UToolStripMenuItem.PerformClick(), Sub(d) Assert.Empty(Answering(Sub() Handle(d, "変更_Click"))))
                 Assert.Equal({"", "ボルト", "ナット"}, Column(s, 1))
