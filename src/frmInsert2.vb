@@ -24,11 +24,12 @@ Public Class frmInsert2
             Dim itemx As ListViewItem = DirectCast(x, ListViewItem)
             Dim itemy As ListViewItem = DirectCast(y, ListViewItem)
 
-            ' Column 6 must hold text that Date.Parse accepts in the current culture, or sorting
-            ' throws. Column 0 must hold integer text; the reload fills it from GetInt32(8).
+            ' Column 6 holds text that Date.Parse accepts in the current culture, or "" for a
+            ' NULL date, which sorts as the earliest. Column 0 must hold integer text; the reload
+            ' fills it from GetInt32(8).
             If _column = 6 Then
-                result = Date.Compare(Date.Parse(itemx.SubItems(_column).Text),
-                    Date.Parse(itemy.SubItems(_column).Text))
+                result = Date.Compare(If(itemx.SubItems(_column).Text = "", Date.MinValue, Date.Parse(itemx.SubItems(_column).Text)),
+                    If(itemy.SubItems(_column).Text = "", Date.MinValue, Date.Parse(itemy.SubItems(_column).Text)))
 
             ElseIf _column = 1 Or _column = 2 Or _column = 3 Or _column = 4 Or _column = 5 Or _column = 7 Or _column = 8 Then
 
@@ -60,9 +61,9 @@ Public Class frmInsert2
     ''' </summary>
     Private Sub frmInsert2_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Cursor.Current = Cursors.WaitCursor
+        Dim myConnection As New SqlCeConnection
         Try
             Dim cmd As SqlCeCommand
-            Dim myConnection As New SqlCeConnection
 
             Dim strDBPass As String
 
@@ -171,9 +172,12 @@ Public Class frmInsert2
                         Item1.SubItems.Add(reader.GetString(5))
                     End If
 
-                    ' No null check here, unlike its neighbours. This value becomes list column 6,
-                    ' the one the comparer parses as a date.
-                    Item1.SubItems.Add(reader.GetString(6))
+                    ' This value becomes list column 6, the one the comparer parses as a date.
+                    If reader.IsDBNull(6) = True Then
+                        Item1.SubItems.Add("")
+                    Else
+                        Item1.SubItems.Add(reader.GetString(6))
+                    End If
 
 
                     If reader.IsDBNull(7) = True Then
@@ -190,14 +194,14 @@ Public Class frmInsert2
                         cmd = New SqlCeCommand("SELECT * FROM ImageData WHERE XCompany=@XCompany" _
                                                & " AND XName=@XName", myConnection)
                         cmd.Parameters.AddWithValue("@XCompany", X_frmMain.ListView1.SelectedItems(0).Text)
-                        cmd.Parameters.AddWithValue("@XName", reader.GetString(5))
+                        cmd.Parameters.AddWithValue("@XName", If(reader.IsDBNull(5), "", reader.GetString(5)))
 
                     ElseIf intfrmMain2ACheck = 2 Then
 
                         cmd = New SqlCeCommand("SELECT * FROM ImageData WHERE XCompany=@XCompany" _
                                                & " AND XName=@XName", myConnection)
                         cmd.Parameters.AddWithValue("@XCompany", X_frmMain2B.ListView1.SelectedItems(0).SubItems(1).Text)
-                        cmd.Parameters.AddWithValue("@XName", reader.GetString(5))
+                        cmd.Parameters.AddWithValue("@XName", If(reader.IsDBNull(5), "", reader.GetString(5)))
 
                     End If
 
@@ -214,6 +218,7 @@ Public Class frmInsert2
                         intImageCheck = 1
 
                     End While
+                    reader2.Close()
 
                     If intImageCheck = 0 Then
 
@@ -237,7 +242,7 @@ Public Class frmInsert2
 
                     End If
 
-                    Item1.ToolTipText = reader.GetString(1)
+                    Item1.ToolTipText = If(reader.IsDBNull(1), "", reader.GetString(1))
 
                     ' ListView 要素にアイテムの追加
                     X_frmMain2A.ListView1.Items.Add(Item1)
@@ -282,8 +287,8 @@ Public Class frmInsert2
             'データベース接続
             myConnection.Open()
 
-            ' Releases the shared edit lock held in row XNo='1'. It sits in the same Try after the
-            ' reload, so it runs only if the reload did not throw.
+            ' Releases the shared edit lock held in row XNo='1'. When the reload throws, the Catch
+            ' releases it instead.
             cmd = New SqlCeCommand("UPDATE EDitData SET XEditCheck='0',XPcName='' WHERE XNo='1'", myConnection)
             cmd.ExecuteNonQuery()
             'データベース切断
@@ -319,6 +324,8 @@ Public Class frmInsert2
             End If
 
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "メッセージ")
+            myConnection.Close()
+            ReleaseEditLock()
 
         End Try
 
@@ -471,10 +478,10 @@ Public Class frmInsert2
         End If
 
         Cursor.Current = Cursors.WaitCursor
+        Dim myConnection As New SqlCeConnection
 
         Try
             Dim cmd As SqlCeCommand
-            Dim myConnection As New SqlCeConnection
 
             Dim strDBPass As String
 
@@ -568,6 +575,7 @@ Public Class frmInsert2
             End If
 
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "メッセージ")
+            myConnection.Close()
 
         End Try
 
