@@ -693,8 +693,7 @@ Public Class frmUpdate3_2
 #End Region         'Updateとき
             End If
             ' Runs on every close, with or without an update, and clears the edit-lock row
-            ' XNo='1'. It shares the Try with the reload, so an exception while rebuilding the
-            ' list skips this reset.
+            ' XNo='1'. When the reload throws, the Catch releases it instead.
             oSqlCon.ConnectionString = "Data Source=" & strConSQL & ";"
             oSqlCon.Open()
             oSqlCmd = New SqlCeCommand("UPDATE EDitData SET XEditCheck='0',XPcName='' WHERE XNo='1'", oSqlCon)                  'EDitから自分を削除
@@ -719,6 +718,8 @@ Public Class frmUpdate3_2
                 TextFile.Close()
             End If
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "メッセージ")
+            oSqlCon.Close()
+            ReleaseEditLock()
         Finally
             oSqlCon.Dispose()
         End Try
