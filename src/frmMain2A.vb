@@ -61,7 +61,7 @@ Public Class frmMain2A
             ' Every image of the 保管場所 adds a column, none adds a blank one.
             Dim sqlImage As New SqlCeCommand("SELECT * FROM ImageData WHERE XCompany=@XCompany AND XName=@XName", sqlConn)
             sqlImage.Parameters.AddWithValue("@XCompany", strCompany)
-            sqlImage.Parameters.AddWithValue("@XName", sqlData.GetString(5))
+            sqlImage.Parameters.AddWithValue("@XName", If(sqlData.IsDBNull(5), "", sqlData.GetString(5)))
             Dim sqlImageData As SqlCeDataReader = sqlImage.ExecuteReader()
             Dim blnImage As Boolean = False
             While sqlImageData.Read()
@@ -70,7 +70,7 @@ Public Class frmMain2A
             End While
             If Not blnImage Then objLstView.SubItems.Add("")
             objLstView.SubItems.Add(If(sqlData.IsDBNull(7) OrElse sqlData.GetString(7) = "", "", "●"))
-            objLstView.ToolTipText = sqlData.GetString(1)
+            objLstView.ToolTipText = If(sqlData.IsDBNull(1), "", sqlData.GetString(1))
             ListView1.Items.Add(objLstView)
         End While
         sqlConn.Close()

@@ -339,10 +339,11 @@ Public Class StockTests
         NewDatabase()
         AddCompany("山田製作所")
         AddPart("山田製作所", "ボルト", "棚A")
+        ' A row with no 品名, 保管場所 or 日付, as the list's NULL checks allow.
+        Execute("INSERT INTO PartsData(XCompany,XDrawno,XNumber1,XNumber2) VALUES('山田製作所','D-2','1','0')")
         InStock("山田製作所",
             Sub(s)
-                ' A row with no 品名, 保管場所 or 日付, as the rebuilds' NULL checks allow.
-                Execute("INSERT INTO PartsData(XCompany,XDrawno,XNumber1,XNumber2) VALUES('山田製作所','D-2','1','0')")
+                Assert.Equal(2, s.ListView1.Items.Count)
                 Answering(Sub() s.在庫登録IToolStripMenuItem.PerformClick(),
                     Sub(d)
                         Dim dialog As frmInsert2 = CType(d, frmInsert2)
