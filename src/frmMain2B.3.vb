@@ -295,11 +295,7 @@ Partial Public Class frmMain2B
                 Else
                     itm.SubItems.Add("")
                 End If
-                If sqlread1.IsDBNull(1) = True Then
-                    itm.ToolTipText = ""
-                Else
-                    itm.ToolTipText = sqlread1.GetString(1)
-                End If
+                itm.ToolTipText = If(sqlread1.IsDBNull(1), "", sqlread1.GetString(1))
 
                 ListView1.Items.Add(itm)                    'レコード１つのデータを表示
             End While

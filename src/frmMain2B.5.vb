@@ -405,11 +405,7 @@ Partial Public Class frmMain2B
                             End If
                             ' The part name is also kept as the tooltip so it can still be read
                             ' when the column is narrow.
-                            If da.IsDBNull(1) Then
-                                li.ToolTipText = ""
-                            Else
-                                li.ToolTipText = da.GetString(1)  '部品名称をToolTipTextに入れとく
-                            End If
+                            li.ToolTipText = If(da.IsDBNull(1), "", da.GetString(1))  '部品名称をToolTipTextに入れとく
                             ListView1.Items.Add(li)    '行を確定
                         End If
 

@@ -530,11 +530,7 @@ Partial Public Class frmMain2B
                         listitem.SubItems.Add("")
                     End If
                     ' The tooltip repeats DeriveryData column 1, the same value as column 2.
-                    If database1Reader.IsDBNull(1) Then
-                        listitem.ToolTipText = ""
-                    Else
-                        listitem.ToolTipText = database1Reader.GetString(1)
-                    End If
+                    listitem.ToolTipText = If(database1Reader.IsDBNull(1), "", database1Reader.GetString(1))
                     Me.ListView1.Items.Add(listitem)
                 End While
                 database1Connection.Close()

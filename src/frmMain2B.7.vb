@@ -385,11 +385,7 @@ Partial Public Class frmMain2B
                             Lvuiki.SubItems.Add("")
                         End If
 
-                        If Dr.IsDBNull(1) Then
-                            Lvuiki.ToolTipText = ""
-                        Else
-                            Lvuiki.ToolTipText = Dr.GetString(1)
-                        End If
+                        Lvuiki.ToolTipText = If(Dr.IsDBNull(1), "", Dr.GetString(1))
 
                         ListView1.Items.Add(Lvuiki)
                     End If

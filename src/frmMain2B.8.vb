@@ -461,11 +461,7 @@ Partial Public Class frmMain2B
                         LI.SubItems.Add("")
                     End If
 
-                    If SearchRec.IsDBNull(1) = True Then
-                        LI.ToolTipText = ""
-                    Else
-                        LI.ToolTipText = SearchRec.GetString(1)
-                    End If
+                    LI.ToolTipText = If(SearchRec.IsDBNull(1), "", SearchRec.GetString(1))
                     ListView1.Items.Add(LI)
                 End If
             Loop

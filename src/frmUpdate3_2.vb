@@ -334,11 +334,7 @@ Public Class frmUpdate3_2
                         Else
                             item.SubItems.Add("")
                         End If
-                        If oSqlDataRd.IsDBNull(1) = True Then
-                            item.ToolTipText = ""
-                        Else
-                            item.ToolTipText = oSqlDataRd.GetString(1)
-                        End If
+                        item.ToolTipText = If(oSqlDataRd.IsDBNull(1), "", oSqlDataRd.GetString(1))
                         X_frmMain2B.ListView1.Items.Add(item)
                     End While
                     oSqlCon.Close()
@@ -651,11 +647,7 @@ Public Class frmUpdate3_2
                             Else
                                 item.SubItems.Add("")
                             End If
-                            If oSqlDataRd.IsDBNull(1) = True Then
-                                item.ToolTipText = ""
-                            Else
-                                item.ToolTipText = oSqlDataRd.GetString(1)
-                            End If
+                            item.ToolTipText = If(oSqlDataRd.IsDBNull(1), "", oSqlDataRd.GetString(1))
                             X_frmMain2B.ListView1.Items.Add(item)
                         End If
                     End While
