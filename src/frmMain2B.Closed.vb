@@ -20,10 +20,10 @@ Partial Public Class frmMain2B
 
             ' The relative path resolves against the process's current directory, so the database
             ' is found only if that directory holds Database1.sdf.
-            Dim ado_DB_FullPath_ As String = Path.GetFullPath("./Database1.sdf")
+            Dim strDBPath As String = Path.GetFullPath("./Database1.sdf")
             If intfrmMain2BCheck = 1 Then
 
-                MyConnection.ConnectionString = "Data Source=" & ado_DB_FullPath_ & ";"
+                MyConnection.ConnectionString = "Data Source=" & strDBPath & ";"
                 MyConnection.Open()
                 MyCommand = New SqlCeCommand("SELECT * FROM DeriveryData", MyConnection)
                 MyReader = MyCommand.ExecuteReader

@@ -21,10 +21,10 @@ Partial Public Class frmMain2B
 
             ' GetFullPath resolves "./" against the current working directory. That directory need
             ' not be the folder of the executable.
-            Dim Strdbconn As String = Path.GetFullPath("./Database1.sdf")
+            Dim strDBPath As String = Path.GetFullPath("./Database1.sdf")
             Dim sqlcmd1 As SqlCeCommand
             Dim sqlread1 As SqlCeDataReader
-            sqlconn.ConnectionString = "Data Source=" & Strdbconn & ";"
+            sqlconn.ConnectionString = "Data Source=" & strDBPath & ";"
             sqlconn.Open()
 
             If intfrmMain2BCheck = 1 Then
@@ -39,8 +39,8 @@ Partial Public Class frmMain2B
 
             sqlread1 = sqlcmd1.ExecuteReader
 
-            Dim intNouki As Integer = 0
-            Dim intNouki2 As Integer = 0
+            Dim intDueSoon As Integer = 0
+            Dim intOverdue As Integer = 0
             Dim intNo As Integer = 0
 
             While sqlread1.Read
@@ -69,31 +69,28 @@ Partial Public Class frmMain2B
                     itm.SubItems.Add("")
                 Else
                     itm.SubItems.Add(sqlread1.GetString(3))
-                    Dim dNow As Date = DateTime.Parse(Now)
-                    Dim DoDerivery As Date = DateTime.Parse(Now)
+                    Dim dtToday As Date = Now
 
 
-                    Dim Acd As Date = DateTime.Parse(Now)
-                    Dim AN As Date
-                    AN = Acd.AddDays(1)
+                    Dim dtTomorrow As Date = dtToday.AddDays(1)
 
                     ' Due dates are compared as yyyyMMdd strings, and months and days are
                     ' zero-padded so that string order matches date order. AddDays(1) carries
                     ' tomorrow across month and year ends, so a date due tomorrow matches even on
                     ' the last day of a month.
-                    If sqlread1.GetString(3) = DoDerivery.Year & DoDerivery.Month.ToString.PadLeft(2, "0"c) & DoDerivery.Day.ToString.PadLeft(2, "0"c) Or sqlread1.GetString(3) = AN.Year & AN.Month.ToString.PadLeft(2, "0"c) & AN.Day.ToString.PadLeft(2, "0"c) Then
+                    If sqlread1.GetString(3) = dtToday.Year & dtToday.Month.ToString.PadLeft(2, "0"c) & dtToday.Day.ToString.PadLeft(2, "0"c) Or sqlread1.GetString(3) = dtTomorrow.Year & dtTomorrow.Month.ToString.PadLeft(2, "0"c) & dtTomorrow.Day.ToString.PadLeft(2, "0"c) Then
                         '2日前
                         '完納の色つけない　今のは色付け注意(納期過ぎたのに「完納」にしていないためおかしい) * 2014/4/22
                         If sqlread1.GetString(11) <> "完納" Then
                             itm.BackColor = Color.Yellow
                             納期印刷2日前YToolStripMenuItem.Enabled = True
-                            intNouki = 1
+                            intDueSoon = 1
                         End If
-                    ElseIf sqlread1.GetString(3) <= dNow.Year & dNow.Month.ToString.PadLeft(2, "0"c) & dNow.Day.ToString.PadLeft(2, "0"c) Then
+                    ElseIf sqlread1.GetString(3) <= dtToday.Year & dtToday.Month.ToString.PadLeft(2, "0"c) & dtToday.Day.ToString.PadLeft(2, "0"c) Then
                         If sqlread1.GetString(11) <> "完納" Then
                             itm.BackColor = Color.Red
                             納期印刷納期切れRToolStripMenuItem.Enabled = True
-                            intNouki2 = 1
+                            intOverdue = 1
                         End If
                     End If
 
@@ -160,25 +157,25 @@ Partial Public Class frmMain2B
                 Dim sqlread2 As SqlCeDataReader
                 sqlread2 = sqlcmd1.ExecuteReader
                 Dim number As Integer = 0
-                Dim chumon As Integer = 0
-                Dim hon As Integer = 0
-                Dim chumon2 As Integer = 0
-                Dim hon2 As Integer = 0
+                Dim intDoneStock As Integer = 0
+                Dim intUndoneStock As Integer = 0
+                Dim intAnyDoneStock As Integer = 0
+                Dim intAnyUndoneStock As Integer = 0
                 While sqlread2.Read
                     If sqlread2.IsDBNull(3) = True Then
                     Else
                         ' The string value is converted to Integer implicitly. A non-numeric value
                         ' raises an exception, which stops the whole load in the Catch below.
-                        chumon = sqlread2.GetString(3)
-                        If chumon <> 0 And chumon2 = 0 Then
-                            chumon2 = 1
+                        intDoneStock = sqlread2.GetString(3)
+                        If intDoneStock <> 0 And intAnyDoneStock = 0 Then
+                            intAnyDoneStock = 1
                         End If
                     End If
                     If sqlread2.IsDBNull(4) = True Then
                     Else
-                        hon = sqlread2.GetString(4)
-                        If hon <> 0 And hon2 = 0 Then
-                            hon2 = 1
+                        intUndoneStock = sqlread2.GetString(4)
+                        If intUndoneStock <> 0 And intAnyUndoneStock = 0 Then
+                            intAnyUndoneStock = 1
                         End If
                     End If
                     number = number + 1
@@ -192,15 +189,15 @@ Partial Public Class frmMain2B
                     itm.SubItems.Add("-")
                     itm.SubItems.Add("-")
                 ElseIf number = 1 Then
-                    itm.SubItems.Add(chumon)
-                    itm.SubItems.Add(hon)
+                    itm.SubItems.Add(intDoneStock)
+                    itm.SubItems.Add(intUndoneStock)
                 ElseIf number <> 1 Then
-                    If chumon2 = 1 Then
+                    If intAnyDoneStock = 1 Then
                         itm.SubItems.Add("有")
                     Else
                         itm.SubItems.Add("無")
                     End If
-                    If hon2 = 1 Then
+                    If intAnyUndoneStock = 1 Then
                         itm.SubItems.Add("有")
                     Else
                         itm.SubItems.Add("無")
@@ -306,7 +303,7 @@ Partial Public Class frmMain2B
             End If
             ' The combined print item needs both a yellow and a red row. Each flag is set only by
             ' a non-"完納" row.
-            If intNouki = 1 And intNouki2 = 1 Then
+            If intDueSoon = 1 And intOverdue = 1 Then
                 納期印刷納期切れ2日前ToolStripMenuItem.Enabled = True
             End If
 
@@ -351,9 +348,9 @@ Partial Public Class frmMain2B
             ' they were. Only the column 6 width and the headers change.
             If screenSizWdth >= 1600 Then
 
-                ListView1.Font = New Font(ListView1.Font.Name, Single.Parse("14"))
-                ListView2.Font = New Font(ListView2.Font.Name, Single.Parse("14"))
-                RichTextBox1.Font = New Font(RichTextBox1.Font.Name, Single.Parse("14"))
+                ListView1.Font = New Font(ListView1.Font.Name, 14)
+                ListView2.Font = New Font(ListView2.Font.Name, 14)
+                RichTextBox1.Font = New Font(RichTextBox1.Font.Name, 14)
 
                 ListView1.Columns(0).Width = 60         '状況
                 ListView1.Columns(1).Width = 350        '会社名
@@ -438,9 +435,9 @@ Partial Public Class frmMain2B
 
             ' A form that is not maximized returns to fixed pixel positions sized for the normal
             ' window.
-            ListView1.Font = New Font(ListView1.Font.Name, Single.Parse("8"))
-            ListView2.Font = New Font(ListView2.Font.Name, Single.Parse("8"))
-            RichTextBox1.Font = New Font(RichTextBox1.Font.Name, Single.Parse("8"))
+            ListView1.Font = New Font(ListView1.Font.Name, 8)
+            ListView2.Font = New Font(ListView2.Font.Name, 8)
+            RichTextBox1.Font = New Font(RichTextBox1.Font.Name, 8)
 
             ListView1.Columns(0).Width = 60         '状況
             ListView1.Columns(1).Width = 205        '会社名
@@ -510,12 +507,11 @@ Partial Public Class frmMain2B
 
         Dim sqlconn As New SqlCeConnection
         Try
-            Dim Strdbconn As String = Path.GetFullPath("./Database1.sdf")
+            Dim strDBPath As String = Path.GetFullPath("./Database1.sdf")
             Dim sqlcmd1 As SqlCeCommand
             Dim sqlread1 As SqlCeDataReader
-            Dim PCName As String
 
-            sqlconn.ConnectionString = "Data Source=" & Strdbconn & ";"
+            sqlconn.ConnectionString = "Data Source=" & strDBPath & ";"
             sqlconn.Open()
 
             sqlcmd1 = New SqlCeCommand("SELECT * FROM EDitData WHERE Xno='1'", sqlconn)
@@ -523,9 +519,8 @@ Partial Public Class frmMain2B
             While sqlread1.Read
                 ' The string column is compared with 0 through implicit numeric conversion.
                 If sqlread1.GetString(1) = 0 Then
-                    PCName = Environment.MachineName
                     sqlcmd1 = New SqlCeCommand("UPDATE EDitData SET XEditCheck='" & "1" & "',XPcName=@XPcName WHERE XNo='" & "1" & "'", sqlconn)
-                    sqlcmd1.Parameters.AddWithValue("@XPcName", PCName)
+                    sqlcmd1.Parameters.AddWithValue("@XPcName", Environment.MachineName)
                     sqlcmd1.ExecuteNonQuery()
                 Else
                     ' A lock already held by this same machine is treated as free, and the dialog
@@ -580,12 +575,11 @@ Partial Public Class frmMain2B
 
         Try
             Dim sqlconn As New SqlCeConnection
-            Dim Strdbconn As String = Path.GetFullPath("./Database1.sdf")
+            Dim strDBPath As String = Path.GetFullPath("./Database1.sdf")
             Dim sqlcmd1 As SqlCeCommand
             Dim sqlread1 As SqlCeDataReader
-            Dim PCName As String
 
-            sqlconn.ConnectionString = "Data Source=" & Strdbconn & ";"
+            sqlconn.ConnectionString = "Data Source=" & strDBPath & ";"
             sqlconn.Open()
 
             sqlcmd1 = New SqlCeCommand("SELECT * FROM EDitData WHERE Xno='1'", sqlconn)
@@ -594,9 +588,8 @@ Partial Public Class frmMain2B
                 ' This is the same lock check as in the new-entry handler. Keep both in step when
                 ' the lock rules change.
                 If sqlread1.GetString(1) = 0 Then
-                    PCName = Environment.MachineName
                     sqlcmd1 = New SqlCeCommand("UPDATE EDitData SET XEditCheck='" & "1" & "',XPcName=@XPcName WHERE XNo='" & "1" & "'", sqlconn)
-                    sqlcmd1.Parameters.AddWithValue("@XPcName", PCName)
+                    sqlcmd1.Parameters.AddWithValue("@XPcName", Environment.MachineName)
                     sqlcmd1.ExecuteNonQuery()
                 Else
                     If sqlread1.GetString(2) <> Environment.MachineName Then
