@@ -1,10 +1,8 @@
-Imports System.Data.Sql
 Imports System
 Imports System.IO
 Imports System.Data
 Imports System.Data.SqlServerCe
 Imports System.Windows.Forms
-Imports System.Data.Odbc
 
 Partial Public Class frmMain2B
     Inherits System.Windows.Forms.Form
@@ -23,8 +21,8 @@ Partial Public Class frmMain2B
             Dim cmd As SqlCeCommand
             ' GetFullPath resolves "./" against the current working directory, which is not
             ' necessarily the folder the program was started from.
-            Dim newstr As String = System.IO.Path.GetFullPath("./Database1.sdf")
-            connection.ConnectionString = "Data Source=" & newstr & ";"
+            Dim strDBPath As String = System.IO.Path.GetFullPath("./Database1.sdf")
+            connection.ConnectionString = "Data Source=" & strDBPath & ";"
             connection.Open()
 
             cmd = New SqlCeCommand("SELECT * FROM EDitData WHERE Xno='1'", connection)
@@ -50,11 +48,7 @@ Partial Public Class frmMain2B
                     ' Reached only when another PC holds the lock. If this PC already holds it,
                     ' neither branch runs and the action proceeds, so the same machine can
                     ' re-enter.
-                    Dim msg4 As String
-
-                    msg4 = "PC名「" & dr.GetString(2) & "」が編集中です。しばらくお待ち下さい。"
-
-                    MsgBox(msg4, vbOKOnly, "メッセージ")
+                    MsgBox("PC名「" & dr.GetString(2) & "」が編集中です。しばらくお待ち下さい。", vbOKOnly, "メッセージ")
 
                     dr.Close()
                     connection.Close()
@@ -111,42 +105,42 @@ Partial Public Class frmMain2B
         ' Print mode: 0 prints the full list, 1 overdue only, 2 due within two days, and 3 both
         ' overdue and due within two days.
         intDeriveryPrintCheck = 0
-        Dim x As New frmPrint
+        Dim frmPrint As New frmPrint
 
         ' Set before ShowDialog so the reference is in place when the dialog opens.
         X_frmMain2B = Me
-        x.ShowDialog()
-        x.Dispose()
+        frmPrint.ShowDialog()
+        frmPrint.Dispose()
 
     End Sub
 
     Private Sub 印刷納期切れRToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 納期印刷納期切れRToolStripMenuItem.Click
         intDeriveryPrintCheck = 1
-        Dim x As New frmPrint
+        Dim frmPrint As New frmPrint
 
         X_frmMain2B = Me
-        x.ShowDialog()
-        x.Dispose()
+        frmPrint.ShowDialog()
+        frmPrint.Dispose()
 
     End Sub
 
     Private Sub 印刷2日前YToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 納期印刷2日前YToolStripMenuItem.Click
         intDeriveryPrintCheck = 2
-        Dim x As New frmPrint
+        Dim frmPrint As New frmPrint
 
         X_frmMain2B = Me
-        x.ShowDialog()
-        x.Dispose()
+        frmPrint.ShowDialog()
+        frmPrint.Dispose()
 
     End Sub
 
     Private Sub 印刷納期切れ2日前ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 納期印刷納期切れ2日前ToolStripMenuItem.Click
         intDeriveryPrintCheck = 3
-        Dim x As New frmPrint
+        Dim frmPrint As New frmPrint
 
         X_frmMain2B = Me
-        x.ShowDialog()
-        x.Dispose()
+        frmPrint.ShowDialog()
+        frmPrint.Dispose()
 
     End Sub
 
@@ -165,8 +159,8 @@ Partial Public Class frmMain2B
 
             Dim dr As SqlCeDataReader
             Dim cmd As SqlCeCommand
-            Dim newstr As String = System.IO.Path.GetFullPath("./Database1.sdf")
-            connection.ConnectionString = "Data Source=" & newstr & ";"
+            Dim strDBPath As String = System.IO.Path.GetFullPath("./Database1.sdf")
+            connection.ConnectionString = "Data Source=" & strDBPath & ";"
             connection.Open()
 
             cmd = New SqlCeCommand("SELECT * FROM EDitData WHERE Xno='1'", connection)
@@ -182,11 +176,7 @@ Partial Public Class frmMain2B
 
                 ElseIf dr.GetString(2) <> Environment.MachineName Then
 
-                    Dim msg4 As String
-
-                    msg4 = "PC名「" & dr.GetString(2) & "」が編集中です。しばらくお待ち下さい。"
-
-                    MsgBox(msg4, vbOKOnly, "メッセージ")
+                    MsgBox("PC名「" & dr.GetString(2) & "」が編集中です。しばらくお待ち下さい。", vbOKOnly, "メッセージ")
 
                     dr.Close()
                     connection.Close()
@@ -202,11 +192,11 @@ Partial Public Class frmMain2B
             connection.Close()
             connection.Dispose()
 
-            Dim X As New frmInsert3
+            Dim frmInsert3 As New frmInsert3
 
             X_frmMain2B = Me
-            X.ShowDialog()
-            X.Dispose()
+            frmInsert3.ShowDialog()
+            frmInsert3.Dispose()
 
         Catch ex As Exception
 
@@ -247,8 +237,8 @@ Partial Public Class frmMain2B
 
             Dim dr As SqlCeDataReader
             Dim cmd As SqlCeCommand
-            Dim newstr As String = System.IO.Path.GetFullPath("./Database1.sdf")
-            connection.ConnectionString = "Data Source=" & newstr & ";"
+            Dim strDBPath As String = System.IO.Path.GetFullPath("./Database1.sdf")
+            connection.ConnectionString = "Data Source=" & strDBPath & ";"
             connection.Open()
 
             cmd = New SqlCeCommand("SELECT * FROM EDitData WHERE Xno='1'", connection)
@@ -264,11 +254,7 @@ Partial Public Class frmMain2B
 
                 ElseIf dr.GetString(2) <> Environment.MachineName Then
 
-                    Dim msg4 As String
-
-                    msg4 = "PC名「" & dr.GetString(2) & "」が編集中です。しばらくお待ち下さい。"
-
-                    MsgBox(msg4, vbOKOnly, "メッセージ")
+                    MsgBox("PC名「" & dr.GetString(2) & "」が編集中です。しばらくお待ち下さい。", vbOKOnly, "メッセージ")
 
                     dr.Close()
                     connection.Close()
@@ -286,18 +272,18 @@ Partial Public Class frmMain2B
             ' frmUpdate3_2.
             If ListView1.SelectedItems.Count = 1 Then
 
-                Dim Xe As New frmUpdate3
+                Dim frmUpdate3 As New frmUpdate3
 
                 X_frmMain2B = Me
-                Xe.ShowDialog()
-                Xe.Dispose()
+                frmUpdate3.ShowDialog()
+                frmUpdate3.Dispose()
 
             Else
-                Dim Ye As New frmUpdate3_2
+                Dim frmUpdate3_2 As New frmUpdate3_2
 
                 X_frmMain2B = Me
-                Ye.ShowDialog()
-                Ye.Dispose()
+                frmUpdate3_2.ShowDialog()
+                frmUpdate3_2.Dispose()
 
             End If
 
@@ -343,8 +329,8 @@ Partial Public Class frmMain2B
 
             Dim dr As SqlCeDataReader
             Dim cmd As SqlCeCommand
-            Dim newstr As String = System.IO.Path.GetFullPath("./Database1.sdf")
-            connection.ConnectionString = "Data Source=" & newstr & ";"
+            Dim strDBPath As String = System.IO.Path.GetFullPath("./Database1.sdf")
+            connection.ConnectionString = "Data Source=" & strDBPath & ";"
             connection.Open()
 
             cmd = New SqlCeCommand("SELECT * FROM EDitData WHERE Xno='1'", connection)
@@ -360,11 +346,7 @@ Partial Public Class frmMain2B
 
                 ElseIf dr.GetString(2) <> Environment.MachineName Then
 
-                    Dim msg4 As String
-
-                    msg4 = "PC名「" & dr.GetString(2) & "」が編集中です。しばらくお待ち下さい。"
-
-                    MsgBox(msg4, vbOKOnly, "メッセージ")
+                    MsgBox("PC名「" & dr.GetString(2) & "」が編集中です。しばらくお待ち下さい。", vbOKOnly, "メッセージ")
 
                     dr.Close()
                     connection.Close()
