@@ -16,23 +16,19 @@ Partial Public Class frmMain2B
             ListView2.Items.Clear()
             Dim sqlcmd As SqlCeCommand
             Dim da, da1, da2 As SqlCeDataReader
-            Dim k, l, N9 As Integer
-            Dim strDir As String
+            Dim intPartsCount, intImageFound, N9 As Integer
             Dim w() As String
             Dim stemp As String
             Dim li As ListViewItem
-            Dim DateNow As Date
-            Dim DateOne As Date
-            Dim DateTomorrow As Date
+            Dim dtToday As Date
+            Dim dtTomorrow As Date
             Dim n As Integer
-            Dim X1, X2 As Integer
+            Dim intDoneStock, intUndoneStock As Integer
             Dim strCD As String
-            Dim N10, N11, N12, N13 As Integer
+            Dim intOverdue, intDueSoon, intAnyDoneStock, intAnyUndoneStock As Integer
 
 
-            strDir = System.IO.Path.GetFullPath("./Database1.sdf")
-            Dim constr As String = "Data Source=" & strDir & ";"
-            cn.ConnectionString = constr
+            cn.ConnectionString = "Data Source=" & System.IO.Path.GetFullPath("./Database1.sdf") & ";"
             cn.Open()
 
             'フォーカスがあたっている部品のデータを検索('左リストビューの検索文字抽出)
@@ -61,11 +57,11 @@ Partial Public Class frmMain2B
             End If
 
             da = sqlcmd.ExecuteReader()
-            ' N10 and N11 record whether any overdue or soon-due row was found. The print menus
+            ' intOverdue and intDueSoon record whether any overdue or soon-due row was found. The print menus
             ' are enabled from them after the loop.
-            N10 = 0
-            N11 = 0
-            k = 0
+            intOverdue = 0
+            intDueSoon = 0
+            intPartsCount = 0
             strCD = Nothing
             While da.Read
                 ' ComboBox1 picks which column is searched: 0 for company, 1 for part name, 2 for
@@ -141,27 +137,26 @@ Partial Public Class frmMain2B
                                 li.SubItems.Add(da.GetString(3))    '納期日
                                 ' Only the year, month and day of these values are used, so the
                                 ' time of day has no effect.
-                                DateNow = Date.Parse(Date.Now)
-                                DateOne = Date.Parse(Date.Now)
-                                DateTomorrow = Date.Parse(Date.Now).AddDays(1)
+                                dtToday = Date.Now
+                                dtTomorrow = Date.Now.AddDays(1)
                                 ' Due dates are stored as yyyyMMdd text. The compare string is the
                                 ' year followed by month and day padded to two digits, so month 3
                                 ' and day 5 end in 0305. A record due today or tomorrow turns
                                 ' yellow unless it is 完納.
-                                If (da.GetString(3) = DateOne.Year & DateOne.Month.ToString.PadLeft(2, "0") & DateOne.Day.ToString.PadLeft(2, "0")) Or (da.GetString(3) = DateTomorrow.Year & DateTomorrow.Month.ToString.PadLeft(2, "0") & DateTomorrow.Day.ToString.PadLeft(2, "0")) Then   '納期当日？
+                                If (da.GetString(3) = dtToday.Year & dtToday.Month.ToString.PadLeft(2, "0") & dtToday.Day.ToString.PadLeft(2, "0")) Or (da.GetString(3) = dtTomorrow.Year & dtTomorrow.Month.ToString.PadLeft(2, "0") & dtTomorrow.Day.ToString.PadLeft(2, "0")) Then   '納期当日？
                                     If da.IsDBNull(11) OrElse da.GetString(11) <> "完納" Then
                                         li.BackColor = System.Drawing.Color.Yellow
                                         納期印刷2日前YToolStripMenuItem.Enabled = True
-                                        N11 = 1   '納期当日のデータ
+                                        intDueSoon = 1   '納期当日のデータ
                                     End If
                                 Else
                                     ' Fixed-width yyyyMMdd text sorts the same way as the dates.
                                     ' Today has already been caught above, so this branch marks
                                     ' rows due strictly before today that are not 完納.
-                                    If (da.GetString(3) <= DateNow.Year & DateNow.Month.ToString.PadLeft(2, "0") & DateNow.Day.ToString.PadLeft(2, "0")) AndAlso (da.IsDBNull(11) OrElse da.GetString(11) <> "完納") Then  '納期切れかどうか
+                                    If (da.GetString(3) <= dtToday.Year & dtToday.Month.ToString.PadLeft(2, "0") & dtToday.Day.ToString.PadLeft(2, "0")) AndAlso (da.IsDBNull(11) OrElse da.GetString(11) <> "完納") Then  '納期切れかどうか
                                         li.BackColor = System.Drawing.Color.Red
                                         納期印刷納期切れRToolStripMenuItem.Enabled = True
-                                        N10 = 1   '納期切れのデータ
+                                        intOverdue = 1   '納期切れのデータ
                                     End If
                                 End If
                             End If
@@ -265,51 +260,51 @@ Partial Public Class frmMain2B
                                 End If
                             End If
                             da1 = sqlcmd.ExecuteReader()
-                            k = 0
-                            X1 = 0
-                            X2 = 0
-                            N12 = 0
-                            N13 = 0
-                            ' k counts the parts rows that match. N12 and N13 record whether any
+                            intPartsCount = 0
+                            intDoneStock = 0
+                            intUndoneStock = 0
+                            intAnyDoneStock = 0
+                            intAnyUndoneStock = 0
+                            ' intPartsCount counts the parts rows that match. intAnyDoneStock and intAnyUndoneStock record whether any
                             ' row has a nonzero first-layer or second-layer stock. Stock text that
                             ' is not numeric makes CInt throw, which ends the whole search in the
                             ' Catch.
                             While da1.Read()    '分類　'１なら品名、図番、'２なら品名、'3なら図番
                                 If da1.IsDBNull(3) Then '1層目『
                                 Else
-                                    X1 = CInt(da1.GetString(3))
-                                    If X1 <> 0 And N12 = 0 Then
-                                        N12 = 1
+                                    intDoneStock = CInt(da1.GetString(3))
+                                    If intDoneStock <> 0 And intAnyDoneStock = 0 Then
+                                        intAnyDoneStock = 1
                                     End If
 
                                 End If
                                 If da1.IsDBNull(4) Then '2層目『
                                 Else
-                                    X2 = CInt(da1.GetString(4))
-                                    If X2 <> 0 And N13 = 0 Then
-                                        N13 = 1
+                                    intUndoneStock = CInt(da1.GetString(4))
+                                    If intUndoneStock <> 0 And intAnyUndoneStock = 0 Then
+                                        intAnyUndoneStock = 1
                                     End If
                                 End If
 
-                                k = k + 1
+                                intPartsCount = intPartsCount + 1
                             End While
                             da1.Close()
                             '1層目の時′
-                            If k = 0 Then
+                            If intPartsCount = 0 Then
                                 li.SubItems.Add("-") '在庫数』
                                 li.SubItems.Add("-")
 
-                            ElseIf k = 1 Then
-                                li.SubItems.Add(X1) '在庫数』
-                                li.SubItems.Add(X2)
+                            ElseIf intPartsCount = 1 Then
+                                li.SubItems.Add(intDoneStock) '在庫数』
+                                li.SubItems.Add(intUndoneStock)
 
                             Else
-                                If N12 = 1 Then
+                                If intAnyDoneStock = 1 Then
                                     li.SubItems.Add("有") '在庫数』
                                 Else
                                     li.SubItems.Add("無") '在庫数』
                                 End If
-                                If N13 = 1 Then
+                                If intAnyUndoneStock = 1 Then
                                     li.SubItems.Add("有") '在庫数』
                                 Else
                                     li.SubItems.Add("無") '在庫数』
@@ -342,7 +337,7 @@ Partial Public Class frmMain2B
 
                             ' An image is looked up only when exactly one part matched. The same
                             ' parts query is run again to reach its image name in column 5.
-                            If k = 1 Then
+                            If intPartsCount = 1 Then
                                 '画像データ読込み『
                                 If intfrmMain2BCheck = 1 Then
                                     If X_frmMain.ListView1.SelectedItems.Item(0).SubItems(2).Text.Substring(0, 1) = "３" Then
@@ -376,8 +371,8 @@ Partial Public Class frmMain2B
                                     End If
                                 End If
                                 da1 = sqlcmd.ExecuteReader()
-                                l = 0
-                                ' Each ImageData row found adds one path subitem. l stays 0 when
+                                intImageFound = 0
+                                ' Each ImageData row found adds one path subitem. intImageFound stays 0 when
                                 ' none is found, so the row still gets one empty path column.
                                 While da1.Read()
                                     sqlcmd = New SqlCeCommand("SELECT * FROM ImageData WHERE XCompany=@XCompany AND XName=@XName", cn)
@@ -391,13 +386,13 @@ Partial Public Class frmMain2B
                                         Else
                                             li.SubItems.Add(da2.GetString(3)) 'ImagePath
                                         End If
-                                        l = 1
+                                        intImageFound = 1
                                     End While
                                     da2.Close()
 
                                 End While
                                 da1.Close()
-                                If l = 0 Then
+                                If intImageFound = 0 Then
                                     li.SubItems.Add("") 'ImagePath
                                 End If
                             Else
@@ -436,13 +431,13 @@ Partial Public Class frmMain2B
                 納期印刷PToolStripMenuItem.Enabled = False '納期印刷印刷処理
             End If
 
-            If N10 = 1 Then
+            If intOverdue = 1 Then
                 納期印刷納期切れRToolStripMenuItem.Enabled = True
             Else
                 納期印刷納期切れRToolStripMenuItem.Enabled = False
             End If
 
-            If N11 = 1 Then
+            If intDueSoon = 1 Then
                 納期印刷2日前YToolStripMenuItem.Enabled = True
             Else
                 納期印刷2日前YToolStripMenuItem.Enabled = False
@@ -450,7 +445,7 @@ Partial Public Class frmMain2B
 
             ' The combined overdue and soon-due print is offered only when both kinds of row are
             ' present.
-            If N10 = 1 And N11 = 1 Then
+            If intOverdue = 1 And intDueSoon = 1 Then
                 納期印刷納期切れ2日前ToolStripMenuItem.Enabled = True
             Else
                 納期印刷納期切れ2日前ToolStripMenuItem.Enabled = False
@@ -487,11 +482,11 @@ Partial Public Class frmMain2B
     Private Sub 在庫_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 在庫.Click
         ' These shared values are set before ShowDialog so that frmMain2A can read them while it
         ' is open.
-        Dim F2A As New frmMain2A
+        Dim frmMain2A As New frmMain2A
         X_frmMain2B = Me
         intfrmMain2ACheck = 2
-        F2A.ShowDialog()
-        F2A.Dispose()
+        frmMain2A.ShowDialog()
+        frmMain2A.Dispose()
     End Sub
     '--前画像クリック、画像を別のフォームで表示
     Private Sub 画像__Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 画像_.Click
@@ -578,13 +573,13 @@ Partial Public Class frmMain2B
         ' Backspace turns the selected row red, Enter turns it yellow and Space turns it white.
         ' These manual colours then decide the print menus in the same way as the colours set by
         ' the search.
-        If e.KeyChar = ChrW(8) Then 'バックスペースを押した時、赤にする
+        If e.KeyChar = ChrW(Keys.Back) Then 'バックスペースを押した時、赤にする
             ListView1.SelectedItems.Item(0).BackColor = System.Drawing.Color.Red
             j = 1
-        ElseIf e.KeyChar = ChrW(13) Then  ''10キーエンターをクリックした時、黄色にする
+        ElseIf e.KeyChar = ChrW(Keys.Enter) Then  ''10キーエンターをクリックした時、黄色にする
             ListView1.SelectedItems.Item(0).BackColor = System.Drawing.Color.Yellow
             j = 1
-        ElseIf e.KeyChar = ChrW(32) Then  'スペースキーを押した時、白にする
+        ElseIf e.KeyChar = ChrW(Keys.Space) Then  'スペースキーを押した時、白にする
             ListView1.SelectedItems.Item(0).BackColor = System.Drawing.Color.White
             j = 1
         End If
