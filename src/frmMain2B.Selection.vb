@@ -247,12 +247,10 @@ Partial Public Class frmMain2B
                     End If
                 End If
                 Dim database1Reader As SqlCeDataReader = RecentCommand.ExecuteReader()
-                ' Stay becomes 1 if any row not "完納" is overdue. sayou becomes 1 if any such row
+                ' intOverdue becomes 1 if any row not "完納" is overdue. intDueSoon becomes 1 if any such row
                 ' is due today or tomorrow. Both drive the print menu states after the loop.
-                Dim Stay As Integer = 0
-                Dim sayou As Integer = 0
-                Dim sayouK As Integer = 0
-                Dim strDerive As String = Nothing
+                Dim intOverdue As Integer = 0
+                Dim intDueSoon As Integer = 0
                 While database1Reader.Read
                     Dim listitem As ListViewItem = New ListViewItem
                     If database1Reader.IsDBNull(11) Then
@@ -275,31 +273,29 @@ Partial Public Class frmMain2B
                         listitem.SubItems.Add("")
                     Else
                         listitem.SubItems.Add(database1Reader.GetString(3))
-                        ' Each Date.Parse round trip yields the current local date and time. Only
-                        ' its year, month and day are used to build the comparison keys.
-                        Dim d1 As DateTime = Date.Parse(Date.Now)
-                        Dim d2 As DateTime = Date.Parse(Date.Now)
+                        ' Only the year, month and day of today and tomorrow are used to build the
+                        ' comparison keys.
+                        Dim dtToday As DateTime = Date.Now
 
-                        Dim d3 As DateTime = Date.Parse(Date.Now)
-                        d3 = d3.AddDays(1)
+                        Dim dtTomorrow As DateTime = dtToday.AddDays(1)
                         ' The key is the year followed by the month and day padded to two digits,
                         ' so month 3 day 7 gives "0307" after the year. The test matches only if
                         ' XDerivery is stored in the same eight-digit form.
-                        If database1Reader.GetString(3) = (d2.Year & d2.Month.ToString.PadLeft(2, "0"c) & d2.Day.ToString.PadLeft(2, "0"c)) Or database1Reader.GetString(3) = (d3.Year & d3.Month.ToString.PadLeft(2, "0"c) & d3.Day.ToString.PadLeft(2, "0"c)) Then
+                        If database1Reader.GetString(3) = (dtToday.Year & dtToday.Month.ToString.PadLeft(2, "0"c) & dtToday.Day.ToString.PadLeft(2, "0"c)) Or database1Reader.GetString(3) = (dtTomorrow.Year & dtTomorrow.Month.ToString.PadLeft(2, "0"c) & dtTomorrow.Day.ToString.PadLeft(2, "0"c)) Then
                             If database1Reader.GetString(11) = "完納" Then
 
                             Else
                                 listitem.BackColor = Color.Yellow
                                 Me.納期印刷2日前YToolStripMenuItem.Enabled = True
-                                sayou = 1
+                                intDueSoon = 1
                             End If
-                        ElseIf (database1Reader.GetString(3) <= (d1.Year & d1.Month.ToString.PadLeft(2, "0"c) & d1.Day.ToString.PadLeft(2, "0"c))) Then
+                        ElseIf (database1Reader.GetString(3) <= (dtToday.Year & dtToday.Month.ToString.PadLeft(2, "0"c) & dtToday.Day.ToString.PadLeft(2, "0"c))) Then
                             If database1Reader.GetString(11) = "完納" Then
 
                             Else
                                 listitem.BackColor = Color.Red
                                 Me.納期印刷納期切れRToolStripMenuItem.Enabled = True
-                                Stay = 1
+                                intOverdue = 1
                             End If
                         Else
 
@@ -393,32 +389,32 @@ Partial Public Class frmMain2B
                             RecentCommand.Parameters.AddWithValue("@XDrawno", If(database1Reader.IsDBNull(2), "", database1Reader.GetString(2)))
                         End If
                     End If
-                    ' count2 counts the matching parts rows. nyuuko1 and nyuuko2 end up holding
-                    ' the last row's values. ninsuu1 and ninsuu2 become 1 if any row had a
+                    ' count2 counts the matching parts rows. intDoneStock and intUndoneStock end up holding
+                    ' the last row's values. intAnyDoneStock and intAnyUndoneStock become 1 if any row had a
                     ' non-zero value. The text columns are converted to Integer on assignment, so
                     ' non-numeric text throws.
                     Dim database1Reader2 As SqlCeDataReader = RecentCommand.ExecuteReader()
                     Dim count2 As Integer = 0
-                    Dim nyuuko1 As Integer = 0
-                    Dim ninsuu1 As Integer = 0
-                    Dim nyuuko2 As Integer = 0
-                    Dim ninsuu2 As Integer = 0
+                    Dim intDoneStock As Integer = 0
+                    Dim intAnyDoneStock As Integer = 0
+                    Dim intUndoneStock As Integer = 0
+                    Dim intAnyUndoneStock As Integer = 0
                     While database1Reader2.Read
                         count2 = count2 + 1
                         If database1Reader2.IsDBNull(3) Then
 
                         Else
-                            nyuuko1 = database1Reader2.GetString(3)
-                            If nyuuko1 <> 0 And ninsuu1 = 0 Then
-                                ninsuu1 = 1
+                            intDoneStock = database1Reader2.GetString(3)
+                            If intDoneStock <> 0 And intAnyDoneStock = 0 Then
+                                intAnyDoneStock = 1
                             End If
                         End If
                         If database1Reader2.IsDBNull(4) Then
                             Continue While
                         Else
-                            nyuuko2 = database1Reader2.GetString(4)
-                            If nyuuko2 <> 0 And ninsuu2 = 0 Then
-                                ninsuu2 = 1
+                            intUndoneStock = database1Reader2.GetString(4)
+                            If intUndoneStock <> 0 And intAnyUndoneStock = 0 Then
+                                intAnyUndoneStock = 1
                             End If
                         End If
                     End While
@@ -432,15 +428,15 @@ Partial Public Class frmMain2B
                         listitem.SubItems.Add("-")
                         listitem.SubItems.Add("-")
                     ElseIf count2 = 1 Then
-                        listitem.SubItems.Add(nyuuko1)
-                        listitem.SubItems.Add(nyuuko2)
+                        listitem.SubItems.Add(intDoneStock)
+                        listitem.SubItems.Add(intUndoneStock)
                     Else
-                        If ninsuu1 = 1 Then
+                        If intAnyDoneStock = 1 Then
                             listitem.SubItems.Add("有")
                         Else
                             listitem.SubItems.Add("無")
                         End If
-                        If ninsuu2 = 1 Then
+                        If intAnyUndoneStock = 1 Then
                             listitem.SubItems.Add("有")
                         Else
                             listitem.SubItems.Add("無")
@@ -553,12 +549,12 @@ Partial Public Class frmMain2B
                     納期印刷PToolStripMenuItem.Enabled = False
                 End If
 
-                If Stay = 1 Then
+                If intOverdue = 1 Then
                     Me.納期印刷納期切れRToolStripMenuItem.Enabled = True
                 Else
                     Me.納期印刷納期切れRToolStripMenuItem.Enabled = False
                 End If
-                If sayou = 1 Then
+                If intDueSoon = 1 Then
                     Me.納期印刷2日前YToolStripMenuItem.Enabled = True
                 Else
                     Me.納期印刷2日前YToolStripMenuItem.Enabled = False
@@ -566,7 +562,7 @@ Partial Public Class frmMain2B
 
                 ' The combined print entry needs both an overdue row and a row due today or
                 ' tomorrow.
-                If Stay = 1 And sayou = 1 Then
+                If intOverdue = 1 And intDueSoon = 1 Then
                     Me.納期印刷納期切れ2日前ToolStripMenuItem.Enabled = True
                 Else
                     Me.納期印刷納期切れ2日前ToolStripMenuItem.Enabled = False
@@ -580,7 +576,7 @@ Partial Public Class frmMain2B
             If ToolStripComboBox2.Text = "完納" Or ToolStripComboBox2.Text = "全て" Then
                 ToolStripComboBox3.Items.Clear()
                 ToolStripComboBox3.Items.Add("0至急")
-                Dim i, cntTemp As Integer
+                Dim i As Integer
                 i = 2010
                 Do Until i = (Date.Now.Year + 1)
                     ToolStripComboBox3.Items.Add(i)
@@ -594,8 +590,7 @@ Partial Public Class frmMain2B
                 ToolStripComboBox3.SelectedIndex = 0
                 intPage2BCheck = 1
                 ' The last entry is always the current year.
-                cntTemp = ToolStripComboBox3.Items.Count - 1
-                ToolStripComboBox3.SelectedIndex = cntTemp
+                ToolStripComboBox3.SelectedIndex = ToolStripComboBox3.Items.Count - 1
             ElseIf ToolStripComboBox2.Text = "未納" Then
                 ToolStripComboBox3.Items.Clear()
                 ToolStripComboBox3.Enabled = False
