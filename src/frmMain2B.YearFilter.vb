@@ -1,5 +1,3 @@
-Imports System.Drawing.Printing
-
 Partial Public Class frmMain2B
     Inherits System.Windows.Forms.Form
 
@@ -24,8 +22,8 @@ Partial Public Class frmMain2B
 
                 ' GetFullPath resolves "./" against the process's current directory, which is not
                 ' always the executable's folder. The log file path resolves the same way.
-                Dim strPath As String = System.IO.Path.GetFullPath("./Database1.sdf")
-                Cn.ConnectionString = "Data Source=" + strPath + ";"
+                Dim strDBPath As String = System.IO.Path.GetFullPath("./Database1.sdf")
+                Cn.ConnectionString = "Data Source=" + strDBPath + ";"
                 Cn.Open()
 
                 Dim Cm As SqlServerCe.SqlCeCommand
@@ -57,11 +55,9 @@ Partial Public Class frmMain2B
                 End If
 
                 Dr = Cm.ExecuteReader()
-                Dim intNouki As Integer = 0
-                Dim intYoko As Integer = 0
-                Dim intCount As Integer = 0
+                Dim intOverdue As Integer = 0
+                Dim intDueSoon As Integer = 0
 
-                Dim strCompany As String = Nothing
 
                 Do While Dr.Read()
 
@@ -115,27 +111,26 @@ Partial Public Class frmMain2B
                         Else
                             Lvuiki.SubItems.Add(Dr.GetString(3))
 
-                            Dim outDTnow As Date = CDate(DateTime.Now)
-                            Dim outDTnow1 As Date = CDate(DateTime.Now)
-                            Dim outDTnow2 As Date = CDate(DateTime.Now).AddDays(1)
+                            Dim dtToday As Date = DateTime.Now
+                            Dim dtTomorrow As Date = dtToday.AddDays(1)
 
                             ' Dates are compared as yyyyMMdd text built from today and tomorrow,
                             ' so XDerivery must be stored in that exact 8-digit form. A row due
                             ' today or tomorrow and not 完納 turns yellow. Otherwise a value at or
                             ' before today turns red, which here can only mean earlier than today.
                             ' Fixed-width digits make text order match date order.
-                            If Dr.GetString(3) = outDTnow1.Year & outDTnow1.Month.ToString.PadLeft(2, "0"c) & outDTnow1.Day.ToString.PadLeft(2, "0"c) Or Dr.GetString(3) = outDTnow2.Year & outDTnow2.Month.ToString.PadLeft(2, "0"c) & outDTnow2.Day.ToString.PadLeft(2, "0"c) Then
+                            If Dr.GetString(3) = dtToday.Year & dtToday.Month.ToString.PadLeft(2, "0"c) & dtToday.Day.ToString.PadLeft(2, "0"c) Or Dr.GetString(3) = dtTomorrow.Year & dtTomorrow.Month.ToString.PadLeft(2, "0"c) & dtTomorrow.Day.ToString.PadLeft(2, "0"c) Then
                                 If Dr.IsDBNull(11) OrElse Dr.GetString(11) <> "完納" Then
                                     Lvuiki.BackColor = Color.Yellow
                                     納期印刷2日前YToolStripMenuItem.Enabled = True
-                                    intYoko = 1
+                                    intDueSoon = 1
                                 End If
 
-                            ElseIf Dr.GetString(3) <= outDTnow.Year & outDTnow.Month.ToString.PadLeft(2, "0"c) & outDTnow.Day.ToString.PadLeft(2, "0"c) Then
+                            ElseIf Dr.GetString(3) <= dtToday.Year & dtToday.Month.ToString.PadLeft(2, "0"c) & dtToday.Day.ToString.PadLeft(2, "0"c) Then
                                 If Dr.IsDBNull(11) OrElse Dr.GetString(11) <> "完納" Then
                                     Lvuiki.BackColor = Color.Red
                                     納期印刷納期切れRToolStripMenuItem.Enabled = True
-                                    intNouki = 1
+                                    intOverdue = 1
                                 End If
                             End If
                         End If
@@ -243,27 +238,27 @@ Partial Public Class frmMain2B
                         Dr2 = Cm.ExecuteReader()
 
                         Dim intCount2 As Integer = 0
-                        Dim intCheck1 As Integer = 0
-                        Dim intTest As Integer = 0
-                        Dim intCount6 As Integer = 0
-                        Dim intTest6 As Integer = 0
-                        ' Summarises every PartsData match. intCount6 and intTest record whether
-                        ' any row has a nonzero value in column 3 or column 4. intCheck1 and
-                        ' intTest6 keep the last non-null values. A non-numeric value makes CInt
+                        Dim intDoneStock As Integer = 0
+                        Dim intAnyUndoneStock As Integer = 0
+                        Dim intAnyDoneStock As Integer = 0
+                        Dim intUndoneStock As Integer = 0
+                        ' Summarises every PartsData match. intAnyDoneStock and intAnyUndoneStock record whether
+                        ' any row has a nonzero value in column 3 or column 4. intDoneStock and
+                        ' intUndoneStock keep the last non-null values. A non-numeric value makes CInt
                         ' throw and ends the whole load in the outer Catch.
                         Do While Dr2.Read()
                             If Dr2.IsDBNull(3) Then
                             Else
-                                intCheck1 = CInt(Dr2.GetString(3))
-                                If intCheck1 <> 0 And intCount6 = 0 Then
-                                    intCount6 = 1
+                                intDoneStock = CInt(Dr2.GetString(3))
+                                If intDoneStock <> 0 And intAnyDoneStock = 0 Then
+                                    intAnyDoneStock = 1
                                 End If
                             End If
                             If Dr2.IsDBNull(4) Then
                             Else
-                                intTest6 = CInt(Dr2.GetString(4))
-                                If intTest6 <> 0 And intTest = 0 Then
-                                    intTest = 1
+                                intUndoneStock = CInt(Dr2.GetString(4))
+                                If intUndoneStock <> 0 And intAnyUndoneStock = 0 Then
+                                    intAnyUndoneStock = 1
                                 End If
                             End If
                             intCount2 = intCount2 + 1
@@ -276,15 +271,15 @@ Partial Public Class frmMain2B
                             Lvuiki.SubItems.Add("-")
                             Lvuiki.SubItems.Add("-")
                         ElseIf intCount2 = 1 Then
-                            Lvuiki.SubItems.Add(CStr(intCheck1))
-                            Lvuiki.SubItems.Add(CStr(intTest6))
+                            Lvuiki.SubItems.Add(CStr(intDoneStock))
+                            Lvuiki.SubItems.Add(CStr(intUndoneStock))
                         ElseIf intCount2 <> 1 Then
-                            If intCount6 = 1 Then
+                            If intAnyDoneStock = 1 Then
                                 Lvuiki.SubItems.Add("有")
                             Else
                                 Lvuiki.SubItems.Add("無")
                             End If
-                            If intTest = 1 Then
+                            If intAnyUndoneStock = 1 Then
                                 Lvuiki.SubItems.Add("有")
                             Else
                                 Lvuiki.SubItems.Add("無")
@@ -414,20 +409,20 @@ Partial Public Class frmMain2B
 
                 ' These flags, not the Enabled settings inside the loop, decide the final state of
                 ' the print items, since every branch here sets them again.
-                If intNouki = 1 Then
+                If intOverdue = 1 Then
                     納期印刷納期切れRToolStripMenuItem.Enabled = True
                 Else
                     納期印刷納期切れRToolStripMenuItem.Enabled = False
                 End If
 
-                If intYoko = 1 Then
+                If intDueSoon = 1 Then
                     納期印刷2日前YToolStripMenuItem.Enabled = True
                 Else
                     納期印刷2日前YToolStripMenuItem.Enabled = False
                 End If
 
                 ' The combined print is offered only when both overdue and due-soon rows exist.
-                If intNouki = 1 And intYoko = 1 Then
+                If intOverdue = 1 And intDueSoon = 1 Then
                     納期印刷納期切れ2日前ToolStripMenuItem.Enabled = True
                 Else
                     納期印刷納期切れ2日前ToolStripMenuItem.Enabled = False
