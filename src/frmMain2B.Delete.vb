@@ -14,39 +14,26 @@ Partial Public Class frmMain2B
             Dim SearchRec As SqlCeDataReader
             Dim SearchRec3 As SqlCeDataReader
             Dim SearchRec2 As SqlCeDataReader
-            Dim TempDeriveryno As SqlCeDataReader
-            Dim intI As Integer
-            Dim intT As Integer
-            Dim intNowCnt As Integer
-            Dim intSelectcnt As Integer
+            Dim intDueSoon As Integer
+            Dim intOverdue As Integer
             Dim intY As Integer
-            Dim intK As Integer
-            Dim strMsgBox As String
+            Dim intPartsCount As Integer
+            Dim result As MsgBoxResult
             Dim LI As System.Windows.Forms.ListViewItem
-            Dim IntImgCnt As Integer = 0
 
-            Dim strFldNm As String
-            Dim intVal1 As Integer
-            Dim intLastval As Integer
-            Dim intCount As Integer
-
-            Dim dtBefore2 As DateTime
             Dim dtToday As DateTime
-            Dim dtMydate As DateTime
+            Dim dtTomorrow As DateTime
 
             Dim intRCheck As Integer
 
-            strMsgBox = Nothing
             If ListView1.SelectedItems.Count = 1 Then
-                strMsgBox = MsgBox(ListView1.SelectedItems(0).SubItems(2).Text & "を削除してもよろしいですか？", MsgBoxStyle.YesNo, "メッセージ")
+                result = MsgBox(ListView1.SelectedItems(0).SubItems(2).Text & "を削除してもよろしいですか？", MsgBoxStyle.YesNo, "メッセージ")
             Else
-                strMsgBox = MsgBox("これらの" & ListView1.SelectedItems.Count & "個のレコードを削除してもよろしいですか？", MsgBoxStyle.YesNo, "メッセージ")
+                result = MsgBox("これらの" & ListView1.SelectedItems.Count & "個のレコードを削除してもよろしいですか？", MsgBoxStyle.YesNo, "メッセージ")
             End If
-            ' MsgBox returns 6 for Yes and 7 for No. The numeric result is held in a String and
-            ' compared back as a number.
-            If strMsgBox = 6 Then
+            If result = MsgBoxResult.Yes Then
 
-            ElseIf strMsgBox = 7 Then
+            ElseIf result = MsgBoxResult.No Then
                 ReleaseEditLock()
                 Cursor.Current = Cursors.Arrow
                 Exit Sub
@@ -119,25 +106,17 @@ Partial Public Class frmMain2B
 
             SearchRec = SearchCmd.ExecuteReader
 
-            Dim strImageData As Byte()
 
-            intI = 0
-            ' intY is reused here. It served as the loop counter for the deletes and from now on
-            ' it is the "some row is overdue (red)" flag. intI is the matching "some row is due
-            ' soon (yellow)" flag, and both are read when the menus are enabled below.
-            intY = 0
-            intK = 0
+            intDueSoon = 0
+            ' intOverdue records that some row is overdue (red) and intDueSoon that some row is
+            ' due soon (yellow); both are read when the menus are enabled below.
+            intOverdue = 0
+            intPartsCount = 0
             Dim intImageFlag As Integer
-            Dim strA(3) As String
-
-            Dim strData As String
-            Dim intPcs As Integer
-            Dim intPcs3 As Integer
-            Dim intPcs4 As Integer
-            Dim intPcs5 As Integer
-            Dim intPcs6 As Integer
-
-            strData = Nothing
+            Dim intDoneStock As Integer
+            Dim intAnyDoneStock As Integer
+            Dim intUndoneStock As Integer
+            Dim intAnyUndoneStock As Integer
 
             Do While SearchRec.Read
 
@@ -194,11 +173,8 @@ Partial Public Class frmMain2B
                     Else
                         LI.SubItems.Add(SearchRec.GetString(3))
 
-                        dtBefore2 = Date.Parse(Date.Now)
-                        dtMydate = Date.Parse(Date.Now)
-                        ' dtToday actually holds tomorrow's date. Date.Parse(Date.Now) converts
-                        ' through text, so the fractional seconds are dropped.
-                        dtToday = Date.Parse(Date.Now).AddDays(1)
+                        dtToday = Date.Now
+                        dtTomorrow = Date.Now.AddDays(1)
 
                         ' Column 3 is compared with today and tomorrow as yyyyMMdd strings, so
                         ' month and day are padded to two digits (month 3, day 5 become "03" and
@@ -206,17 +182,17 @@ Partial Public Class frmMain2B
                         ' compares less than or equal to today turns red. Because today is caught
                         ' first, red means a string that sorts before today. Rows marked 完納 are
                         ' never coloured.
-                        If (SearchRec.GetString(3) = dtMydate.Year & dtMydate.Month.ToString.PadLeft(2, "0"c) & dtMydate.Day.ToString.PadLeft(2, "0"c)) Or (SearchRec.GetString(3) = dtToday.Year & dtToday.Month.ToString.PadLeft(2, "0"c) & dtToday.Day.ToString.PadLeft(2, "0"c)) Then
+                        If (SearchRec.GetString(3) = dtToday.Year & dtToday.Month.ToString.PadLeft(2, "0"c) & dtToday.Day.ToString.PadLeft(2, "0"c)) Or (SearchRec.GetString(3) = dtTomorrow.Year & dtTomorrow.Month.ToString.PadLeft(2, "0"c) & dtTomorrow.Day.ToString.PadLeft(2, "0"c)) Then
                             If SearchRec.IsDBNull(11) = True OrElse SearchRec.GetString(11) <> "完納" Then
                                 LI.BackColor = Color.Yellow
                                 納期印刷2日前YToolStripMenuItem.Enabled = True
-                                intI = 1
+                                intDueSoon = 1
                             End If
-                        ElseIf SearchRec.GetString(3) <= dtBefore2.Year & dtBefore2.Month.ToString.PadLeft(2, "0"c) & dtBefore2.Day.ToString.PadLeft(2, "0"c) Then
+                        ElseIf SearchRec.GetString(3) <= dtToday.Year & dtToday.Month.ToString.PadLeft(2, "0"c) & dtToday.Day.ToString.PadLeft(2, "0"c) Then
                             If SearchRec.IsDBNull(11) = True OrElse SearchRec.GetString(11) <> "完納" Then
                                 LI.BackColor = Color.Red
                                 納期印刷納期切れRToolStripMenuItem.Enabled = True
-                                intY = 1
+                                intOverdue = 1
                             End If
                         End If
                     End If
@@ -317,46 +293,46 @@ Partial Public Class frmMain2B
 
                     SearchRec3 = SearchCmd.ExecuteReader
 
-                    intK = 0
-                    intPcs = 0
-                    intPcs4 = 0
-                    intPcs3 = 0
-                    intPcs5 = 0
+                    intPartsCount = 0
+                    intDoneStock = 0
+                    intUndoneStock = 0
+                    intAnyDoneStock = 0
+                    intAnyUndoneStock = 0
 
-                    ' intK counts the matching parts rows. intPcs and intPcs4 keep the last row's
-                    ' values, while intPcs3 and intPcs5 record whether any row had a non-zero
+                    ' intPartsCount counts the matching parts rows. intDoneStock and intUndoneStock keep the last row's
+                    ' values, while intAnyDoneStock and intAnyUndoneStock record whether any row had a non-zero
                     ' value. A non-numeric value makes CInt throw.
                     Do While SearchRec3.Read                                            '2009.07.06 完納の時に二重行 追加
                         If SearchRec3.IsDBNull(3) = True Then
                         Else
-                            intPcs = CInt(SearchRec3.GetString(3))
-                            If intPcs <> 0 And intPcs3 = 0 Then : intPcs3 = 1 : End If
+                            intDoneStock = CInt(SearchRec3.GetString(3))
+                            If intDoneStock <> 0 And intAnyDoneStock = 0 Then : intAnyDoneStock = 1 : End If
                         End If
                         If SearchRec3.IsDBNull(4) = True Then
                         Else
-                            intPcs4 = CInt(SearchRec3.GetString(4))
-                            If intPcs4 <> 0 And intPcs5 = 0 Then : intPcs5 = 1 : End If
+                            intUndoneStock = CInt(SearchRec3.GetString(4))
+                            If intUndoneStock <> 0 And intAnyUndoneStock = 0 Then : intAnyUndoneStock = 1 : End If
                         End If
-                        intK = intK + 1
+                        intPartsCount = intPartsCount + 1
                     Loop
                     SearchRec3.Close()
 
                     ' No matching parts row shows "-". One row shows its two numbers. Several rows
                     ' show 有 or 無 for whether any of them was non-zero, so counts of 0 and 5 give
                     ' 有.
-                    If intK = 0 Then '未表示
+                    If intPartsCount = 0 Then '未表示
                         LI.SubItems.Add("-")
                         LI.SubItems.Add("-")
-                    ElseIf intK = 1 Then '単行表示
-                        LI.SubItems.Add(CStr(intPcs))
-                        LI.SubItems.Add(CStr(intPcs4))
-                    ElseIf intK <> 1 Then '複数行表示
-                        If intPcs3 = 1 Then
+                    ElseIf intPartsCount = 1 Then '単行表示
+                        LI.SubItems.Add(CStr(intDoneStock))
+                        LI.SubItems.Add(CStr(intUndoneStock))
+                    ElseIf intPartsCount <> 1 Then '複数行表示
+                        If intAnyDoneStock = 1 Then
                             LI.SubItems.Add("有")
                         Else
                             LI.SubItems.Add("無")
                         End If
-                        If intPcs5 = 1 Then
+                        If intAnyUndoneStock = 1 Then
                             LI.SubItems.Add("有")
                         Else
                             LI.SubItems.Add("無")
@@ -394,7 +370,7 @@ Partial Public Class frmMain2B
                     ' Images are looked up only when exactly one parts row matched. Every
                     ' ImageData row that matches adds its own subitem, so several matches add
                     ' subitems after index 16. With no match, a single "" keeps index 16 present.
-                    If intK = 1 Then
+                    If intPartsCount = 1 Then
 
                         If intfrmMain2BCheck = 1 Then '履歴管理から
                             If X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "３" Then '図面番号再表示
@@ -432,12 +408,10 @@ Partial Public Class frmMain2B
                         SearchRec3 = SearchCmd.ExecuteReader
                         intImageFlag = 0
                         Do While SearchRec3.Read
-                            strData = "SELECT * FROM ImageData WHERE XCompany=@XCompany AND XName=@XName"
-                            SearchCmd = New SqlCeCommand(strData, SearchCn)
+                            SearchCmd = New SqlCeCommand("SELECT * FROM ImageData WHERE XCompany=@XCompany AND XName=@XName", SearchCn)
                             SearchCmd.Parameters.AddWithValue("@XCompany", SearchRec.GetString(0))
                             SearchCmd.Parameters.AddWithValue("@XName", SearchRec3.GetString(5))
                             SearchRec2 = SearchCmd.ExecuteReader
-                            Dim imageBytes As Byte()
 
                             Do While SearchRec2.Read
                                 If SearchRec2.IsDBNull(3) = True Then
@@ -487,20 +461,20 @@ Partial Public Class frmMain2B
                 納期印刷PToolStripMenuItem.Enabled = False
             End If
 
-            If intY = 1 Then
+            If intOverdue = 1 Then
                 納期印刷納期切れRToolStripMenuItem.Enabled = True
             Else
                 納期印刷納期切れRToolStripMenuItem.Enabled = False
             End If
 
-            If intI = 1 Then
+            If intDueSoon = 1 Then
                 納期印刷2日前YToolStripMenuItem.Enabled = True
             Else
                 納期印刷2日前YToolStripMenuItem.Enabled = False
             End If
 
             ' The combined overdue-and-due-soon print needs both flags set.
-            If intY = 1 And intI = 1 Then
+            If intOverdue = 1 And intDueSoon = 1 Then
                 納期印刷納期切れ2日前ToolStripMenuItem.Enabled = True
             Else
                 納期印刷納期切れ2日前ToolStripMenuItem.Enabled = False
