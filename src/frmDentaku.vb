@@ -1,5 +1,3 @@
-Imports System.Data.SqlServerCe
-
 ''' <summary>
 ''' Calculator dialog state. intK1 holds the operand typed before any operator, intK2 each later
 ''' operand, strF the pending operator and intB the running result. While the display shows "Error",
