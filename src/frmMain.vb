@@ -100,9 +100,9 @@ Public Class frmMain
         Try
             If Not TakeEditLock() Then Exit Sub
             intBackupTimerCheck = 0
-            Dim X As New frmInsert
-            X.ShowDialog()
-            X.Dispose()
+            Dim frmInsert As New frmInsert
+            frmInsert.ShowDialog()
+            frmInsert.Dispose()
         Catch ex As Exception
             WriteLog("会社管理2", ex)
         End Try
@@ -113,9 +113,9 @@ Public Class frmMain
         Try
             If Not TakeEditLock() Then Exit Sub
             intBackupTimerCheck = 0
-            Dim X As New frmUpdate
-            X.ShowDialog()
-            X.Dispose()
+            Dim frmUpdate As New frmUpdate
+            frmUpdate.ShowDialog()
+            frmUpdate.Dispose()
         Catch ex As Exception
             WriteLog("会社管理3", ex)
         End Try
@@ -128,9 +128,9 @@ Public Class frmMain
     Private Sub 会社削除_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 会社削除DToolStripMenuItem.Click, 会社削除DToolStripMenuItem1.Click
         intBackupTimerCheck = 0
         intMasterPasswordCheck = 0
-        Dim X As New frmMasterPassword
-        X.ShowDialog()
-        X.Dispose()
+        Dim frmMasterPassword As New frmMasterPassword
+        frmMasterPassword.ShowDialog()
+        frmMasterPassword.Dispose()
         Try
             If intMasterPasswordCheck = 1 AndAlso TakeEditLock() Then
                 Dim strCompany As String = ListView1.SelectedItems(0).Text
@@ -158,25 +158,25 @@ Public Class frmMain
     Private Sub 納期個別_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 納期個別.Click
         intfrmMain2BCheck = 1
         intBackupTimerCheck = 0
-        Dim X As New frmMain2B
-        X.ShowDialog()
-        X.Dispose()
+        Dim frmMain2B As New frmMain2B
+        frmMain2B.ShowDialog()
+        frmMain2B.Dispose()
     End Sub
 
     Private Sub 納期全件_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 納期全件.Click
         intfrmMain2BCheck = 2
         intBackupTimerCheck = 0
-        Dim X As New frmMain2B
-        X.ShowDialog()
-        X.Dispose()
+        Dim frmMain2B As New frmMain2B
+        frmMain2B.ShowDialog()
+        frmMain2B.Dispose()
     End Sub
 
     Private Sub 在庫_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 在庫.Click
         intfrmMain2ACheck = 1
         intBackupTimerCheck = 0
-        Dim X As New frmMain2A
-        X.ShowDialog()
-        X.Dispose()
+        Dim frmMain2A As New frmMain2A
+        frmMain2A.ShowDialog()
+        frmMain2A.Dispose()
     End Sub
 
     ''' <summary>
@@ -186,9 +186,9 @@ Public Class frmMain
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         If intBackupTimerCheck = 1 And strInsertTime <> DateTime.Now.ToString("yyyy\/MM\/dd") And strInsertTimeCheck <> "キャンセル" Then
             intBackupTimerCheck = 0
-            Dim X As New frmBackup
-            X.ShowDialog()
-            X.Dispose()
+            Dim frmBackup As New frmBackup
+            frmBackup.ShowDialog()
+            frmBackup.Dispose()
         End If
     End Sub
 

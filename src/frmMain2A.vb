@@ -115,9 +115,9 @@ Public Class frmMain2A
     Private Sub 在庫登録_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 在庫登録IToolStripMenuItem.Click, 在庫登録IToolStripMenuItem1.Click
         Try
             If Not TakeEditLock() Then Exit Sub
-            Dim X As New frmInsert2
-            X.ShowDialog()
-            X.Dispose()
+            Dim frmInsert2 As New frmInsert2
+            frmInsert2.ShowDialog()
+            frmInsert2.Dispose()
         Catch ex As Exception
             WriteLog("在庫管理2", ex)
         End Try
@@ -127,9 +127,9 @@ Public Class frmMain2A
     Private Sub 在庫変更_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 在庫変更UToolStripMenuItem.Click, 在庫変更UToolStripMenuItem1.Click
         Try
             If Not TakeEditLock() Then Exit Sub
-            Dim X As New frmUpdate2
-            X.ShowDialog()
-            X.Dispose()
+            Dim frmUpdate2 As New frmUpdate2
+            frmUpdate2.ShowDialog()
+            frmUpdate2.Dispose()
         Catch ex As Exception
             WriteLog("在庫管理3", ex)
         End Try
@@ -139,9 +139,9 @@ Public Class frmMain2A
     Private Sub 画像登録_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 画像登録GToolStripMenuItem.Click, 画像登録GToolStripMenuItem1.Click
         Try
             If Not TakeEditLock() Then Exit Sub
-            Dim X As New frmImage
-            X.ShowDialog()
-            X.Dispose()
+            Dim frmImage As New frmImage
+            frmImage.ShowDialog()
+            frmImage.Dispose()
         Catch ex As Exception
             WriteLog("在庫管理4", ex)
         End Try
@@ -199,11 +199,11 @@ Public Class frmMain2A
 
     ''' <summary>在庫印刷: the list's rows through frmPrint; 保管場所無 leaves out the 保管場所 column (5).</summary>
     Private Sub 在庫印刷_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 在庫印刷IToolStripMenuItem3.Click, 在庫印刷保管場所無PToolStripMenuItem.Click
-        Dim X As New frmPrint
-        X.PrintListView = ListView1
-        If sender Is 在庫印刷保管場所無PToolStripMenuItem Then X.intSkipColumn = 5
-        X.ShowDialog()
-        X.Dispose()
+        Dim frmPrint As New frmPrint
+        frmPrint.PrintListView = ListView1
+        If sender Is 在庫印刷保管場所無PToolStripMenuItem Then frmPrint.intSkipColumn = 5
+        frmPrint.ShowDialog()
+        frmPrint.Dispose()
     End Sub
 
     Private Sub 閉じる_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 閉じる.Click
