@@ -28,7 +28,7 @@ Public Class frmUpdate
 
     Private Sub frmUpdate_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If Screen.PrimaryScreen.Bounds.Width >= 1680 Then
-            Me.Font = New Font(Me.Font.Name, Single.Parse("14")) ' フォントサイズ 14ptに設定
+            Me.Font = New Font(Me.Font.Name, 14) ' フォントサイズ 14ptに設定
         End If
         ' Columns as frmMain lists them: 0 name, 1 XAutono, 2 link, 3 to 9 the fields, 10 first letter.
         Dim objItem As ListViewItem = X_frmMain.ListView1.SelectedItems(0)
