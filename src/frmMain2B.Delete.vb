@@ -1,6 +1,5 @@
 Imports System.Data.SqlServerCe
 Imports System.IO
-Imports WindowsApplication8.Module1
 
 Partial Public Class frmMain2B
     Inherits System.Windows.Forms.Form

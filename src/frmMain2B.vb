@@ -1,6 +1,4 @@
-Imports System.Data.SqlServerCe
 Imports System.IO       'フォルダを使うために必要
-Imports System.Drawing.Printing    'プリンター
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class frmMain2B
