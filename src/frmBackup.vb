@@ -119,8 +119,7 @@ Public Class frmBackup
         If intBackupCheck = 1 Then
             Dim sqlDB As New SqlCeConnection
             ' This path is resolved against the current working directory.
-            Dim strFullPatch As String = System.IO.Path.GetFullPath("./Database1.sdf")
-            sqlDB.ConnectionString = "Data Source=" & strFullPatch & ";"
+            sqlDB.ConnectionString = "Data Source=" & System.IO.Path.GetFullPath("./Database1.sdf") & ";"
             sqlDB.Open()
             Dim sqlcmddb As SqlCeCommand = New SqlCeCommand("UPDATE OptionData SET XInsertTime=@XInsertTime WHERE XNo='1'", sqlDB)
             ' Month and day are padded to two digits, so month 3 becomes "03".
