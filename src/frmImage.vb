@@ -215,7 +215,6 @@ Public Class frmImage
             Dim SqlReader As System.Data.SqlServerCe.SqlCeDataReader
             Dim StrPath As String
             Dim li As ListViewItem
-            Dim inti As Integer
 
             StrPath = System.IO.Path.GetFullPath("./Database1.sdf")
 
@@ -229,7 +228,6 @@ Public Class frmImage
 
             SqlReader = SqlCmd.ExecuteReader()
 
-            inti = 0
             Do While SqlReader.Read()
                 li = New ListViewItem()
                 ' Column 0 holds XAutono, 1 XName, 2 XImage and 3 XNo. Only the name column is
@@ -240,7 +238,6 @@ Public Class frmImage
                 li.SubItems.Add(SqlReader.GetString(1))
                 li.ToolTipText = SqlReader.GetString(2)
                 Me.ListView1.Items.Add(li)
-                inti += 1
             Loop
 
             SqlCnn.Close()
