@@ -199,13 +199,9 @@ Public Class frmImage
         Cursor.Current = Cursors.WaitCursor
 
 
-        Dim intWidth As Integer
-
-        intWidth = Screen.PrimaryScreen.Bounds.Width
-
         ' Screens at least 1680 pixels wide get a 14-point font.
-        If intWidth >= 1680 Then
-            Me.Font = New System.Drawing.Font(Me.Font.Name, Single.Parse("14"))
+        If Screen.PrimaryScreen.Bounds.Width >= 1680 Then
+            Me.Font = New System.Drawing.Font(Me.Font.Name, 14)
         End If
 
         Try
@@ -213,12 +209,9 @@ Public Class frmImage
             Dim SqlCnn As New System.Data.SqlServerCe.SqlCeConnection
             Dim SqlCmd As System.Data.SqlServerCe.SqlCeCommand
             Dim SqlReader As System.Data.SqlServerCe.SqlCeDataReader
-            Dim StrPath As String
             Dim li As ListViewItem
 
-            StrPath = System.IO.Path.GetFullPath("./Database1.sdf")
-
-            SqlCnn.ConnectionString = "Data Source=" & StrPath & ";"
+            SqlCnn.ConnectionString = "Data Source=" & System.IO.Path.GetFullPath("./Database1.sdf") & ";"
             SqlCnn.Open()
 
             SqlCmd = New System.Data.SqlServerCe.SqlCeCommand("SELECT * FROM ImageData WHERE XCompany=@company ORDER BY XName", SqlCnn)
