@@ -14,13 +14,13 @@ Public Class frmImage
 
             Dim SqlCmd As System.Data.SqlServerCe.SqlCeCommand
             Dim SqlReader, SqlReader2 As System.Data.SqlServerCe.SqlCeDataReader
-            Dim StrPath As String
+            Dim strDBPath As String
             Dim li As ListViewItem
 
 
             ' The relative path resolves against the current directory, not necessarily the
             ' executable's folder.
-            StrPath = System.IO.Path.GetFullPath("./Database1.sdf")
+            strDBPath = System.IO.Path.GetFullPath("./Database1.sdf")
 
             ' Register, change and delete set intImageCheck to 1, so the main list is rebuilt only
             ' when images changed while this form was open.
@@ -30,7 +30,7 @@ Public Class frmImage
                 X_frmMain2A.ListView1.ListViewItemSorter = New ListViewItemComparer(5, X_frmMain2A.ToolStripComboBox1.Text)
                 X_frmMain2A.ListView1.Items.Clear()
 
-                SqlCnn.ConnectionString = "Data Source=" & StrPath & ";"
+                SqlCnn.ConnectionString = "Data Source=" & strDBPath & ";"
                 SqlCnn.Open()
 
                 ' intfrmMain2ACheck picks where the company comes from: 1 reads the selection in
@@ -158,7 +158,7 @@ Public Class frmImage
                 X_frmMain2A.在庫削除DToolStripMenuItem1.Enabled = False
             End If
 
-            SqlCnn.ConnectionString = "Data Source=" & StrPath & ";"
+            SqlCnn.ConnectionString = "Data Source=" & strDBPath & ";"
             SqlCnn.Open()
 
             ' Runs on every close, after the optional refresh, and clears the edit flag and PC
@@ -350,12 +350,12 @@ Public Class frmImage
 
             Dim SqlCmd As System.Data.SqlServerCe.SqlCeCommand
             Dim SqlReader As System.Data.SqlServerCe.SqlCeDataReader
-            Dim StrPath As String
+            Dim strDBPath As String
             Dim li As ListViewItem
 
-            StrPath = System.IO.Path.GetFullPath("./Database1.sdf")
+            strDBPath = System.IO.Path.GetFullPath("./Database1.sdf")
 
-            SqlCnn.ConnectionString = "Data Source=" & StrPath & ";"
+            SqlCnn.ConnectionString = "Data Source=" & strDBPath & ";"
             SqlCnn.Open()
             If intfrmMain2ACheck = 1 Then
                 SqlCmd = New System.Data.SqlServerCe.SqlCeCommand("SELECT * FROM ImageData WHERE XCompany=@company AND XName=@name", SqlCnn)
@@ -398,7 +398,7 @@ Public Class frmImage
 
             SqlCnn.Close()
 
-            SqlCnn.ConnectionString = "Data Source=" & StrPath & ";"
+            SqlCnn.ConnectionString = "Data Source=" & strDBPath & ";"
             SqlCnn.Open()
 
             If intfrmMain2ACheck = 1 Then
@@ -429,7 +429,7 @@ Public Class frmImage
 
             SqlCnn.Close()
 
-            SqlCnn.ConnectionString = "Data Source=" & StrPath & ";"
+            SqlCnn.ConnectionString = "Data Source=" & strDBPath & ";"
             SqlCnn.Open()
 
             SqlCmd = New System.Data.SqlServerCe.SqlCeCommand("SELECT * FROM ImageData WHERE XCompany=@company ORDER BY XName", SqlCnn)
@@ -523,12 +523,12 @@ Public Class frmImage
 
             Dim SqlCmd As System.Data.SqlServerCe.SqlCeCommand
             Dim SqlReader As System.Data.SqlServerCe.SqlCeDataReader
-            Dim StrPath As String
+            Dim strDBPath As String
             Dim li As ListViewItem
 
-            StrPath = System.IO.Path.GetFullPath("./Database1.sdf")
+            strDBPath = System.IO.Path.GetFullPath("./Database1.sdf")
 
-            SqlCnn.ConnectionString = "Data Source=" & StrPath & ";"
+            SqlCnn.ConnectionString = "Data Source=" & strDBPath & ";"
             SqlCnn.Open()
 
             ' The duplicate check runs only when the name changed, so keeping the current name
@@ -573,7 +573,7 @@ Public Class frmImage
 
             SqlCnn.Close()
 
-            SqlCnn.ConnectionString = "Data Source=" & StrPath & ";"
+            SqlCnn.ConnectionString = "Data Source=" & strDBPath & ";"
             SqlCnn.Open()
 
             SqlCmd = New System.Data.SqlServerCe.SqlCeCommand("SELECT * FROM ImageData WHERE XCompany=@company ORDER BY XName", SqlCnn)
@@ -655,7 +655,7 @@ Public Class frmImage
 
             Dim SqlCmd As System.Data.SqlServerCe.SqlCeCommand
             Dim SqlReader As System.Data.SqlServerCe.SqlCeDataReader
-            Dim StrPath As String
+            Dim strDBPath As String
             Dim inti As Integer
             Dim strMsg As String
             Dim li As ListViewItem
@@ -674,11 +674,11 @@ Public Class frmImage
                 Exit Sub
             End If
 
-            StrPath = System.IO.Path.GetFullPath("./Database1.sdf")
+            strDBPath = System.IO.Path.GetFullPath("./Database1.sdf")
 
             SqlCnn = New System.Data.SqlServerCe.SqlCeConnection
 
-            SqlCnn.ConnectionString = "Data Source=" & StrPath & ";"
+            SqlCnn.ConnectionString = "Data Source=" & strDBPath & ";"
             SqlCnn.Open()
 
             inti = 1
@@ -695,7 +695,7 @@ Public Class frmImage
 
             SqlCnn.Close()
 
-            SqlCnn.ConnectionString = "Data Source=" & StrPath & ";"
+            SqlCnn.ConnectionString = "Data Source=" & strDBPath & ";"
             SqlCnn.Open()
 
             SqlCmd = New System.Data.SqlServerCe.SqlCeCommand("SELECT * FROM ImageData WHERE XCompany=@company ORDER BY XName", SqlCnn)
