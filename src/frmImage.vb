@@ -16,6 +16,7 @@ Public Class frmImage
             Dim SqlReader, SqlReader2 As System.Data.SqlServerCe.SqlCeDataReader
             Dim strDBPath As String
             Dim li As ListViewItem
+            Dim intImageFound As Integer
 
 
             ' The relative path resolves against the current directory, not necessarily the
@@ -111,18 +112,18 @@ Public Class frmImage
 
                     SqlReader2 = SqlCmd.ExecuteReader()
 
-                    ' intImageCheck is reused here as a per-row found flag. Its changed-data
-                    ' meaning is not needed again once the refresh has started.
-                    intImageCheck = 0
+                    ' intImageFound says whether this row's name has an ImageData row. It is
+                    ' cleared for each row, and intImageCheck keeps its changed-data meaning.
+                    intImageFound = 0
                     Do While SqlReader2.Read()
                         ' Registration rejects a name the company already uses, so at most one
                         ' image path is expected. With none, the empty cell below keeps every item
                         ' at the same column count.
                         li.SubItems.Add(SqlReader2.GetString(3))
-                        intImageCheck = 1
+                        intImageFound = 1
                     Loop
                     SqlReader2.Close()
-                    If intImageCheck = 0 Then
+                    If intImageFound = 0 Then
                         li.SubItems.Add("")
                     End If
 
