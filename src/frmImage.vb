@@ -658,19 +658,19 @@ Public Class frmImage
             Dim SqlReader As System.Data.SqlServerCe.SqlCeDataReader
             Dim strDBPath As String
             Dim inti As Integer
-            Dim strMsg As String
+            Dim msgResult As MsgBoxResult
             Dim li As ListViewItem
 
-            strMsg = Nothing
+            msgResult = Nothing
             If ListView1.SelectedItems.Count = 1 Then
-                strMsg = MsgBox(ListView1.SelectedItems(0).SubItems(1).Text & "を削除してもよろしいですか？", MsgBoxStyle.YesNo, "メッセージ")
+                msgResult = MsgBox(ListView1.SelectedItems(0).SubItems(1).Text & "を削除してもよろしいですか？", MsgBoxStyle.YesNo, "メッセージ")
             Else
-                strMsg = MsgBox("これらの" & ListView1.SelectedItems.Count & "個のレコードを削除してもよろしいですか？", MsgBoxStyle.YesNo, "メッセージ")
+                msgResult = MsgBox("これらの" & ListView1.SelectedItems.Count & "個のレコードを削除してもよろしいですか？", MsgBoxStyle.YesNo, "メッセージ")
             End If
 
             ' Only No leaves; Yes continues to the delete.
-            If strMsg = vbYes Then
-            ElseIf strMsg = vbNo Then
+            If msgResult = MsgBoxResult.Yes Then
+            ElseIf msgResult = MsgBoxResult.No Then
                 Cursor.Current = Cursors.Arrow
                 Exit Sub
             End If
