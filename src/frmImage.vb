@@ -14,13 +14,14 @@ Public Class frmImage
 
             Dim SqlCmd As System.Data.SqlServerCe.SqlCeCommand
             Dim SqlReader, SqlReader2 As System.Data.SqlServerCe.SqlCeDataReader
-            Dim StrPath As String
+            Dim strDBPath As String
             Dim li As ListViewItem
+            Dim intImageFound As Integer
 
 
             ' The relative path resolves against the current directory, not necessarily the
             ' executable's folder.
-            StrPath = System.IO.Path.GetFullPath("./Database1.sdf")
+            strDBPath = System.IO.Path.GetFullPath("./Database1.sdf")
 
             ' Register, change and delete set intImageCheck to 1, so the main list is rebuilt only
             ' when images changed while this form was open.
@@ -30,7 +31,7 @@ Public Class frmImage
                 X_frmMain2A.ListView1.ListViewItemSorter = New ListViewItemComparer(5, X_frmMain2A.ToolStripComboBox1.Text)
                 X_frmMain2A.ListView1.Items.Clear()
 
-                SqlCnn.ConnectionString = "Data Source=" & StrPath & ";"
+                SqlCnn.ConnectionString = "Data Source=" & strDBPath & ";"
                 SqlCnn.Open()
 
                 ' intfrmMain2ACheck picks where the company comes from: 1 reads the selection in
@@ -111,18 +112,18 @@ Public Class frmImage
 
                     SqlReader2 = SqlCmd.ExecuteReader()
 
-                    ' intImageCheck is reused here as a per-row found flag. Its changed-data
-                    ' meaning is not needed again once the refresh has started.
-                    intImageCheck = 0
+                    ' intImageFound says whether this row's name has an ImageData row. It is
+                    ' cleared for each row, and intImageCheck keeps its changed-data meaning.
+                    intImageFound = 0
                     Do While SqlReader2.Read()
                         ' Registration rejects a name the company already uses, so at most one
                         ' image path is expected. With none, the empty cell below keeps every item
                         ' at the same column count.
                         li.SubItems.Add(SqlReader2.GetString(3))
-                        intImageCheck = 1
+                        intImageFound = 1
                     Loop
                     SqlReader2.Close()
-                    If intImageCheck = 0 Then
+                    If intImageFound = 0 Then
                         li.SubItems.Add("")
                     End If
 
@@ -158,7 +159,7 @@ Public Class frmImage
                 X_frmMain2A.在庫削除DToolStripMenuItem1.Enabled = False
             End If
 
-            SqlCnn.ConnectionString = "Data Source=" & StrPath & ";"
+            SqlCnn.ConnectionString = "Data Source=" & strDBPath & ";"
             SqlCnn.Open()
 
             ' Runs on every close, after the optional refresh, and clears the edit flag and PC
@@ -199,13 +200,9 @@ Public Class frmImage
         Cursor.Current = Cursors.WaitCursor
 
 
-        Dim intWidth As Integer
-
-        intWidth = Screen.PrimaryScreen.Bounds.Width
-
         ' Screens at least 1680 pixels wide get a 14-point font.
-        If intWidth >= 1680 Then
-            Me.Font = New System.Drawing.Font(Me.Font.Name, Single.Parse("14"))
+        If Screen.PrimaryScreen.Bounds.Width >= 1680 Then
+            Me.Font = New System.Drawing.Font(Me.Font.Name, 14)
         End If
 
         Try
@@ -213,13 +210,9 @@ Public Class frmImage
             Dim SqlCnn As New System.Data.SqlServerCe.SqlCeConnection
             Dim SqlCmd As System.Data.SqlServerCe.SqlCeCommand
             Dim SqlReader As System.Data.SqlServerCe.SqlCeDataReader
-            Dim StrPath As String
             Dim li As ListViewItem
-            Dim inti As Integer
 
-            StrPath = System.IO.Path.GetFullPath("./Database1.sdf")
-
-            SqlCnn.ConnectionString = "Data Source=" & StrPath & ";"
+            SqlCnn.ConnectionString = "Data Source=" & System.IO.Path.GetFullPath("./Database1.sdf") & ";"
             SqlCnn.Open()
 
             SqlCmd = New System.Data.SqlServerCe.SqlCeCommand("SELECT * FROM ImageData WHERE XCompany=@company ORDER BY XName", SqlCnn)
@@ -229,7 +222,6 @@ Public Class frmImage
 
             SqlReader = SqlCmd.ExecuteReader()
 
-            inti = 0
             Do While SqlReader.Read()
                 li = New ListViewItem()
                 ' Column 0 holds XAutono, 1 XName, 2 XImage and 3 XNo. Only the name column is
@@ -240,7 +232,6 @@ Public Class frmImage
                 li.SubItems.Add(SqlReader.GetString(1))
                 li.ToolTipText = SqlReader.GetString(2)
                 Me.ListView1.Items.Add(li)
-                inti += 1
             Loop
 
             SqlCnn.Close()
@@ -360,12 +351,12 @@ Public Class frmImage
 
             Dim SqlCmd As System.Data.SqlServerCe.SqlCeCommand
             Dim SqlReader As System.Data.SqlServerCe.SqlCeDataReader
-            Dim StrPath As String
+            Dim strDBPath As String
             Dim li As ListViewItem
 
-            StrPath = System.IO.Path.GetFullPath("./Database1.sdf")
+            strDBPath = System.IO.Path.GetFullPath("./Database1.sdf")
 
-            SqlCnn.ConnectionString = "Data Source=" & StrPath & ";"
+            SqlCnn.ConnectionString = "Data Source=" & strDBPath & ";"
             SqlCnn.Open()
             If intfrmMain2ACheck = 1 Then
                 SqlCmd = New System.Data.SqlServerCe.SqlCeCommand("SELECT * FROM ImageData WHERE XCompany=@company AND XName=@name", SqlCnn)
@@ -408,7 +399,7 @@ Public Class frmImage
 
             SqlCnn.Close()
 
-            SqlCnn.ConnectionString = "Data Source=" & StrPath & ";"
+            SqlCnn.ConnectionString = "Data Source=" & strDBPath & ";"
             SqlCnn.Open()
 
             If intfrmMain2ACheck = 1 Then
@@ -439,7 +430,7 @@ Public Class frmImage
 
             SqlCnn.Close()
 
-            SqlCnn.ConnectionString = "Data Source=" & StrPath & ";"
+            SqlCnn.ConnectionString = "Data Source=" & strDBPath & ";"
             SqlCnn.Open()
 
             SqlCmd = New System.Data.SqlServerCe.SqlCeCommand("SELECT * FROM ImageData WHERE XCompany=@company ORDER BY XName", SqlCnn)
@@ -533,12 +524,12 @@ Public Class frmImage
 
             Dim SqlCmd As System.Data.SqlServerCe.SqlCeCommand
             Dim SqlReader As System.Data.SqlServerCe.SqlCeDataReader
-            Dim StrPath As String
+            Dim strDBPath As String
             Dim li As ListViewItem
 
-            StrPath = System.IO.Path.GetFullPath("./Database1.sdf")
+            strDBPath = System.IO.Path.GetFullPath("./Database1.sdf")
 
-            SqlCnn.ConnectionString = "Data Source=" & StrPath & ";"
+            SqlCnn.ConnectionString = "Data Source=" & strDBPath & ";"
             SqlCnn.Open()
 
             ' The duplicate check runs only when the name changed, so keeping the current name
@@ -583,7 +574,7 @@ Public Class frmImage
 
             SqlCnn.Close()
 
-            SqlCnn.ConnectionString = "Data Source=" & StrPath & ";"
+            SqlCnn.ConnectionString = "Data Source=" & strDBPath & ";"
             SqlCnn.Open()
 
             SqlCmd = New System.Data.SqlServerCe.SqlCeCommand("SELECT * FROM ImageData WHERE XCompany=@company ORDER BY XName", SqlCnn)
@@ -665,30 +656,30 @@ Public Class frmImage
 
             Dim SqlCmd As System.Data.SqlServerCe.SqlCeCommand
             Dim SqlReader As System.Data.SqlServerCe.SqlCeDataReader
-            Dim StrPath As String
+            Dim strDBPath As String
             Dim inti As Integer
-            Dim strMsg As String
+            Dim msgResult As MsgBoxResult
             Dim li As ListViewItem
 
-            strMsg = Nothing
+            msgResult = Nothing
             If ListView1.SelectedItems.Count = 1 Then
-                strMsg = MsgBox(ListView1.SelectedItems(0).SubItems(1).Text & "を削除してもよろしいですか？", MsgBoxStyle.YesNo, "メッセージ")
+                msgResult = MsgBox(ListView1.SelectedItems(0).SubItems(1).Text & "を削除してもよろしいですか？", MsgBoxStyle.YesNo, "メッセージ")
             Else
-                strMsg = MsgBox("これらの" & ListView1.SelectedItems.Count & "個のレコードを削除してもよろしいですか？", MsgBoxStyle.YesNo, "メッセージ")
+                msgResult = MsgBox("これらの" & ListView1.SelectedItems.Count & "個のレコードを削除してもよろしいですか？", MsgBoxStyle.YesNo, "メッセージ")
             End If
 
             ' Only No leaves; Yes continues to the delete.
-            If strMsg = vbYes Then
-            ElseIf strMsg = vbNo Then
+            If msgResult = MsgBoxResult.Yes Then
+            ElseIf msgResult = MsgBoxResult.No Then
                 Cursor.Current = Cursors.Arrow
                 Exit Sub
             End If
 
-            StrPath = System.IO.Path.GetFullPath("./Database1.sdf")
+            strDBPath = System.IO.Path.GetFullPath("./Database1.sdf")
 
             SqlCnn = New System.Data.SqlServerCe.SqlCeConnection
 
-            SqlCnn.ConnectionString = "Data Source=" & StrPath & ";"
+            SqlCnn.ConnectionString = "Data Source=" & strDBPath & ";"
             SqlCnn.Open()
 
             inti = 1
@@ -705,7 +696,7 @@ Public Class frmImage
 
             SqlCnn.Close()
 
-            SqlCnn.ConnectionString = "Data Source=" & StrPath & ";"
+            SqlCnn.ConnectionString = "Data Source=" & strDBPath & ";"
             SqlCnn.Open()
 
             SqlCmd = New System.Data.SqlServerCe.SqlCeCommand("SELECT * FROM ImageData WHERE XCompany=@company ORDER BY XName", SqlCnn)
