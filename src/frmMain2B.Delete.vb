@@ -17,7 +17,7 @@ Partial Public Class frmMain2B
             Dim intOverdue As Integer
             Dim intY As Integer
             Dim intPartsCount As Integer
-            Dim result As MsgBoxResult
+            Dim msgResult As MsgBoxResult
             Dim LI As System.Windows.Forms.ListViewItem
 
             Dim dtToday As DateTime
@@ -26,13 +26,13 @@ Partial Public Class frmMain2B
             Dim intRCheck As Integer
 
             If ListView1.SelectedItems.Count = 1 Then
-                result = MsgBox(ListView1.SelectedItems(0).SubItems(2).Text & "を削除してもよろしいですか？", MsgBoxStyle.YesNo, "メッセージ")
+                msgResult = MsgBox(ListView1.SelectedItems(0).SubItems(2).Text & "を削除してもよろしいですか？", MsgBoxStyle.YesNo, "メッセージ")
             Else
-                result = MsgBox("これらの" & ListView1.SelectedItems.Count & "個のレコードを削除してもよろしいですか？", MsgBoxStyle.YesNo, "メッセージ")
+                msgResult = MsgBox("これらの" & ListView1.SelectedItems.Count & "個のレコードを削除してもよろしいですか？", MsgBoxStyle.YesNo, "メッセージ")
             End If
-            If result = MsgBoxResult.Yes Then
+            If msgResult = MsgBoxResult.Yes Then
 
-            ElseIf result = MsgBoxResult.No Then
+            ElseIf msgResult = MsgBoxResult.No Then
                 ReleaseEditLock()
                 Cursor.Current = Cursors.Arrow
                 Exit Sub
