@@ -20,14 +20,14 @@ Public Class frmInsert
         Try
             Dim sqlCom As System.Data.SqlServerCe.SqlCeCommand
             Dim sqlData As System.Data.SqlServerCe.SqlCeDataReader
-            Dim fName As String = System.IO.Path.GetFullPath("./Database1.sdf")
+            Dim strDBPath As String = System.IO.Path.GetFullPath("./Database1.sdf")
             If intInsertCheck = 1 Then
                 ' Orders the list by column 10 in the direction picked in the main window's combo
                 ' box; set before the rows are added.
                 X_frmMain.ListView1.ListViewItemSorter = New ListViewItemComparer(10, X_frmMain.ToolStripComboBox1.Text)
                 X_frmMain.ListView1.Items.Clear()
                 sqlConn.ConnectionString = _
-                "Data Source=" & fName & ";"
+                "Data Source=" & strDBPath & ";"
                 sqlConn.Open()
                 sqlCom = New System.Data.SqlServerCe.SqlCeCommand("SELECT * FROM CompanyData ORDER BY XCompanyS", sqlConn)
                 sqlData = sqlCom.ExecuteReader()
@@ -105,7 +105,7 @@ Public Class frmInsert
 
             ' Same connection object as the reload, reopened after the Close above.
             sqlConn.ConnectionString = _
-            "Data Source=" & fName & ";"
+            "Data Source=" & strDBPath & ";"
             sqlConn.Open()
             ' Runs whether or not a company was added, and resets the edit flag in the single row
             ' XNo='1'.
@@ -283,9 +283,8 @@ Public Class frmInsert
             Dim sqlConn As System.Data.SqlServerCe.SqlCeConnection _
                 = New System.Data.SqlServerCe.SqlCeConnection()
             Dim sqlCom As System.Data.SqlServerCe.SqlCeCommand
-            Dim fName As String = System.IO.Path.GetFullPath("./Database1.sdf")
             sqlConn.ConnectionString = _
-            "Data Source=" & fName & ";"
+            "Data Source=" & System.IO.Path.GetFullPath("./Database1.sdf") & ";"
             sqlConn.Open()
             ' XLink is not taken from the form; every new row gets the fixed value in the
             ' statement. Blank optional fields are stored as empty strings, which the reload shows
@@ -366,9 +365,8 @@ Public Class frmInsert
 
             Dim sqlData As System.Data.SqlServerCe.SqlCeDataReader
             Dim sqlCom As System.Data.SqlServerCe.SqlCeCommand
-            Dim fName As String = System.IO.Path.GetFullPath("./Database1.sdf")
             sqlConn.ConnectionString = _
-            "Data Source=" & fName & ";"
+            "Data Source=" & System.IO.Path.GetFullPath("./Database1.sdf") & ";"
             sqlConn.Open()
 
             sqlCom = New System.Data.SqlServerCe.SqlCeCommand("SELECT * FROM PostData WHERE XPostNo=@XPostNo", sqlConn)
