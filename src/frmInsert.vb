@@ -151,12 +151,10 @@ Public Class frmInsert
     End Sub
     Private Sub frmInsert_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
-        Dim intWidth As Integer
-        intWidth = Screen.PrimaryScreen.Bounds.Width ' 画面の幅を取得      
         ' Screens 1680 pixels wide or more get a 14 pt font; the form scales by font, so its
         ' controls grow with it.
-        If (intWidth >= 1680) Then
-            Me.Font = New Font(Me.Font.Name, Single.Parse("14")) ' フォントサイズ 14ptに設定
+        If (Screen.PrimaryScreen.Bounds.Width >= 1680) Then
+            Me.Font = New Font(Me.Font.Name, 14) ' フォントサイズ 14ptに設定
         End If
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Arrow
     End Sub
