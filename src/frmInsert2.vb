@@ -65,7 +65,7 @@ Public Class frmInsert2
         Try
             Dim cmd As SqlCeCommand
 
-            Dim strDBPass As String
+            Dim strDBPath As String
 
             Dim reader As SqlCeDataReader
             Dim reader2 As SqlCeDataReader
@@ -73,7 +73,7 @@ Public Class frmInsert2
             Dim Item1 As ListViewItem
 
             ' Relative path, so the database is taken from the current working directory.
-            strDBPass = System.IO.Path.GetFullPath("./Database1.sdf")
+            strDBPath = System.IO.Path.GetFullPath("./Database1.sdf")
 
             If intInsertCheck = 1 Then
 
@@ -84,7 +84,7 @@ Public Class frmInsert2
                 'リストを全て解除
                 X_frmMain2A.ListView1.Items.Clear()
 
-                myConnection.ConnectionString = "Data Source=" & strDBPass & ";"
+                myConnection.ConnectionString = "Data Source=" & strDBPath & ";"
 
                 myConnection.Open()
 
@@ -283,7 +283,7 @@ Public Class frmInsert2
             End If
 
             'データベース接続
-            myConnection.ConnectionString = "Data Source=" & strDBPass & ";"
+            myConnection.ConnectionString = "Data Source=" & strDBPath & ";"
             'データベース接続
             myConnection.Open()
 
@@ -483,12 +483,8 @@ Public Class frmInsert2
         Try
             Dim cmd As SqlCeCommand
 
-            Dim strDBPass As String
-
-            strDBPass = System.IO.Path.GetFullPath("./Database1.sdf")
-
             'データベース接続
-            myConnection.ConnectionString = "Data Source=" & strDBPass & ";"
+            myConnection.ConnectionString = "Data Source=" & System.IO.Path.GetFullPath("./Database1.sdf") & ";"
             'データベース接続
             myConnection.Open()
 
