@@ -336,13 +336,10 @@ Public Class frmInsert2
     Private Sub frmInsert2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Cursor.Current = Cursors.WaitCursor
 
-        ' Holds the screen width, despite the name. At 1680 pixels or wider, the form font becomes
-        ' 14 pt in the same face.
-        Dim intScreenSizeY As Integer = Screen.PrimaryScreen.Bounds.Width
+        ' On a screen 1680 pixels wide or wider, the form font becomes 14 pt in the same face.
+        If Screen.PrimaryScreen.Bounds.Width >= 1680 Then
 
-        If intScreenSizeY >= 1680 Then
-
-            Me.Font = New Font(Me.Font.Name, Single.Parse("14"))
+            Me.Font = New Font(Me.Font.Name, 14)
 
         End If
 
