@@ -53,7 +53,7 @@ Public Class frmInsert2
     End Class
     Dim TextFile As StreamWriter
     Dim intInsertCheck As Integer = 0
-    Dim intImageCheck As Integer = 0
+    Dim intImageFound As Integer = 0
 
     ''' <summary>
     ''' Reloads the parent list only when this form saved a row. It then always resets the edit lock
@@ -209,18 +209,18 @@ Public Class frmInsert2
 
                     ' Reset for each row. Every matching image row adds a subitem, and with no
                     ' match one blank is added instead, so the marker below still lands after it.
-                    intImageCheck = 0
+                    intImageFound = 0
 
                     While reader2.Read()
 
                         Item1.SubItems.Add(reader2.GetString(3))
 
-                        intImageCheck = 1
+                        intImageFound = 1
 
                     End While
                     reader2.Close()
 
-                    If intImageCheck = 0 Then
+                    If intImageFound = 0 Then
 
                         Item1.SubItems.Add("")
 
