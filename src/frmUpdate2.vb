@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Text
 Imports System.Data.SqlServerCe
 Imports System.Text.RegularExpressions
 
@@ -12,7 +11,6 @@ Public Class frmUpdate2
     Dim TextFile As StreamWriter
     Dim intUpdateCheck As Integer = 0
     Dim intImageCheck As Integer = 0
-    Dim intListviewIndex As Integer
 
     Private Sub frmUpdate2_FormClosed(sender As Object, e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
 
