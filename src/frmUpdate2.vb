@@ -22,10 +22,10 @@ Public Class frmUpdate2
             Dim sqlcmd2 As SqlCeCommand
             Dim sqldtr1 As SqlCeDataReader
             Dim sqldtr2 As SqlCeDataReader
-            Dim strfilename As String
+            Dim strDBPath As String
             Dim litem As ListViewItem
 
-            strfilename = Path.GetFullPath("./Database1.sdf")
+            strDBPath = Path.GetFullPath("./Database1.sdf")
 
             '変更
             If intUpdateCheck = 1 Then
@@ -36,7 +36,7 @@ Public Class frmUpdate2
                 X_frmMain2A.ListView1.ListViewItemSorter = New ListViewItemComparer(5, X_frmMain2A.ToolStripComboBox1.Text)
 
                 X_frmMain2A.ListView1.Items.Clear()
-                sqlcon1.ConnectionString = "Data Source=" & strfilename & ";"
+                sqlcon1.ConnectionString = "Data Source=" & strDBPath & ";"
                 sqlcon1.Open()
 
                 If intfrmMain2ACheck = 1 Then
@@ -179,7 +179,7 @@ Public Class frmUpdate2
 
             ' This runs on every close, changed or not, and clears the shared edit lock row (XNo
             ' '1'). When the refresh throws, the Catch clears it instead.
-            sqlcon1.ConnectionString = "Data Source=" & strfilename & ";"
+            sqlcon1.ConnectionString = "Data Source=" & strDBPath & ";"
             sqlcon1.Open()
 
             '編集チェック
@@ -373,11 +373,8 @@ Public Class frmUpdate2
         Try
             Dim sqlcmd1 As SqlCeCommand
             Dim sqlcon1 As SqlCeConnection = New SqlCeConnection
-            Dim strfilename As String
 
-            strfilename = Path.GetFullPath("./Database1.sdf")
-
-            sqlcon1.ConnectionString = "Data Source=" & strfilename & ";"
+            sqlcon1.ConnectionString = "Data Source=" & Path.GetFullPath("./Database1.sdf") & ";"
             sqlcon1.Open()
             sqlcmd1 = New SqlCeCommand("UPDATE PartsData SET XParts=@XParts,XDrawno=@XDrawno,XNumber1=@XNumber1,XNumber2=@XNumber2,XSave=@XSave,XDate=@XDate,XNote=@XNote WHERE XAutono=@XAutono", sqlcon1)
             sqlcmd1.Parameters.AddWithValue("@XParts", Me.TextBox1.Text.Trim)
