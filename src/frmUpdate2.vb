@@ -218,12 +218,10 @@ Public Class frmUpdate2
 
         Cursor.Current = Cursors.WaitCursor
 
-        Dim intResolution As Integer = Screen.PrimaryScreen.Bounds.Width
-
-        If intResolution >= 1680 Then
+        If Screen.PrimaryScreen.Bounds.Width >= 1680 Then
             ' On screens 1680 px wide or more, the font goes to 14 pt, and the Font AutoScaleMode
             ' scales the layout with it.
-            Me.Font = New Font(Me.Font.Name, Single.Parse("14"))
+            Me.Font = New Font(Me.Font.Name, 14)
         End If
 
         Try
