@@ -10,7 +10,7 @@ Public Class frmUpdate2
 
     Dim TextFile As StreamWriter
     Dim intUpdateCheck As Integer = 0
-    Dim intImageCheck As Integer = 0
+    Dim intImageFound As Integer = 0
 
     Private Sub frmUpdate2_FormClosed(sender As Object, e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
 
@@ -130,15 +130,15 @@ Public Class frmUpdate2
                     End If
 
                     sqldtr2 = sqlcmd2.ExecuteReader
-                    intImageCheck = 0
+                    intImageFound = 0
 
                     Do While sqldtr2.Read()
                         litem.SubItems.Add(sqldtr2.GetString(3))    '画像
-                        intImageCheck = 1
+                        intImageFound = 1
                     Loop
                     sqldtr2.Close()
 
-                    If intImageCheck = 0 Then
+                    If intImageFound = 0 Then
                         litem.SubItems.Add("")
                     End If
 
