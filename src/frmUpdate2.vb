@@ -257,26 +257,26 @@ Public Class frmUpdate2
 
     Private Sub TextBox3_DoubleClick(sender As Object, e As System.EventArgs) Handles TextBox3.DoubleClick
 
-        Dim frmDentaku1 As New frmDentaku
+        Dim frmDentaku As New frmDentaku
 
         ' The globals are set before the modal ShowDialog. TextBox3 uses 1 and TextBox4 uses 2.
         strDentaku1Check = "frmUpdate2"
         intDentaku2Check = 1
         X_frmUpdate2 = Me
-        frmDentaku1.ShowDialog()
-        frmDentaku1.Dispose()
+        frmDentaku.ShowDialog()
+        frmDentaku.Dispose()
 
     End Sub
 
     Private Sub TextBox4_DoubleClick(sender As Object, e As System.EventArgs) Handles TextBox4.DoubleClick
 
-        Dim frmDentaku1 As New frmDentaku
+        Dim frmDentaku As New frmDentaku
 
         strDentaku1Check = "frmUpdate2"
         intDentaku2Check = 2
         X_frmUpdate2 = Me
-        frmDentaku1.ShowDialog()
-        frmDentaku1.Dispose()
+        frmDentaku.ShowDialog()
+        frmDentaku.Dispose()
 
     End Sub
 
