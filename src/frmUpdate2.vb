@@ -284,7 +284,7 @@ Public Class frmUpdate2
 
         ' Enter moves focus to the next tab stop, and Handled stops the key from being processed
         ' further.
-        If e.KeyChar = CChar(ChrW(Keys.Enter)) Then
+        If e.KeyChar = ChrW(Keys.Enter) Then
             Me.SelectNextControl(CType(sender, Control), True, True, True, True)
             e.Handled = True
         End If
@@ -293,7 +293,7 @@ Public Class frmUpdate2
 
     Private Sub TextBox2_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox2.KeyPress
 
-        If e.KeyChar = CChar(ChrW(Keys.Enter)) Then
+        If e.KeyChar = ChrW(Keys.Enter) Then
             Me.SelectNextControl(CType(sender, Control), True, True, True, True)
             e.Handled = True
         End If
@@ -302,7 +302,7 @@ Public Class frmUpdate2
 
     Private Sub TextBox3_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox3.KeyPress
 
-        If e.KeyChar = CChar(ChrW(Keys.Enter)) Then
+        If e.KeyChar = ChrW(Keys.Enter) Then
             Me.SelectNextControl(CType(sender, Control), True, True, True, True)
             e.Handled = True
         End If
@@ -311,7 +311,7 @@ Public Class frmUpdate2
 
     Private Sub TextBox4_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox4.KeyPress
 
-        If e.KeyChar = CChar(ChrW(Keys.Enter)) Then
+        If e.KeyChar = ChrW(Keys.Enter) Then
             Me.SelectNextControl(CType(sender, Control), True, True, True, True)
             e.Handled = True
         End If
@@ -320,7 +320,7 @@ Public Class frmUpdate2
 
     Private Sub TextBox5_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox5.KeyPress
 
-        If e.KeyChar = CChar(ChrW(Keys.Enter)) Then
+        If e.KeyChar = ChrW(Keys.Enter) Then
             Me.SelectNextControl(CType(sender, Control), True, True, True, True)
             e.Handled = True
         End If
@@ -329,7 +329,7 @@ Public Class frmUpdate2
 
     Private Sub TextBox6_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs)
 
-        If e.KeyChar = CChar(ChrW(Keys.Enter)) Then
+        If e.KeyChar = ChrW(Keys.Enter) Then
             Me.SelectNextControl(CType(sender, Control), True, True, True, True)
             e.Handled = True
         End If
