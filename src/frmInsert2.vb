@@ -53,7 +53,7 @@ Public Class frmInsert2
     End Class
     Dim TextFile As StreamWriter
     Dim intInsertCheck As Integer = 0
-    Dim intImageCheck As Integer = 0
+    Dim intImageFound As Integer = 0
 
     ''' <summary>
     ''' Reloads the parent list only when this form saved a row. It then always resets the edit lock
@@ -65,7 +65,7 @@ Public Class frmInsert2
         Try
             Dim cmd As SqlCeCommand
 
-            Dim strDBPass As String
+            Dim strDBPath As String
 
             Dim reader As SqlCeDataReader
             Dim reader2 As SqlCeDataReader
@@ -73,7 +73,7 @@ Public Class frmInsert2
             Dim Item1 As ListViewItem
 
             ' Relative path, so the database is taken from the current working directory.
-            strDBPass = System.IO.Path.GetFullPath("./Database1.sdf")
+            strDBPath = System.IO.Path.GetFullPath("./Database1.sdf")
 
             If intInsertCheck = 1 Then
 
@@ -84,7 +84,7 @@ Public Class frmInsert2
                 'リストを全て解除
                 X_frmMain2A.ListView1.Items.Clear()
 
-                myConnection.ConnectionString = "Data Source=" & strDBPass & ";"
+                myConnection.ConnectionString = "Data Source=" & strDBPath & ";"
 
                 myConnection.Open()
 
@@ -209,18 +209,18 @@ Public Class frmInsert2
 
                     ' Reset for each row. Every matching image row adds a subitem, and with no
                     ' match one blank is added instead, so the marker below still lands after it.
-                    intImageCheck = 0
+                    intImageFound = 0
 
                     While reader2.Read()
 
                         Item1.SubItems.Add(reader2.GetString(3))
 
-                        intImageCheck = 1
+                        intImageFound = 1
 
                     End While
                     reader2.Close()
 
-                    If intImageCheck = 0 Then
+                    If intImageFound = 0 Then
 
                         Item1.SubItems.Add("")
 
@@ -283,7 +283,7 @@ Public Class frmInsert2
             End If
 
             'データベース接続
-            myConnection.ConnectionString = "Data Source=" & strDBPass & ";"
+            myConnection.ConnectionString = "Data Source=" & strDBPath & ";"
             'データベース接続
             myConnection.Open()
 
@@ -336,13 +336,10 @@ Public Class frmInsert2
     Private Sub frmInsert2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Cursor.Current = Cursors.WaitCursor
 
-        ' Holds the screen width, despite the name. At 1680 pixels or wider, the form font becomes
-        ' 14 pt in the same face.
-        Dim intScreenSizeY As Integer = Screen.PrimaryScreen.Bounds.Width
+        ' On a screen 1680 pixels wide or wider, the form font becomes 14 pt in the same face.
+        If Screen.PrimaryScreen.Bounds.Width >= 1680 Then
 
-        If intScreenSizeY >= 1680 Then
-
-            Me.Font = New Font(Me.Font.Name, Single.Parse("14"))
+            Me.Font = New Font(Me.Font.Name, 14)
 
         End If
 
@@ -483,12 +480,8 @@ Public Class frmInsert2
         Try
             Dim cmd As SqlCeCommand
 
-            Dim strDBPass As String
-
-            strDBPass = System.IO.Path.GetFullPath("./Database1.sdf")
-
             'データベース接続
-            myConnection.ConnectionString = "Data Source=" & strDBPass & ";"
+            myConnection.ConnectionString = "Data Source=" & System.IO.Path.GetFullPath("./Database1.sdf") & ";"
             'データベース接続
             myConnection.Open()
 

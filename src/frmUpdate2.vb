@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Text
 Imports System.Data.SqlServerCe
 Imports System.Text.RegularExpressions
 
@@ -11,8 +10,7 @@ Public Class frmUpdate2
 
     Dim TextFile As StreamWriter
     Dim intUpdateCheck As Integer = 0
-    Dim intImageCheck As Integer = 0
-    Dim intListviewIndex As Integer
+    Dim intImageFound As Integer = 0
 
     Private Sub frmUpdate2_FormClosed(sender As Object, e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
 
@@ -24,10 +22,10 @@ Public Class frmUpdate2
             Dim sqlcmd2 As SqlCeCommand
             Dim sqldtr1 As SqlCeDataReader
             Dim sqldtr2 As SqlCeDataReader
-            Dim strfilename As String
+            Dim strDBPath As String
             Dim litem As ListViewItem
 
-            strfilename = Path.GetFullPath("./Database1.sdf")
+            strDBPath = Path.GetFullPath("./Database1.sdf")
 
             '変更
             If intUpdateCheck = 1 Then
@@ -38,7 +36,7 @@ Public Class frmUpdate2
                 X_frmMain2A.ListView1.ListViewItemSorter = New ListViewItemComparer(5, X_frmMain2A.ToolStripComboBox1.Text)
 
                 X_frmMain2A.ListView1.Items.Clear()
-                sqlcon1.ConnectionString = "Data Source=" & strfilename & ";"
+                sqlcon1.ConnectionString = "Data Source=" & strDBPath & ";"
                 sqlcon1.Open()
 
                 If intfrmMain2ACheck = 1 Then
@@ -132,15 +130,15 @@ Public Class frmUpdate2
                     End If
 
                     sqldtr2 = sqlcmd2.ExecuteReader
-                    intImageCheck = 0
+                    intImageFound = 0
 
                     Do While sqldtr2.Read()
                         litem.SubItems.Add(sqldtr2.GetString(3))    '画像
-                        intImageCheck = 1
+                        intImageFound = 1
                     Loop
                     sqldtr2.Close()
 
-                    If intImageCheck = 0 Then
+                    If intImageFound = 0 Then
                         litem.SubItems.Add("")
                     End If
 
@@ -181,7 +179,7 @@ Public Class frmUpdate2
 
             ' This runs on every close, changed or not, and clears the shared edit lock row (XNo
             ' '1'). When the refresh throws, the Catch clears it instead.
-            sqlcon1.ConnectionString = "Data Source=" & strfilename & ";"
+            sqlcon1.ConnectionString = "Data Source=" & strDBPath & ";"
             sqlcon1.Open()
 
             '編集チェック
@@ -220,12 +218,10 @@ Public Class frmUpdate2
 
         Cursor.Current = Cursors.WaitCursor
 
-        Dim intResolution As Integer = Screen.PrimaryScreen.Bounds.Width
-
-        If intResolution >= 1680 Then
+        If Screen.PrimaryScreen.Bounds.Width >= 1680 Then
             ' On screens 1680 px wide or more, the font goes to 14 pt, and the Font AutoScaleMode
             ' scales the layout with it.
-            Me.Font = New Font(Me.Font.Name, Single.Parse("14"))
+            Me.Font = New Font(Me.Font.Name, 14)
         End If
 
         Try
@@ -261,26 +257,26 @@ Public Class frmUpdate2
 
     Private Sub TextBox3_DoubleClick(sender As Object, e As System.EventArgs) Handles TextBox3.DoubleClick
 
-        Dim frmDentaku1 As New frmDentaku
+        Dim frmDentaku As New frmDentaku
 
         ' The globals are set before the modal ShowDialog. TextBox3 uses 1 and TextBox4 uses 2.
         strDentaku1Check = "frmUpdate2"
         intDentaku2Check = 1
         X_frmUpdate2 = Me
-        frmDentaku1.ShowDialog()
-        frmDentaku1.Dispose()
+        frmDentaku.ShowDialog()
+        frmDentaku.Dispose()
 
     End Sub
 
     Private Sub TextBox4_DoubleClick(sender As Object, e As System.EventArgs) Handles TextBox4.DoubleClick
 
-        Dim frmDentaku1 As New frmDentaku
+        Dim frmDentaku As New frmDentaku
 
         strDentaku1Check = "frmUpdate2"
         intDentaku2Check = 2
         X_frmUpdate2 = Me
-        frmDentaku1.ShowDialog()
-        frmDentaku1.Dispose()
+        frmDentaku.ShowDialog()
+        frmDentaku.Dispose()
 
     End Sub
 
@@ -288,7 +284,7 @@ Public Class frmUpdate2
 
         ' Enter moves focus to the next tab stop, and Handled stops the key from being processed
         ' further.
-        If e.KeyChar = CChar(ChrW(Keys.Enter)) Then
+        If e.KeyChar = ChrW(Keys.Enter) Then
             Me.SelectNextControl(CType(sender, Control), True, True, True, True)
             e.Handled = True
         End If
@@ -297,7 +293,7 @@ Public Class frmUpdate2
 
     Private Sub TextBox2_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox2.KeyPress
 
-        If e.KeyChar = CChar(ChrW(Keys.Enter)) Then
+        If e.KeyChar = ChrW(Keys.Enter) Then
             Me.SelectNextControl(CType(sender, Control), True, True, True, True)
             e.Handled = True
         End If
@@ -306,7 +302,7 @@ Public Class frmUpdate2
 
     Private Sub TextBox3_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox3.KeyPress
 
-        If e.KeyChar = CChar(ChrW(Keys.Enter)) Then
+        If e.KeyChar = ChrW(Keys.Enter) Then
             Me.SelectNextControl(CType(sender, Control), True, True, True, True)
             e.Handled = True
         End If
@@ -315,7 +311,7 @@ Public Class frmUpdate2
 
     Private Sub TextBox4_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox4.KeyPress
 
-        If e.KeyChar = CChar(ChrW(Keys.Enter)) Then
+        If e.KeyChar = ChrW(Keys.Enter) Then
             Me.SelectNextControl(CType(sender, Control), True, True, True, True)
             e.Handled = True
         End If
@@ -324,7 +320,7 @@ Public Class frmUpdate2
 
     Private Sub TextBox5_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox5.KeyPress
 
-        If e.KeyChar = CChar(ChrW(Keys.Enter)) Then
+        If e.KeyChar = ChrW(Keys.Enter) Then
             Me.SelectNextControl(CType(sender, Control), True, True, True, True)
             e.Handled = True
         End If
@@ -333,7 +329,7 @@ Public Class frmUpdate2
 
     Private Sub TextBox6_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs)
 
-        If e.KeyChar = CChar(ChrW(Keys.Enter)) Then
+        If e.KeyChar = ChrW(Keys.Enter) Then
             Me.SelectNextControl(CType(sender, Control), True, True, True, True)
             e.Handled = True
         End If
@@ -375,11 +371,8 @@ Public Class frmUpdate2
         Try
             Dim sqlcmd1 As SqlCeCommand
             Dim sqlcon1 As SqlCeConnection = New SqlCeConnection
-            Dim strfilename As String
 
-            strfilename = Path.GetFullPath("./Database1.sdf")
-
-            sqlcon1.ConnectionString = "Data Source=" & strfilename & ";"
+            sqlcon1.ConnectionString = "Data Source=" & Path.GetFullPath("./Database1.sdf") & ";"
             sqlcon1.Open()
             sqlcmd1 = New SqlCeCommand("UPDATE PartsData SET XParts=@XParts,XDrawno=@XDrawno,XNumber1=@XNumber1,XNumber2=@XNumber2,XSave=@XSave,XDate=@XDate,XNote=@XNote WHERE XAutono=@XAutono", sqlcon1)
             sqlcmd1.Parameters.AddWithValue("@XParts", Me.TextBox1.Text.Trim)
