@@ -23,7 +23,6 @@ Public Class frmUpdate3_2
             Dim strConSQL As String                   'Data Source
             Dim intI2 As Integer
             Dim intko As Integer
-            Dim intListViewFlg As Integer
             ' GetFullPath resolves "./Database1.sdf" against the process's current directory, so
             ' the file is found beside the exe only while that is the working directory.
             strConSQL = Path.GetFullPath("./Database1.sdf")                  'exeのあるフォルダからの相対パス
@@ -34,7 +33,6 @@ Public Class frmUpdate3_2
                 Dim item As ListViewItem
                 Dim intNouki2 As Integer
                 Dim intNouki As Integer
-                Dim strNouki As String
                 ' Column 4 is the delivery date text from reader column 3. The sorter is set
                 ' before items are added, so the list keeps this order. ToolStripComboBox1 text
                 ' "昇順" gives ascending, and any other text gives descending.
@@ -67,10 +65,8 @@ Public Class frmUpdate3_2
                         End If
                     End If
                     oSqlDataRd = oSqlCmd.ExecuteReader()
-                    intListViewFlg = 0
                     intNouki = 0
                     intNouki2 = 0
-                    strNouki = Nothing
                     While oSqlDataRd.Read()
                         item = New ListViewItem
                         If oSqlDataRd.IsDBNull(11) = True Then
@@ -394,10 +390,8 @@ Public Class frmUpdate3_2
                         End If
                     End If
                     oSqlDataRd = oSqlCmd.ExecuteReader()
-                    intListViewFlg = 0
                     intNouki = 0
                     intNouki2 = 0
-                    strNouki = Nothing
                     While oSqlDataRd.Read()
                         intko = 0
                         ' Keeps a row when its date text equals ToolStripComboBox3 exactly, or
