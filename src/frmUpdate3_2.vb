@@ -31,8 +31,8 @@ Public Class frmUpdate3_2
             If intUpdateCheck = 1 Then
 #Region "Update"
                 Dim item As ListViewItem
-                Dim intNouki2 As Integer
-                Dim intNouki As Integer
+                Dim intDueSoon As Integer
+                Dim intOverdue As Integer
                 ' Column 4 is the delivery date text from reader column 3. The sorter is set
                 ' before items are added, so the list keeps this order. ToolStripComboBox1 text
                 ' "昇順" gives ascending, and any other text gives descending.
@@ -65,8 +65,8 @@ Public Class frmUpdate3_2
                         End If
                     End If
                     oSqlDataRd = oSqlCmd.ExecuteReader()
-                    intNouki = 0
-                    intNouki2 = 0
+                    intOverdue = 0
+                    intDueSoon = 0
                     While oSqlDataRd.Read()
                         item = New ListViewItem
                         If oSqlDataRd.IsDBNull(11) = True Then
@@ -103,13 +103,13 @@ Public Class frmUpdate3_2
                                 If oSqlDataRd.IsDBNull(11) = True OrElse oSqlDataRd.GetString(11) <> "完納" Then
                                     item.BackColor = Color.Yellow
                                     X_frmMain2B.納期印刷2日前YToolStripMenuItem.Enabled = True
-                                    intNouki2 = 1
+                                    intDueSoon = 1
                                 End If
                             ElseIf oSqlDataRd.GetString(3) <= dPrev1Day.Year & dPrev1Day.Month.ToString.PadLeft(2, "0"c) & dPrev1Day.Day.ToString.PadLeft(2, "0"c) Then
                                 If oSqlDataRd.IsDBNull(11) = True OrElse oSqlDataRd.GetString(11) <> "完納" Then
                                     item.BackColor = Color.Red
                                     X_frmMain2B.納期印刷納期切れRToolStripMenuItem.Enabled = True
-                                    intNouki = 1
+                                    intOverdue = 1
                                 End If
                             End If
                         End If
@@ -353,17 +353,17 @@ Public Class frmUpdate3_2
                     ' These flags reset the print items from the whole list, overriding the
                     ' per-row enables. The combined overdue-and-due-soon item needs both kinds
                     ' present.
-                    If intNouki = 1 Then
+                    If intOverdue = 1 Then
                         X_frmMain2B.納期印刷納期切れRToolStripMenuItem.Enabled = True
                     Else
                         X_frmMain2B.納期印刷納期切れRToolStripMenuItem.Enabled = False
                     End If
-                    If intNouki2 = 1 Then
+                    If intDueSoon = 1 Then
                         X_frmMain2B.納期印刷2日前YToolStripMenuItem.Enabled = True
                     Else
                         X_frmMain2B.納期印刷2日前YToolStripMenuItem.Enabled = False
                     End If
-                    If intNouki = 1 And intNouki2 = 1 Then
+                    If intOverdue = 1 And intDueSoon = 1 Then
                         X_frmMain2B.納期印刷納期切れ2日前ToolStripMenuItem.Enabled = True
                     Else
                         X_frmMain2B.納期印刷納期切れ2日前ToolStripMenuItem.Enabled = False
@@ -390,8 +390,8 @@ Public Class frmUpdate3_2
                         End If
                     End If
                     oSqlDataRd = oSqlCmd.ExecuteReader()
-                    intNouki = 0
-                    intNouki2 = 0
+                    intOverdue = 0
+                    intDueSoon = 0
                     While oSqlDataRd.Read()
                         intko = 0
                         ' Keeps a row when its date text equals ToolStripComboBox3 exactly, or
@@ -439,13 +439,13 @@ Public Class frmUpdate3_2
                                     If oSqlDataRd.IsDBNull(11) = True OrElse oSqlDataRd.GetString(11) <> "完納" Then
                                         item.BackColor = Color.Yellow
                                         X_frmMain2B.納期印刷2日前YToolStripMenuItem.Enabled = True
-                                        intNouki2 = 1
+                                        intDueSoon = 1
                                     End If
                                 ElseIf oSqlDataRd.GetString(3) <= dPrev1Day.Year & dPrev1Day.Month.ToString.PadLeft(2, "0"c) & dPrev1Day.Day.ToString.PadLeft(2, "0"c) Then
                                     If oSqlDataRd.IsDBNull(11) = True OrElse oSqlDataRd.GetString(11) <> "完納" Then
                                         item.BackColor = Color.Red
                                         X_frmMain2B.納期印刷納期切れRToolStripMenuItem.Enabled = True
-                                        intNouki = 1
+                                        intOverdue = 1
                                     End If
                                 End If
                             End If
@@ -659,17 +659,17 @@ Public Class frmUpdate3_2
                     Else
                         X_frmMain2B.納期印刷PToolStripMenuItem.Enabled = False
                     End If
-                    If intNouki = 1 Then
+                    If intOverdue = 1 Then
                         X_frmMain2B.納期印刷納期切れRToolStripMenuItem.Enabled = True
                     Else
                         X_frmMain2B.納期印刷納期切れRToolStripMenuItem.Enabled = False
                     End If
-                    If intNouki2 = 1 Then
+                    If intDueSoon = 1 Then
                         X_frmMain2B.納期印刷2日前YToolStripMenuItem.Enabled = True
                     Else
                         X_frmMain2B.納期印刷2日前YToolStripMenuItem.Enabled = False
                     End If
-                    If intNouki = 1 And intNouki2 = 1 Then
+                    If intOverdue = 1 And intDueSoon = 1 Then
                         X_frmMain2B.納期印刷納期切れ2日前ToolStripMenuItem.Enabled = True
                     Else
                         X_frmMain2B.納期印刷納期切れ2日前ToolStripMenuItem.Enabled = False
