@@ -89,12 +89,11 @@ Public Class frmUpdate3_2
                             item.SubItems.Add("")
                         Else
                             item.SubItems.Add(oSqlDataRd.GetString(3))
-                            ' Only the Year, Month and Day parts are used. Parsing DateTime.Now
-                            ' goes through the current culture's text and gives the current local
-                            ' time again. dPrev1Day is today as well.
-                            Dim dPrev1Day As DateTime = DateTime.Parse(DateTime.Now)                                      '現在の時刻を取得する
-                            Dim d1Day As DateTime = DateTime.Parse(DateTime.Now)                                      '現在の時刻を取得する
-                            Dim d2Day As DateTime = DateTime.Parse(DateTime.Now).AddDays(1)
+                            ' Only the Year, Month and Day parts are used. dPrev1Day is today as
+                            ' well.
+                            Dim dPrev1Day As DateTime = DateTime.Now                                      '現在の時刻を取得する
+                            Dim d1Day As DateTime = DateTime.Now                                      '現在の時刻を取得する
+                            Dim d2Day As DateTime = DateTime.Now.AddDays(1)
                             ' Dates are compared as yyyyMMdd text. Padding month and day to two
                             ' digits keeps it 8 characters, so equality works and text order
                             ' follows calendar order. Rows not yet 完納 that are due today or
@@ -432,9 +431,9 @@ Public Class frmUpdate3_2
                                 item.SubItems.Add("")
                             Else
                                 item.SubItems.Add(oSqlDataRd.GetString(3))
-                                Dim dPrev1Day As DateTime = DateTime.Parse(DateTime.Now)                                      '現在の時刻を取得する
-                                Dim d1Day As DateTime = DateTime.Parse(DateTime.Now)                                      '現在の時刻を取得する
-                                Dim d2Day As DateTime = DateTime.Parse(DateTime.Now).AddDays(1)
+                                Dim dPrev1Day As DateTime = DateTime.Now                                      '現在の時刻を取得する
+                                Dim d1Day As DateTime = DateTime.Now                                      '現在の時刻を取得する
+                                Dim d2Day As DateTime = DateTime.Now.AddDays(1)
                                 If oSqlDataRd.GetString(3) = d1Day.Year & d1Day.Month.ToString.PadLeft(2, "0"c) & d1Day.Day.ToString.PadLeft(2, "0"c) Or oSqlDataRd.GetString(3) = d2Day.Year & d2Day.Month.ToString.PadLeft(2, "0"c) & d2Day.Day.ToString.PadLeft(2, "0"c) Then
                                     If oSqlDataRd.IsDBNull(11) = True OrElse oSqlDataRd.GetString(11) <> "完納" Then
                                         item.BackColor = Color.Yellow
@@ -716,7 +715,7 @@ Public Class frmUpdate3_2
         Dim intScreen As Integer = System.Windows.Forms.Screen.PrimaryScreen.Bounds.Width
         If intScreen >= 1680 Then
             ' Screens 1680 pixels wide or wider get a 14-point font in the same face.
-            Me.Font = New Font(Me.Font.Name, Single.Parse("14"))           '初期値14
+            Me.Font = New Font(Me.Font.Name, 14)           '初期値14
         End If
         ' Index 0 is 未納. Setting it raises SelectedIndexChanged, which disables the date inputs
         ' and checks RadioButton4 before the date defaults are filled.
