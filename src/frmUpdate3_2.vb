@@ -89,22 +89,20 @@ Public Class frmUpdate3_2
                             item.SubItems.Add("")
                         Else
                             item.SubItems.Add(oSqlDataRd.GetString(3))
-                            ' Only the Year, Month and Day parts are used. dPrev1Day is today as
-                            ' well.
-                            Dim dPrev1Day As DateTime = DateTime.Now                                      '現在の時刻を取得する
-                            Dim d1Day As DateTime = DateTime.Now                                      '現在の時刻を取得する
-                            Dim d2Day As DateTime = DateTime.Now.AddDays(1)
+                            ' Only the Year, Month and Day parts are used.
+                            Dim dtToday As DateTime = DateTime.Now                                      '現在の時刻を取得する
+                            Dim dtTomorrow As DateTime = DateTime.Now.AddDays(1)
                             ' Dates are compared as yyyyMMdd text. Padding month and day to two
                             ' digits keeps it 8 characters, so equality works and text order
                             ' follows calendar order. Rows not yet 完納 that are due today or
                             ' tomorrow turn Yellow.
-                            If oSqlDataRd.GetString(3) = d1Day.Year & d1Day.Month.ToString.PadLeft(2, "0"c) & d1Day.Day.ToString.PadLeft(2, "0"c) Or oSqlDataRd.GetString(3) = d2Day.Year & d2Day.Month.ToString.PadLeft(2, "0"c) & d2Day.Day.ToString.PadLeft(2, "0"c) Then
+                            If oSqlDataRd.GetString(3) = dtToday.Year & dtToday.Month.ToString.PadLeft(2, "0"c) & dtToday.Day.ToString.PadLeft(2, "0"c) Or oSqlDataRd.GetString(3) = dtTomorrow.Year & dtTomorrow.Month.ToString.PadLeft(2, "0"c) & dtTomorrow.Day.ToString.PadLeft(2, "0"c) Then
                                 If oSqlDataRd.IsDBNull(11) = True OrElse oSqlDataRd.GetString(11) <> "完納" Then
                                     item.BackColor = Color.Yellow
                                     X_frmMain2B.納期印刷2日前YToolStripMenuItem.Enabled = True
                                     intDueSoon = 1
                                 End If
-                            ElseIf oSqlDataRd.GetString(3) <= dPrev1Day.Year & dPrev1Day.Month.ToString.PadLeft(2, "0"c) & dPrev1Day.Day.ToString.PadLeft(2, "0"c) Then
+                            ElseIf oSqlDataRd.GetString(3) <= dtToday.Year & dtToday.Month.ToString.PadLeft(2, "0"c) & dtToday.Day.ToString.PadLeft(2, "0"c) Then
                                 If oSqlDataRd.IsDBNull(11) = True OrElse oSqlDataRd.GetString(11) <> "完納" Then
                                     item.BackColor = Color.Red
                                     X_frmMain2B.納期印刷納期切れRToolStripMenuItem.Enabled = True
@@ -431,16 +429,15 @@ Public Class frmUpdate3_2
                                 item.SubItems.Add("")
                             Else
                                 item.SubItems.Add(oSqlDataRd.GetString(3))
-                                Dim dPrev1Day As DateTime = DateTime.Now                                      '現在の時刻を取得する
-                                Dim d1Day As DateTime = DateTime.Now                                      '現在の時刻を取得する
-                                Dim d2Day As DateTime = DateTime.Now.AddDays(1)
-                                If oSqlDataRd.GetString(3) = d1Day.Year & d1Day.Month.ToString.PadLeft(2, "0"c) & d1Day.Day.ToString.PadLeft(2, "0"c) Or oSqlDataRd.GetString(3) = d2Day.Year & d2Day.Month.ToString.PadLeft(2, "0"c) & d2Day.Day.ToString.PadLeft(2, "0"c) Then
+                                Dim dtToday As DateTime = DateTime.Now                                      '現在の時刻を取得する
+                                Dim dtTomorrow As DateTime = DateTime.Now.AddDays(1)
+                                If oSqlDataRd.GetString(3) = dtToday.Year & dtToday.Month.ToString.PadLeft(2, "0"c) & dtToday.Day.ToString.PadLeft(2, "0"c) Or oSqlDataRd.GetString(3) = dtTomorrow.Year & dtTomorrow.Month.ToString.PadLeft(2, "0"c) & dtTomorrow.Day.ToString.PadLeft(2, "0"c) Then
                                     If oSqlDataRd.IsDBNull(11) = True OrElse oSqlDataRd.GetString(11) <> "完納" Then
                                         item.BackColor = Color.Yellow
                                         X_frmMain2B.納期印刷2日前YToolStripMenuItem.Enabled = True
                                         intDueSoon = 1
                                     End If
-                                ElseIf oSqlDataRd.GetString(3) <= dPrev1Day.Year & dPrev1Day.Month.ToString.PadLeft(2, "0"c) & dPrev1Day.Day.ToString.PadLeft(2, "0"c) Then
+                                ElseIf oSqlDataRd.GetString(3) <= dtToday.Year & dtToday.Month.ToString.PadLeft(2, "0"c) & dtToday.Day.ToString.PadLeft(2, "0"c) Then
                                     If oSqlDataRd.IsDBNull(11) = True OrElse oSqlDataRd.GetString(11) <> "完納" Then
                                         item.BackColor = Color.Red
                                         X_frmMain2B.納期印刷納期切れRToolStripMenuItem.Enabled = True
