@@ -197,28 +197,29 @@ Public Class frmUpdate3_2
                         End If
                         oSqlDataRd2 = oSqlCmd.ExecuteReader()
                         intI2 = 0
-                        Dim intinStock As Integer = 0
-                        Dim outStock As Integer = 0
+                        Dim intDoneStock As Integer = 0
+                        Dim intUndoneStock As Integer = 0
 
-                        Dim intcheckA1 As Integer = 0
-                        Dim intcheckA2 As Integer = 0
-                        ' intI2 counts the matching parts rows. intinStock and outStock keep the
-                        ' last row's values, which are shown only when exactly one row matched.
-                        ' intcheckA1 and intcheckA2 record whether any row had a non-zero value.
+                        Dim intAnyDoneStock As Integer = 0
+                        Dim intAnyUndoneStock As Integer = 0
+                        ' intI2 counts the matching parts rows. intDoneStock and intUndoneStock
+                        ' keep the last row's values, which are shown only when exactly one row
+                        ' matched. intAnyDoneStock and intAnyUndoneStock record whether any row
+                        ' had a non-zero value.
                         While oSqlDataRd2.Read()
                             If oSqlDataRd2.IsDBNull(3) = False Then
                                 ' GetString returns text, and assigning it to an Integer converts
                                 ' it at runtime. A non-numeric value throws and ends the reload in
                                 ' the Catch.
-                                intinStock = oSqlDataRd2.GetString(3)
-                                If intinStock <> 0 And intcheckA1 = 0 Then
-                                    intcheckA1 = 1
+                                intDoneStock = oSqlDataRd2.GetString(3)
+                                If intDoneStock <> 0 And intAnyDoneStock = 0 Then
+                                    intAnyDoneStock = 1
                                 End If
                             End If
                             If oSqlDataRd2.IsDBNull(4) = False Then
-                                outStock = oSqlDataRd2.GetString(4)
-                                If outStock <> 0 And intcheckA2 = 0 Then
-                                    intcheckA2 = 1
+                                intUndoneStock = oSqlDataRd2.GetString(4)
+                                If intUndoneStock <> 0 And intAnyUndoneStock = 0 Then
+                                    intAnyUndoneStock = 1
                                 End If
                             End If
                             intI2 = intI2 + 1
@@ -231,16 +232,16 @@ Public Class frmUpdate3_2
                             item.SubItems.Add("-")
                             item.SubItems.Add("-")
                         ElseIf intI2 = 1 Then
-                            item.SubItems.Add(intinStock)
-                            item.SubItems.Add(outStock)
+                            item.SubItems.Add(intDoneStock)
+                            item.SubItems.Add(intUndoneStock)
                         Else
 
-                            If intcheckA1 = 1 Then
+                            If intAnyDoneStock = 1 Then
                                 item.SubItems.Add("有")
                             Else
                                 item.SubItems.Add("無")
                             End If
-                            If intcheckA2 = 1 Then
+                            If intAnyUndoneStock = 1 Then
                                 item.SubItems.Add("有")
                             Else
                                 item.SubItems.Add("無")
@@ -524,21 +525,21 @@ Public Class frmUpdate3_2
                             End If
                             oSqlDataRd2 = oSqlCmd.ExecuteReader()
                             intI2 = 0
-                            Dim intinStock As Integer = 0
-                            Dim outStock As Integer = 0
-                            Dim intcheckA1 As Integer = 0
-                            Dim intcheckA2 As Integer = 0
+                            Dim intDoneStock As Integer = 0
+                            Dim intUndoneStock As Integer = 0
+                            Dim intAnyDoneStock As Integer = 0
+                            Dim intAnyUndoneStock As Integer = 0
                             While oSqlDataRd2.Read()
                                 If oSqlDataRd2.IsDBNull(3) = False Then
-                                    intinStock = oSqlDataRd2.GetString(3)
-                                    If intinStock <> 0 And intcheckA1 = 0 Then
-                                        intcheckA1 = 1
+                                    intDoneStock = oSqlDataRd2.GetString(3)
+                                    If intDoneStock <> 0 And intAnyDoneStock = 0 Then
+                                        intAnyDoneStock = 1
                                     End If
                                 End If
                                 If oSqlDataRd2.IsDBNull(4) = False Then
-                                    outStock = oSqlDataRd2.GetString(4)
-                                    If outStock <> 0 And intcheckA2 = 0 Then
-                                        intcheckA2 = 1
+                                    intUndoneStock = oSqlDataRd2.GetString(4)
+                                    If intUndoneStock <> 0 And intAnyUndoneStock = 0 Then
+                                        intAnyUndoneStock = 1
                                     End If
                                 End If
                                 intI2 = intI2 + 1
@@ -548,15 +549,15 @@ Public Class frmUpdate3_2
                                 item.SubItems.Add("-")
                                 item.SubItems.Add("-")
                             ElseIf intI2 = 1 Then
-                                item.SubItems.Add(intinStock)
-                                item.SubItems.Add(outStock)
+                                item.SubItems.Add(intDoneStock)
+                                item.SubItems.Add(intUndoneStock)
                             Else
-                                If intcheckA1 = 1 Then
+                                If intAnyDoneStock = 1 Then
                                     item.SubItems.Add("有")
                                 Else
                                     item.SubItems.Add("無")
                                 End If
-                                If intcheckA2 = 1 Then
+                                If intAnyUndoneStock = 1 Then
                                     item.SubItems.Add("有")
                                 Else
                                     item.SubItems.Add("無")
