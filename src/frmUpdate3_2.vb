@@ -21,7 +21,8 @@ Public Class frmUpdate3_2
             Dim oSqlDataRd2 As SqlCeDataReader        'DataBaseに働きかける機能
             Dim oSqlDataRd3 As SqlCeDataReader        'DataBaseに働きかける機能
             Dim strConSQL As String                   'Data Source
-            Dim intI2 As Integer
+            Dim intPartsCount As Integer
+            Dim intImageFound As Integer
             Dim intko As Integer
             ' GetFullPath resolves "./Database1.sdf" against the process's current directory, so
             ' the file is found beside the exe only while that is the working directory.
@@ -196,16 +197,16 @@ Public Class frmUpdate3_2
                             End If
                         End If
                         oSqlDataRd2 = oSqlCmd.ExecuteReader()
-                        intI2 = 0
+                        intPartsCount = 0
                         Dim intDoneStock As Integer = 0
                         Dim intUndoneStock As Integer = 0
 
                         Dim intAnyDoneStock As Integer = 0
                         Dim intAnyUndoneStock As Integer = 0
-                        ' intI2 counts the matching parts rows. intDoneStock and intUndoneStock
-                        ' keep the last row's values, which are shown only when exactly one row
-                        ' matched. intAnyDoneStock and intAnyUndoneStock record whether any row
-                        ' had a non-zero value.
+                        ' intPartsCount counts the matching parts rows. intDoneStock and
+                        ' intUndoneStock keep the last row's values, which are shown only when
+                        ' exactly one row matched. intAnyDoneStock and intAnyUndoneStock record
+                        ' whether any row had a non-zero value.
                         While oSqlDataRd2.Read()
                             If oSqlDataRd2.IsDBNull(3) = False Then
                                 ' GetString returns text, and assigning it to an Integer converts
@@ -222,16 +223,16 @@ Public Class frmUpdate3_2
                                     intAnyUndoneStock = 1
                                 End If
                             End If
-                            intI2 = intI2 + 1
+                            intPartsCount = intPartsCount + 1
                         End While
                         oSqlDataRd2.Close()
                         ' With no parts row, both cells show "-". With one row, they show the
                         ' numbers. With several rows, each shows 有 if any row was non-zero,
                         ' including negative values, and 無 otherwise.
-                        If intI2 = 0 Then
+                        If intPartsCount = 0 Then
                             item.SubItems.Add("-")
                             item.SubItems.Add("-")
-                        ElseIf intI2 = 1 Then
+                        ElseIf intPartsCount = 1 Then
                             item.SubItems.Add(intDoneStock)
                             item.SubItems.Add(intUndoneStock)
                         Else
@@ -268,11 +269,11 @@ Public Class frmUpdate3_2
                         Else
                             item.SubItems.Add(oSqlDataRd.GetString(13))
                         End If
-                        ' The image cell is filled only when exactly one parts row matched. Here
-                        ' intI2 is reused as a found flag. Each ImageData row for the part's
-                        ' column 5 adds its column 3, so several images add several subitems, and
-                        ' none adds one "".
-                        If intI2 = 1 Then
+                        ' The image cell is filled only when exactly one parts row matched.
+                        ' intImageFound records whether an ImageData row was found. Each ImageData
+                        ' row for the part's column 5 adds its column 3, so several images add
+                        ' several subitems, and none adds one "".
+                        If intPartsCount = 1 Then
                             If intfrmMain2BCheck = 1 Then
                                 If X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "３" Then
                                     oSqlCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", oSqlCon)
@@ -305,7 +306,7 @@ Public Class frmUpdate3_2
                                 End If
                             End If
                             oSqlDataRd2 = oSqlCmd.ExecuteReader()
-                            intI2 = 0
+                            intImageFound = 0
                             While oSqlDataRd2.Read()
                                 oSqlCmd = New SqlCeCommand("SELECT * FROM ImageData WHERE XCompany=@XCompany AND XName=@XName", oSqlCon)
                                 oSqlCmd.Parameters.AddWithValue("@XCompany", oSqlDataRd.GetString(0))
@@ -317,12 +318,12 @@ Public Class frmUpdate3_2
                                     Else
                                         item.SubItems.Add(oSqlDataRd3.GetString(3))
                                     End If
-                                    intI2 = 1
+                                    intImageFound = 1
                                 End While
                                 oSqlDataRd3.Close()
                             End While
                             oSqlDataRd2.Close()
-                            If intI2 = 0 Then
+                            If intImageFound = 0 Then
                                 item.SubItems.Add("")
                             End If
                         Else
@@ -524,7 +525,7 @@ Public Class frmUpdate3_2
                                 End If
                             End If
                             oSqlDataRd2 = oSqlCmd.ExecuteReader()
-                            intI2 = 0
+                            intPartsCount = 0
                             Dim intDoneStock As Integer = 0
                             Dim intUndoneStock As Integer = 0
                             Dim intAnyDoneStock As Integer = 0
@@ -542,13 +543,13 @@ Public Class frmUpdate3_2
                                         intAnyUndoneStock = 1
                                     End If
                                 End If
-                                intI2 = intI2 + 1
+                                intPartsCount = intPartsCount + 1
                             End While
                             oSqlDataRd2.Close()
-                            If intI2 = 0 Then
+                            If intPartsCount = 0 Then
                                 item.SubItems.Add("-")
                                 item.SubItems.Add("-")
-                            ElseIf intI2 = 1 Then
+                            ElseIf intPartsCount = 1 Then
                                 item.SubItems.Add(intDoneStock)
                                 item.SubItems.Add(intUndoneStock)
                             Else
@@ -582,7 +583,7 @@ Public Class frmUpdate3_2
                             Else
                                 item.SubItems.Add(oSqlDataRd.GetString(13))
                             End If
-                            If intI2 = 1 Then
+                            If intPartsCount = 1 Then
                                 If intfrmMain2BCheck = 1 Then
                                     If X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "３" Then
                                         oSqlCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", oSqlCon)
@@ -615,7 +616,7 @@ Public Class frmUpdate3_2
                                     End If
                                 End If
                                 oSqlDataRd2 = oSqlCmd.ExecuteReader()
-                                intI2 = 0
+                                intImageFound = 0
                                 While oSqlDataRd2.Read()
                                     oSqlCmd = New SqlCeCommand("SELECT * FROM ImageData WHERE XCompany=@XCompany AND XName=@XName", oSqlCon)
                                     oSqlCmd.Parameters.AddWithValue("@XCompany", oSqlDataRd.GetString(0))
@@ -627,12 +628,12 @@ Public Class frmUpdate3_2
                                         Else
                                             item.SubItems.Add(oSqlDataRd3.GetString(3))
                                         End If
-                                        intI2 = 1
+                                        intImageFound = 1
                                     End While
                                     oSqlDataRd3.Close()
                                 End While
                                 oSqlDataRd2.Close()
-                                If intI2 = 0 Then
+                                If intImageFound = 0 Then
                                     item.SubItems.Add("")
                                 End If
                             Else
