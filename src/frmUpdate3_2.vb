@@ -23,7 +23,7 @@ Public Class frmUpdate3_2
             Dim strConSQL As String                   'Data Source
             Dim intPartsCount As Integer
             Dim intImageFound As Integer
-            Dim intko As Integer
+            Dim intDateMatch As Integer
             ' GetFullPath resolves "./Database1.sdf" against the process's current directory, so
             ' the file is found beside the exe only while that is the working directory.
             strConSQL = Path.GetFullPath("./Database1.sdf")                  'exeのあるフォルダからの相対パス
@@ -392,24 +392,24 @@ Public Class frmUpdate3_2
                     intOverdue = 0
                     intDueSoon = 0
                     While oSqlDataRd.Read()
-                        intko = 0
+                        intDateMatch = 0
                         ' Keeps a row when its date text equals ToolStripComboBox3 exactly, or
                         ' when its first four characters, the year, do. A row with no date is left out.
                         If oSqlDataRd.IsDBNull(3) = True Then
                         ElseIf oSqlDataRd.GetString(3) = X_frmMain2B.ToolStripComboBox3.Text Then
-                            intko = 1
+                            intDateMatch = 1
                         Else
                             ' Substring(0, 4) throws on text shorter than four characters. The
                             ' empty Catch treats that row as not matching, so the reload
                             ' continues.
                             Try
                                 If oSqlDataRd.GetString(3).Substring(0, 4) = X_frmMain2B.ToolStripComboBox3.Text Then
-                                    intko = 1
+                                    intDateMatch = 1
                                 End If
                             Catch ex As Exception
                             End Try
                         End If
-                        If intko = 1 Then
+                        If intDateMatch = 1 Then
                             item = New ListViewItem
                             If oSqlDataRd.IsDBNull(11) = True Then
                                 item.Text = ""
