@@ -20,13 +20,13 @@ Public Class frmUpdate3_2
             Dim oSqlDataRd As SqlCeDataReader         'DataBaseに働きかける機能
             Dim oSqlDataRd2 As SqlCeDataReader        'DataBaseに働きかける機能
             Dim oSqlDataRd3 As SqlCeDataReader        'DataBaseに働きかける機能
-            Dim strConSQL As String                   'Data Source
+            Dim strDBPath As String                   'Data Source
             Dim intPartsCount As Integer
             Dim intImageFound As Integer
             Dim intDateMatch As Integer
             ' GetFullPath resolves "./Database1.sdf" against the process's current directory, so
             ' the file is found beside the exe only while that is the working directory.
-            strConSQL = Path.GetFullPath("./Database1.sdf")                  'exeのあるフォルダからの相対パス
+            strDBPath = Path.GetFullPath("./Database1.sdf")                  'exeのあるフォルダからの相対パス
             ' Rebuilds the list only after 変更 succeeded. Otherwise the code goes straight to
             ' releasing the edit row.
             If intUpdateCheck = 1 Then
@@ -43,7 +43,7 @@ Public Class frmUpdate3_2
                 ' The 未納 list shows every row of that state. Any other list also keeps only rows
                 ' whose date matches ToolStripComboBox3; see the filter in the Else branch.
                 If X_frmMain2B.ToolStripComboBox2.Text = "未納" Then
-                    oSqlCon.ConnectionString = "Data Source=" & strConSQL & ";"
+                    oSqlCon.ConnectionString = "Data Source=" & strDBPath & ";"
                     oSqlCon.Open()
                     ' Mode 1 limits the query to the company selected in X_frmMain.ListView1, so
                     ' that list must still have a selection. Mode 2 covers all companies. Any
@@ -369,7 +369,7 @@ Public Class frmUpdate3_2
                     End If
                     X_frmMain2B.在庫.Enabled = False
                 Else
-                    oSqlCon.ConnectionString = "Data Source=" & strConSQL & ";"
+                    oSqlCon.ConnectionString = "Data Source=" & strDBPath & ";"
                     oSqlCon.Open()
                     If intfrmMain2BCheck = 1 Then
                         If X_frmMain2B.ToolStripComboBox2.Text = "未納" Or X_frmMain2B.ToolStripComboBox2.Text = "完納" Then
@@ -678,7 +678,7 @@ Public Class frmUpdate3_2
             End If
             ' Runs on every close, with or without an update, and clears the edit-lock row
             ' XNo='1'. When the reload throws, the Catch releases it instead.
-            oSqlCon.ConnectionString = "Data Source=" & strConSQL & ";"
+            oSqlCon.ConnectionString = "Data Source=" & strDBPath & ";"
             oSqlCon.Open()
             oSqlCmd = New SqlCeCommand("UPDATE EDitData SET XEditCheck='0',XPcName='' WHERE XNo='1'", oSqlCon)                  'EDitから自分を削除
             oSqlCmd.ExecuteNonQuery()
