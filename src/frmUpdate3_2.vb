@@ -773,10 +773,8 @@ Public Class frmUpdate3_2
         Dim oSqlCon As New SqlCeConnection()      'DataBaseに接続
         Try
             Dim oSqlCmd As SqlCeCommand               'DataBaseへ命令(SQL)を送る準備
-            Dim strConSQL As String                   'Data Source
             Dim i As Integer
-            strConSQL = Path.GetFullPath("./Database1.sdf")                  'exeのあるフォルダからの相対パス
-            oSqlCon.ConnectionString = "Data Source=" & strConSQL & ";"
+            oSqlCon.ConnectionString = "Data Source=" & Path.GetFullPath("./Database1.sdf") & ";"                  'exeのあるフォルダからの相対パス
             oSqlCon.Open()
             ' Runs once per selected row, and i - 1 is used because SelectedItems is zero-based.
             ' With nothing selected, no row changes, but the flag is still set and the list
