@@ -780,15 +780,15 @@ Public Class frmUpdate3_2
             ' With nothing selected, no row changes, but the flag is still set and the list
             ' reloads on close.
             For i = 1 To X_frmMain2B.ListView1.SelectedItems.Count
-                Dim StrNouki As String = Nothing
+                Dim strShipment As String = Nothing
                 If RadioButton3.Checked = True Then
-                    ' Builds the yyyyMMdd text that the reload compares against today. Month and
+                    ' Builds the yyyyMMdd text written to XShipment. Month and
                     ' day come from two-digit combo items, so a 4-digit year gives 8 characters:
                     ' the year text, then "07" and "09", ends in "0709". The combos offer day 31
                     ' with any month, and the string is stored as built.
-                    StrNouki = TextBox8.Text.Trim & ComboBox6.Text & ComboBox5.Text
+                    strShipment = TextBox8.Text.Trim & ComboBox6.Text & ComboBox5.Text
                 ElseIf RadioButton4.Checked = True Then
-                    StrNouki = "-"
+                    strShipment = "-"
                 End If
                 If X_frmMain2B.ToolStripComboBox2.Text <> "全て" Then
                     If ComboBox3.Text = "未納" Then
@@ -808,15 +808,15 @@ Public Class frmUpdate3_2
                         ' comes first, so column 4 is at SubItems(6).
                         oSqlCmd.Parameters.AddWithValue("@XNumber2", X_frmMain2B.ListView1.SelectedItems(i - 1).SubItems(5).Text)
                         oSqlCmd.Parameters.AddWithValue("@XState", ComboBox3.Text)
-                        ' If() turns a Nothing StrNouki, which happens when neither radio button
+                        ' If() turns a Nothing strShipment, which happens when neither radio button
                         ' is checked, into "" so the parameter always has a value.
-                        oSqlCmd.Parameters.AddWithValue("@XShipment", If(StrNouki, ""))
+                        oSqlCmd.Parameters.AddWithValue("@XShipment", If(strShipment, ""))
                         oSqlCmd.Parameters.AddWithValue("@XAutono", CInt(X_frmMain2B.ListView1.SelectedItems(i - 1).SubItems(13).Text))
                     Else
                         oSqlCmd = New SqlCeCommand("UPDATE DeriveryData SET XNumber2=@XNumber2,XState=@XState,XShipment=@XShipment WHERE XAutono=@XAutono", oSqlCon)        '修正
                         oSqlCmd.Parameters.AddWithValue("@XNumber2", X_frmMain2B.ListView1.SelectedItems(i - 1).SubItems(6).Text)
                         oSqlCmd.Parameters.AddWithValue("@XState", ComboBox3.Text)
-                        oSqlCmd.Parameters.AddWithValue("@XShipment", If(StrNouki, ""))
+                        oSqlCmd.Parameters.AddWithValue("@XShipment", If(strShipment, ""))
                         oSqlCmd.Parameters.AddWithValue("@XAutono", CInt(X_frmMain2B.ListView1.SelectedItems(i - 1).SubItems(13).Text))
                     End If
                 Else
@@ -856,7 +856,7 @@ Public Class frmUpdate3_2
                         oSqlCmd = New SqlCeCommand("UPDATE DeriveryData SET XNumber2=@XNumber2,XState=@XState,XShipment=@XShipment WHERE XAutono=@XAutono", oSqlCon)        '修正
                         oSqlCmd.Parameters.AddWithValue("@XNumber2", If(strKko, ""))
                         oSqlCmd.Parameters.AddWithValue("@XState", ComboBox3.Text)
-                        oSqlCmd.Parameters.AddWithValue("@XShipment", If(StrNouki, ""))
+                        oSqlCmd.Parameters.AddWithValue("@XShipment", If(strShipment, ""))
                         oSqlCmd.Parameters.AddWithValue("@XAutono", CInt(X_frmMain2B.ListView1.SelectedItems(i - 1).SubItems(13).Text))
                     End If
                 End If
