@@ -822,29 +822,29 @@ Public Class frmUpdate3_2
                 Else
                     ' In the 全て list, SubItems(6) holds reader column 4 and column 9 joined by
                     ' "/", or column 4 alone, or "". The loop keeps the characters before the
-                    ' first "/" in strKko, so XNumber2 gets column 4 as in the other lists.
-                    ' Example: "12/3" gives strKko "12" and strKko2 "3". With "", strKko stays
-                    ' Nothing and is written as "".
-                    Dim chararr As String = X_frmMain2B.ListView1.SelectedItems(i - 1).SubItems(6).Text
-                    Dim strKko As String = Nothing
-                    Dim strKko2 As String = Nothing
+                    ' first "/" in strNumber1, so XNumber2 gets column 4 as in the other lists.
+                    ' Example: "12/3" gives strNumber1 "12" and strNumber2 "3". With "",
+                    ' strNumber1 stays Nothing and is written as "".
+                    Dim strNumbers As String = X_frmMain2B.ListView1.SelectedItems(i - 1).SubItems(6).Text
+                    Dim strNumber1 As String = Nothing
+                    Dim strNumber2 As String = Nothing
                     Dim intI2 As Integer = 0
-                    Dim intI3 As Integer = 0
-                    While chararr.Length <> intI2
-                        If chararr.Substring(intI2, 1) <> "/" And intI3 = 0 Then             'メモで書いた「/」はいる
-                            If strKko = Nothing Then
-                                strKko = chararr.Substring(intI2, 1)
+                    Dim intSlashFound As Integer = 0
+                    While strNumbers.Length <> intI2
+                        If strNumbers.Substring(intI2, 1) <> "/" And intSlashFound = 0 Then             'メモで書いた「/」はいる
+                            If strNumber1 = Nothing Then
+                                strNumber1 = strNumbers.Substring(intI2, 1)
                             Else
-                                strKko = strKko & chararr.Substring(intI2, 1)
+                                strNumber1 = strNumber1 & strNumbers.Substring(intI2, 1)
                             End If
-                        ElseIf intI3 <> 0 Then
-                            If strKko2 = Nothing Then
-                                strKko2 = chararr.Substring(intI2, 1)
+                        ElseIf intSlashFound <> 0 Then
+                            If strNumber2 = Nothing Then
+                                strNumber2 = strNumbers.Substring(intI2, 1)
                             Else
-                                strKko2 = strKko2 & chararr.Substring(intI2, 1)
+                                strNumber2 = strNumber2 & strNumbers.Substring(intI2, 1)
                             End If
                         Else
-                            intI3 = 1
+                            intSlashFound = 1
                         End If
                         intI2 = intI2 + 1
                     End While
@@ -854,7 +854,7 @@ Public Class frmUpdate3_2
                         oSqlCmd.Parameters.AddWithValue("@XAutono", CInt(X_frmMain2B.ListView1.SelectedItems(i - 1).SubItems(13).Text))
                     Else
                         oSqlCmd = New SqlCeCommand("UPDATE DeriveryData SET XNumber2=@XNumber2,XState=@XState,XShipment=@XShipment WHERE XAutono=@XAutono", oSqlCon)        '修正
-                        oSqlCmd.Parameters.AddWithValue("@XNumber2", If(strKko, ""))
+                        oSqlCmd.Parameters.AddWithValue("@XNumber2", If(strNumber1, ""))
                         oSqlCmd.Parameters.AddWithValue("@XState", ComboBox3.Text)
                         oSqlCmd.Parameters.AddWithValue("@XShipment", If(strShipment, ""))
                         oSqlCmd.Parameters.AddWithValue("@XAutono", CInt(X_frmMain2B.ListView1.SelectedItems(i - 1).SubItems(13).Text))
