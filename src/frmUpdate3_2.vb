@@ -728,7 +728,7 @@ Public Class frmUpdate3_2
     End Sub
     Private Sub TextBox8_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox8.KeyPress
         ' Enter moves focus to the next control, and Handled stops the key reaching the text box.
-        If (e.KeyChar = Chr(13)) Then
+        If (e.KeyChar = ChrW(Keys.Enter)) Then
             Me.SelectNextControl(CType(sender, Control), True, True, True, True)
             e.Handled = True
         End If
