@@ -711,8 +711,7 @@ Public Class frmUpdate3_2
     End Sub
     Private Sub frmUpdate3_2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Cursor.Current = Cursors.WaitCursor
-        Dim intScreen As Integer = System.Windows.Forms.Screen.PrimaryScreen.Bounds.Width
-        If intScreen >= 1680 Then
+        If System.Windows.Forms.Screen.PrimaryScreen.Bounds.Width >= 1680 Then
             ' Screens 1680 pixels wide or wider get a 14-point font in the same face.
             Me.Font = New Font(Me.Font.Name, 14)           '初期値14
         End If
