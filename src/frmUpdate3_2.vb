@@ -20,21 +20,20 @@ Public Class frmUpdate3_2
             Dim oSqlDataRd As SqlCeDataReader         'DataBaseに働きかける機能
             Dim oSqlDataRd2 As SqlCeDataReader        'DataBaseに働きかける機能
             Dim oSqlDataRd3 As SqlCeDataReader        'DataBaseに働きかける機能
-            Dim strConSQL As String                   'Data Source
-            Dim intI2 As Integer
-            Dim intko As Integer
-            Dim intListViewFlg As Integer
+            Dim strDBPath As String                   'Data Source
+            Dim intPartsCount As Integer
+            Dim intImageFound As Integer
+            Dim intDateMatch As Integer
             ' GetFullPath resolves "./Database1.sdf" against the process's current directory, so
             ' the file is found beside the exe only while that is the working directory.
-            strConSQL = Path.GetFullPath("./Database1.sdf")                  'exeのあるフォルダからの相対パス
+            strDBPath = Path.GetFullPath("./Database1.sdf")                  'exeのあるフォルダからの相対パス
             ' Rebuilds the list only after 変更 succeeded. Otherwise the code goes straight to
             ' releasing the edit row.
             If intUpdateCheck = 1 Then
 #Region "Update"
                 Dim item As ListViewItem
-                Dim intNouki2 As Integer
-                Dim intNouki As Integer
-                Dim strNouki As String
+                Dim intDueSoon As Integer
+                Dim intOverdue As Integer
                 ' Column 4 is the delivery date text from reader column 3. The sorter is set
                 ' before items are added, so the list keeps this order. ToolStripComboBox1 text
                 ' "昇順" gives ascending, and any other text gives descending.
@@ -44,7 +43,7 @@ Public Class frmUpdate3_2
                 ' The 未納 list shows every row of that state. Any other list also keeps only rows
                 ' whose date matches ToolStripComboBox3; see the filter in the Else branch.
                 If X_frmMain2B.ToolStripComboBox2.Text = "未納" Then
-                    oSqlCon.ConnectionString = "Data Source=" & strConSQL & ";"
+                    oSqlCon.ConnectionString = "Data Source=" & strDBPath & ";"
                     oSqlCon.Open()
                     ' Mode 1 limits the query to the company selected in X_frmMain.ListView1, so
                     ' that list must still have a selection. Mode 2 covers all companies. Any
@@ -67,10 +66,8 @@ Public Class frmUpdate3_2
                         End If
                     End If
                     oSqlDataRd = oSqlCmd.ExecuteReader()
-                    intListViewFlg = 0
-                    intNouki = 0
-                    intNouki2 = 0
-                    strNouki = Nothing
+                    intOverdue = 0
+                    intDueSoon = 0
                     While oSqlDataRd.Read()
                         item = New ListViewItem
                         If oSqlDataRd.IsDBNull(11) = True Then
@@ -93,27 +90,24 @@ Public Class frmUpdate3_2
                             item.SubItems.Add("")
                         Else
                             item.SubItems.Add(oSqlDataRd.GetString(3))
-                            ' Only the Year, Month and Day parts are used. Parsing DateTime.Now
-                            ' goes through the current culture's text and gives the current local
-                            ' time again. dPrev1Day is today as well.
-                            Dim dPrev1Day As DateTime = DateTime.Parse(DateTime.Now)                                      '現在の時刻を取得する
-                            Dim d1Day As DateTime = DateTime.Parse(DateTime.Now)                                      '現在の時刻を取得する
-                            Dim d2Day As DateTime = DateTime.Parse(DateTime.Now).AddDays(1)
+                            ' Only the Year, Month and Day parts are used.
+                            Dim dtToday As DateTime = DateTime.Now                                      '現在の時刻を取得する
+                            Dim dtTomorrow As DateTime = DateTime.Now.AddDays(1)
                             ' Dates are compared as yyyyMMdd text. Padding month and day to two
                             ' digits keeps it 8 characters, so equality works and text order
                             ' follows calendar order. Rows not yet 完納 that are due today or
                             ' tomorrow turn Yellow.
-                            If oSqlDataRd.GetString(3) = d1Day.Year & d1Day.Month.ToString.PadLeft(2, "0"c) & d1Day.Day.ToString.PadLeft(2, "0"c) Or oSqlDataRd.GetString(3) = d2Day.Year & d2Day.Month.ToString.PadLeft(2, "0"c) & d2Day.Day.ToString.PadLeft(2, "0"c) Then
+                            If oSqlDataRd.GetString(3) = dtToday.Year & dtToday.Month.ToString.PadLeft(2, "0"c) & dtToday.Day.ToString.PadLeft(2, "0"c) Or oSqlDataRd.GetString(3) = dtTomorrow.Year & dtTomorrow.Month.ToString.PadLeft(2, "0"c) & dtTomorrow.Day.ToString.PadLeft(2, "0"c) Then
                                 If oSqlDataRd.IsDBNull(11) = True OrElse oSqlDataRd.GetString(11) <> "完納" Then
                                     item.BackColor = Color.Yellow
                                     X_frmMain2B.納期印刷2日前YToolStripMenuItem.Enabled = True
-                                    intNouki2 = 1
+                                    intDueSoon = 1
                                 End If
-                            ElseIf oSqlDataRd.GetString(3) <= dPrev1Day.Year & dPrev1Day.Month.ToString.PadLeft(2, "0"c) & dPrev1Day.Day.ToString.PadLeft(2, "0"c) Then
+                            ElseIf oSqlDataRd.GetString(3) <= dtToday.Year & dtToday.Month.ToString.PadLeft(2, "0"c) & dtToday.Day.ToString.PadLeft(2, "0"c) Then
                                 If oSqlDataRd.IsDBNull(11) = True OrElse oSqlDataRd.GetString(11) <> "完納" Then
                                     item.BackColor = Color.Red
                                     X_frmMain2B.納期印刷納期切れRToolStripMenuItem.Enabled = True
-                                    intNouki = 1
+                                    intOverdue = 1
                                 End If
                             End If
                         End If
@@ -203,51 +197,52 @@ Public Class frmUpdate3_2
                             End If
                         End If
                         oSqlDataRd2 = oSqlCmd.ExecuteReader()
-                        intI2 = 0
-                        Dim intinStock As Integer = 0
-                        Dim outStock As Integer = 0
+                        intPartsCount = 0
+                        Dim intDoneStock As Integer = 0
+                        Dim intUndoneStock As Integer = 0
 
-                        Dim intcheckA1 As Integer = 0
-                        Dim intcheckA2 As Integer = 0
-                        ' intI2 counts the matching parts rows. intinStock and outStock keep the
-                        ' last row's values, which are shown only when exactly one row matched.
-                        ' intcheckA1 and intcheckA2 record whether any row had a non-zero value.
+                        Dim intAnyDoneStock As Integer = 0
+                        Dim intAnyUndoneStock As Integer = 0
+                        ' intPartsCount counts the matching parts rows. intDoneStock and
+                        ' intUndoneStock keep the last row's values, which are shown only when
+                        ' exactly one row matched. intAnyDoneStock and intAnyUndoneStock record
+                        ' whether any row had a non-zero value.
                         While oSqlDataRd2.Read()
                             If oSqlDataRd2.IsDBNull(3) = False Then
                                 ' GetString returns text, and assigning it to an Integer converts
                                 ' it at runtime. A non-numeric value throws and ends the reload in
                                 ' the Catch.
-                                intinStock = oSqlDataRd2.GetString(3)
-                                If intinStock <> 0 And intcheckA1 = 0 Then
-                                    intcheckA1 = 1
+                                intDoneStock = oSqlDataRd2.GetString(3)
+                                If intDoneStock <> 0 And intAnyDoneStock = 0 Then
+                                    intAnyDoneStock = 1
                                 End If
                             End If
                             If oSqlDataRd2.IsDBNull(4) = False Then
-                                outStock = oSqlDataRd2.GetString(4)
-                                If outStock <> 0 And intcheckA2 = 0 Then
-                                    intcheckA2 = 1
+                                intUndoneStock = oSqlDataRd2.GetString(4)
+                                If intUndoneStock <> 0 And intAnyUndoneStock = 0 Then
+                                    intAnyUndoneStock = 1
                                 End If
                             End If
-                            intI2 = intI2 + 1
+                            intPartsCount = intPartsCount + 1
                         End While
                         oSqlDataRd2.Close()
                         ' With no parts row, both cells show "-". With one row, they show the
                         ' numbers. With several rows, each shows 有 if any row was non-zero,
                         ' including negative values, and 無 otherwise.
-                        If intI2 = 0 Then
+                        If intPartsCount = 0 Then
                             item.SubItems.Add("-")
                             item.SubItems.Add("-")
-                        ElseIf intI2 = 1 Then
-                            item.SubItems.Add(intinStock)
-                            item.SubItems.Add(outStock)
+                        ElseIf intPartsCount = 1 Then
+                            item.SubItems.Add(intDoneStock)
+                            item.SubItems.Add(intUndoneStock)
                         Else
 
-                            If intcheckA1 = 1 Then
+                            If intAnyDoneStock = 1 Then
                                 item.SubItems.Add("有")
                             Else
                                 item.SubItems.Add("無")
                             End If
-                            If intcheckA2 = 1 Then
+                            If intAnyUndoneStock = 1 Then
                                 item.SubItems.Add("有")
                             Else
                                 item.SubItems.Add("無")
@@ -274,11 +269,11 @@ Public Class frmUpdate3_2
                         Else
                             item.SubItems.Add(oSqlDataRd.GetString(13))
                         End If
-                        ' The image cell is filled only when exactly one parts row matched. Here
-                        ' intI2 is reused as a found flag. Each ImageData row for the part's
-                        ' column 5 adds its column 3, so several images add several subitems, and
-                        ' none adds one "".
-                        If intI2 = 1 Then
+                        ' The image cell is filled only when exactly one parts row matched.
+                        ' intImageFound records whether an ImageData row was found. Each ImageData
+                        ' row for the part's column 5 adds its column 3, so several images add
+                        ' several subitems, and none adds one "".
+                        If intPartsCount = 1 Then
                             If intfrmMain2BCheck = 1 Then
                                 If X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "３" Then
                                     oSqlCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", oSqlCon)
@@ -311,7 +306,7 @@ Public Class frmUpdate3_2
                                 End If
                             End If
                             oSqlDataRd2 = oSqlCmd.ExecuteReader()
-                            intI2 = 0
+                            intImageFound = 0
                             While oSqlDataRd2.Read()
                                 oSqlCmd = New SqlCeCommand("SELECT * FROM ImageData WHERE XCompany=@XCompany AND XName=@XName", oSqlCon)
                                 oSqlCmd.Parameters.AddWithValue("@XCompany", oSqlDataRd.GetString(0))
@@ -323,12 +318,12 @@ Public Class frmUpdate3_2
                                     Else
                                         item.SubItems.Add(oSqlDataRd3.GetString(3))
                                     End If
-                                    intI2 = 1
+                                    intImageFound = 1
                                 End While
                                 oSqlDataRd3.Close()
                             End While
                             oSqlDataRd2.Close()
-                            If intI2 = 0 Then
+                            If intImageFound = 0 Then
                                 item.SubItems.Add("")
                             End If
                         Else
@@ -357,24 +352,24 @@ Public Class frmUpdate3_2
                     ' These flags reset the print items from the whole list, overriding the
                     ' per-row enables. The combined overdue-and-due-soon item needs both kinds
                     ' present.
-                    If intNouki = 1 Then
+                    If intOverdue = 1 Then
                         X_frmMain2B.納期印刷納期切れRToolStripMenuItem.Enabled = True
                     Else
                         X_frmMain2B.納期印刷納期切れRToolStripMenuItem.Enabled = False
                     End If
-                    If intNouki2 = 1 Then
+                    If intDueSoon = 1 Then
                         X_frmMain2B.納期印刷2日前YToolStripMenuItem.Enabled = True
                     Else
                         X_frmMain2B.納期印刷2日前YToolStripMenuItem.Enabled = False
                     End If
-                    If intNouki = 1 And intNouki2 = 1 Then
+                    If intOverdue = 1 And intDueSoon = 1 Then
                         X_frmMain2B.納期印刷納期切れ2日前ToolStripMenuItem.Enabled = True
                     Else
                         X_frmMain2B.納期印刷納期切れ2日前ToolStripMenuItem.Enabled = False
                     End If
                     X_frmMain2B.在庫.Enabled = False
                 Else
-                    oSqlCon.ConnectionString = "Data Source=" & strConSQL & ";"
+                    oSqlCon.ConnectionString = "Data Source=" & strDBPath & ";"
                     oSqlCon.Open()
                     If intfrmMain2BCheck = 1 Then
                         If X_frmMain2B.ToolStripComboBox2.Text = "未納" Or X_frmMain2B.ToolStripComboBox2.Text = "完納" Then
@@ -394,29 +389,27 @@ Public Class frmUpdate3_2
                         End If
                     End If
                     oSqlDataRd = oSqlCmd.ExecuteReader()
-                    intListViewFlg = 0
-                    intNouki = 0
-                    intNouki2 = 0
-                    strNouki = Nothing
+                    intOverdue = 0
+                    intDueSoon = 0
                     While oSqlDataRd.Read()
-                        intko = 0
+                        intDateMatch = 0
                         ' Keeps a row when its date text equals ToolStripComboBox3 exactly, or
                         ' when its first four characters, the year, do. A row with no date is left out.
                         If oSqlDataRd.IsDBNull(3) = True Then
                         ElseIf oSqlDataRd.GetString(3) = X_frmMain2B.ToolStripComboBox3.Text Then
-                            intko = 1
+                            intDateMatch = 1
                         Else
                             ' Substring(0, 4) throws on text shorter than four characters. The
                             ' empty Catch treats that row as not matching, so the reload
                             ' continues.
                             Try
                                 If oSqlDataRd.GetString(3).Substring(0, 4) = X_frmMain2B.ToolStripComboBox3.Text Then
-                                    intko = 1
+                                    intDateMatch = 1
                                 End If
                             Catch ex As Exception
                             End Try
                         End If
-                        If intko = 1 Then
+                        If intDateMatch = 1 Then
                             item = New ListViewItem
                             If oSqlDataRd.IsDBNull(11) = True Then
                                 item.Text = ""
@@ -438,20 +431,19 @@ Public Class frmUpdate3_2
                                 item.SubItems.Add("")
                             Else
                                 item.SubItems.Add(oSqlDataRd.GetString(3))
-                                Dim dPrev1Day As DateTime = DateTime.Parse(DateTime.Now)                                      '現在の時刻を取得する
-                                Dim d1Day As DateTime = DateTime.Parse(DateTime.Now)                                      '現在の時刻を取得する
-                                Dim d2Day As DateTime = DateTime.Parse(DateTime.Now).AddDays(1)
-                                If oSqlDataRd.GetString(3) = d1Day.Year & d1Day.Month.ToString.PadLeft(2, "0"c) & d1Day.Day.ToString.PadLeft(2, "0"c) Or oSqlDataRd.GetString(3) = d2Day.Year & d2Day.Month.ToString.PadLeft(2, "0"c) & d2Day.Day.ToString.PadLeft(2, "0"c) Then
+                                Dim dtToday As DateTime = DateTime.Now                                      '現在の時刻を取得する
+                                Dim dtTomorrow As DateTime = DateTime.Now.AddDays(1)
+                                If oSqlDataRd.GetString(3) = dtToday.Year & dtToday.Month.ToString.PadLeft(2, "0"c) & dtToday.Day.ToString.PadLeft(2, "0"c) Or oSqlDataRd.GetString(3) = dtTomorrow.Year & dtTomorrow.Month.ToString.PadLeft(2, "0"c) & dtTomorrow.Day.ToString.PadLeft(2, "0"c) Then
                                     If oSqlDataRd.IsDBNull(11) = True OrElse oSqlDataRd.GetString(11) <> "完納" Then
                                         item.BackColor = Color.Yellow
                                         X_frmMain2B.納期印刷2日前YToolStripMenuItem.Enabled = True
-                                        intNouki2 = 1
+                                        intDueSoon = 1
                                     End If
-                                ElseIf oSqlDataRd.GetString(3) <= dPrev1Day.Year & dPrev1Day.Month.ToString.PadLeft(2, "0"c) & dPrev1Day.Day.ToString.PadLeft(2, "0"c) Then
+                                ElseIf oSqlDataRd.GetString(3) <= dtToday.Year & dtToday.Month.ToString.PadLeft(2, "0"c) & dtToday.Day.ToString.PadLeft(2, "0"c) Then
                                     If oSqlDataRd.IsDBNull(11) = True OrElse oSqlDataRd.GetString(11) <> "完納" Then
                                         item.BackColor = Color.Red
                                         X_frmMain2B.納期印刷納期切れRToolStripMenuItem.Enabled = True
-                                        intNouki = 1
+                                        intOverdue = 1
                                     End If
                                 End If
                             End If
@@ -533,40 +525,40 @@ Public Class frmUpdate3_2
                                 End If
                             End If
                             oSqlDataRd2 = oSqlCmd.ExecuteReader()
-                            intI2 = 0
-                            Dim intinStock As Integer = 0
-                            Dim outStock As Integer = 0
-                            Dim intcheckA1 As Integer = 0
-                            Dim intcheckA2 As Integer = 0
+                            intPartsCount = 0
+                            Dim intDoneStock As Integer = 0
+                            Dim intUndoneStock As Integer = 0
+                            Dim intAnyDoneStock As Integer = 0
+                            Dim intAnyUndoneStock As Integer = 0
                             While oSqlDataRd2.Read()
                                 If oSqlDataRd2.IsDBNull(3) = False Then
-                                    intinStock = oSqlDataRd2.GetString(3)
-                                    If intinStock <> 0 And intcheckA1 = 0 Then
-                                        intcheckA1 = 1
+                                    intDoneStock = oSqlDataRd2.GetString(3)
+                                    If intDoneStock <> 0 And intAnyDoneStock = 0 Then
+                                        intAnyDoneStock = 1
                                     End If
                                 End If
                                 If oSqlDataRd2.IsDBNull(4) = False Then
-                                    outStock = oSqlDataRd2.GetString(4)
-                                    If outStock <> 0 And intcheckA2 = 0 Then
-                                        intcheckA2 = 1
+                                    intUndoneStock = oSqlDataRd2.GetString(4)
+                                    If intUndoneStock <> 0 And intAnyUndoneStock = 0 Then
+                                        intAnyUndoneStock = 1
                                     End If
                                 End If
-                                intI2 = intI2 + 1
+                                intPartsCount = intPartsCount + 1
                             End While
                             oSqlDataRd2.Close()
-                            If intI2 = 0 Then
+                            If intPartsCount = 0 Then
                                 item.SubItems.Add("-")
                                 item.SubItems.Add("-")
-                            ElseIf intI2 = 1 Then
-                                item.SubItems.Add(intinStock)
-                                item.SubItems.Add(outStock)
+                            ElseIf intPartsCount = 1 Then
+                                item.SubItems.Add(intDoneStock)
+                                item.SubItems.Add(intUndoneStock)
                             Else
-                                If intcheckA1 = 1 Then
+                                If intAnyDoneStock = 1 Then
                                     item.SubItems.Add("有")
                                 Else
                                     item.SubItems.Add("無")
                                 End If
-                                If intcheckA2 = 1 Then
+                                If intAnyUndoneStock = 1 Then
                                     item.SubItems.Add("有")
                                 Else
                                     item.SubItems.Add("無")
@@ -591,7 +583,7 @@ Public Class frmUpdate3_2
                             Else
                                 item.SubItems.Add(oSqlDataRd.GetString(13))
                             End If
-                            If intI2 = 1 Then
+                            If intPartsCount = 1 Then
                                 If intfrmMain2BCheck = 1 Then
                                     If X_frmMain.ListView1.SelectedItems(0).SubItems(2).Text.Substring(0, 1) = "３" Then
                                         oSqlCmd = New SqlCeCommand("SELECT * FROM PartsData WHERE XCompany=@XCompany AND XDrawno=@XDrawno", oSqlCon)
@@ -624,7 +616,7 @@ Public Class frmUpdate3_2
                                     End If
                                 End If
                                 oSqlDataRd2 = oSqlCmd.ExecuteReader()
-                                intI2 = 0
+                                intImageFound = 0
                                 While oSqlDataRd2.Read()
                                     oSqlCmd = New SqlCeCommand("SELECT * FROM ImageData WHERE XCompany=@XCompany AND XName=@XName", oSqlCon)
                                     oSqlCmd.Parameters.AddWithValue("@XCompany", oSqlDataRd.GetString(0))
@@ -636,12 +628,12 @@ Public Class frmUpdate3_2
                                         Else
                                             item.SubItems.Add(oSqlDataRd3.GetString(3))
                                         End If
-                                        intI2 = 1
+                                        intImageFound = 1
                                     End While
                                     oSqlDataRd3.Close()
                                 End While
                                 oSqlDataRd2.Close()
-                                If intI2 = 0 Then
+                                If intImageFound = 0 Then
                                     item.SubItems.Add("")
                                 End If
                             Else
@@ -665,17 +657,17 @@ Public Class frmUpdate3_2
                     Else
                         X_frmMain2B.納期印刷PToolStripMenuItem.Enabled = False
                     End If
-                    If intNouki = 1 Then
+                    If intOverdue = 1 Then
                         X_frmMain2B.納期印刷納期切れRToolStripMenuItem.Enabled = True
                     Else
                         X_frmMain2B.納期印刷納期切れRToolStripMenuItem.Enabled = False
                     End If
-                    If intNouki2 = 1 Then
+                    If intDueSoon = 1 Then
                         X_frmMain2B.納期印刷2日前YToolStripMenuItem.Enabled = True
                     Else
                         X_frmMain2B.納期印刷2日前YToolStripMenuItem.Enabled = False
                     End If
-                    If intNouki = 1 And intNouki2 = 1 Then
+                    If intOverdue = 1 And intDueSoon = 1 Then
                         X_frmMain2B.納期印刷納期切れ2日前ToolStripMenuItem.Enabled = True
                     Else
                         X_frmMain2B.納期印刷納期切れ2日前ToolStripMenuItem.Enabled = False
@@ -686,7 +678,7 @@ Public Class frmUpdate3_2
             End If
             ' Runs on every close, with or without an update, and clears the edit-lock row
             ' XNo='1'. When the reload throws, the Catch releases it instead.
-            oSqlCon.ConnectionString = "Data Source=" & strConSQL & ";"
+            oSqlCon.ConnectionString = "Data Source=" & strDBPath & ";"
             oSqlCon.Open()
             oSqlCmd = New SqlCeCommand("UPDATE EDitData SET XEditCheck='0',XPcName='' WHERE XNo='1'", oSqlCon)                  'EDitから自分を削除
             oSqlCmd.ExecuteNonQuery()
@@ -719,10 +711,9 @@ Public Class frmUpdate3_2
     End Sub
     Private Sub frmUpdate3_2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Cursor.Current = Cursors.WaitCursor
-        Dim intScreen As Integer = System.Windows.Forms.Screen.PrimaryScreen.Bounds.Width
-        If intScreen >= 1680 Then
+        If System.Windows.Forms.Screen.PrimaryScreen.Bounds.Width >= 1680 Then
             ' Screens 1680 pixels wide or wider get a 14-point font in the same face.
-            Me.Font = New Font(Me.Font.Name, Single.Parse("14"))           '初期値14
+            Me.Font = New Font(Me.Font.Name, 14)           '初期値14
         End If
         ' Index 0 is 未納. Setting it raises SelectedIndexChanged, which disables the date inputs
         ' and checks RadioButton4 before the date defaults are filled.
@@ -736,7 +727,7 @@ Public Class frmUpdate3_2
     End Sub
     Private Sub TextBox8_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox8.KeyPress
         ' Enter moves focus to the next control, and Handled stops the key reaching the text box.
-        If (e.KeyChar = Chr(13)) Then
+        If (e.KeyChar = ChrW(Keys.Enter)) Then
             Me.SelectNextControl(CType(sender, Control), True, True, True, True)
             e.Handled = True
         End If
@@ -781,24 +772,22 @@ Public Class frmUpdate3_2
         Dim oSqlCon As New SqlCeConnection()      'DataBaseに接続
         Try
             Dim oSqlCmd As SqlCeCommand               'DataBaseへ命令(SQL)を送る準備
-            Dim strConSQL As String                   'Data Source
             Dim i As Integer
-            strConSQL = Path.GetFullPath("./Database1.sdf")                  'exeのあるフォルダからの相対パス
-            oSqlCon.ConnectionString = "Data Source=" & strConSQL & ";"
+            oSqlCon.ConnectionString = "Data Source=" & Path.GetFullPath("./Database1.sdf") & ";"                  'exeのあるフォルダからの相対パス
             oSqlCon.Open()
             ' Runs once per selected row, and i - 1 is used because SelectedItems is zero-based.
             ' With nothing selected, no row changes, but the flag is still set and the list
             ' reloads on close.
             For i = 1 To X_frmMain2B.ListView1.SelectedItems.Count
-                Dim StrNouki As String = Nothing
+                Dim strShipment As String = Nothing
                 If RadioButton3.Checked = True Then
-                    ' Builds the yyyyMMdd text that the reload compares against today. Month and
+                    ' Builds the yyyyMMdd text written to XShipment. Month and
                     ' day come from two-digit combo items, so a 4-digit year gives 8 characters:
                     ' the year text, then "07" and "09", ends in "0709". The combos offer day 31
                     ' with any month, and the string is stored as built.
-                    StrNouki = TextBox8.Text.Trim & ComboBox6.Text & ComboBox5.Text
+                    strShipment = TextBox8.Text.Trim & ComboBox6.Text & ComboBox5.Text
                 ElseIf RadioButton4.Checked = True Then
-                    StrNouki = "-"
+                    strShipment = "-"
                 End If
                 If X_frmMain2B.ToolStripComboBox2.Text <> "全て" Then
                     If ComboBox3.Text = "未納" Then
@@ -818,43 +807,43 @@ Public Class frmUpdate3_2
                         ' comes first, so column 4 is at SubItems(6).
                         oSqlCmd.Parameters.AddWithValue("@XNumber2", X_frmMain2B.ListView1.SelectedItems(i - 1).SubItems(5).Text)
                         oSqlCmd.Parameters.AddWithValue("@XState", ComboBox3.Text)
-                        ' If() turns a Nothing StrNouki, which happens when neither radio button
+                        ' If() turns a Nothing strShipment, which happens when neither radio button
                         ' is checked, into "" so the parameter always has a value.
-                        oSqlCmd.Parameters.AddWithValue("@XShipment", If(StrNouki, ""))
+                        oSqlCmd.Parameters.AddWithValue("@XShipment", If(strShipment, ""))
                         oSqlCmd.Parameters.AddWithValue("@XAutono", CInt(X_frmMain2B.ListView1.SelectedItems(i - 1).SubItems(13).Text))
                     Else
                         oSqlCmd = New SqlCeCommand("UPDATE DeriveryData SET XNumber2=@XNumber2,XState=@XState,XShipment=@XShipment WHERE XAutono=@XAutono", oSqlCon)        '修正
                         oSqlCmd.Parameters.AddWithValue("@XNumber2", X_frmMain2B.ListView1.SelectedItems(i - 1).SubItems(6).Text)
                         oSqlCmd.Parameters.AddWithValue("@XState", ComboBox3.Text)
-                        oSqlCmd.Parameters.AddWithValue("@XShipment", If(StrNouki, ""))
+                        oSqlCmd.Parameters.AddWithValue("@XShipment", If(strShipment, ""))
                         oSqlCmd.Parameters.AddWithValue("@XAutono", CInt(X_frmMain2B.ListView1.SelectedItems(i - 1).SubItems(13).Text))
                     End If
                 Else
                     ' In the 全て list, SubItems(6) holds reader column 4 and column 9 joined by
                     ' "/", or column 4 alone, or "". The loop keeps the characters before the
-                    ' first "/" in strKko, so XNumber2 gets column 4 as in the other lists.
-                    ' Example: "12/3" gives strKko "12" and strKko2 "3". With "", strKko stays
-                    ' Nothing and is written as "".
-                    Dim chararr As String = X_frmMain2B.ListView1.SelectedItems(i - 1).SubItems(6).Text
-                    Dim strKko As String = Nothing
-                    Dim strKko2 As String = Nothing
+                    ' first "/" in strNumber1, so XNumber2 gets column 4 as in the other lists.
+                    ' Example: "12/3" gives strNumber1 "12" and strNumber2 "3". With "",
+                    ' strNumber1 stays Nothing and is written as "".
+                    Dim strNumbers As String = X_frmMain2B.ListView1.SelectedItems(i - 1).SubItems(6).Text
+                    Dim strNumber1 As String = Nothing
+                    Dim strNumber2 As String = Nothing
                     Dim intI2 As Integer = 0
-                    Dim intI3 As Integer = 0
-                    While chararr.Length <> intI2
-                        If chararr.Substring(intI2, 1) <> "/" And intI3 = 0 Then             'メモで書いた「/」はいる
-                            If strKko = Nothing Then
-                                strKko = chararr.Substring(intI2, 1)
+                    Dim intSlashFound As Integer = 0
+                    While strNumbers.Length <> intI2
+                        If strNumbers.Substring(intI2, 1) <> "/" And intSlashFound = 0 Then             'メモで書いた「/」はいる
+                            If strNumber1 = Nothing Then
+                                strNumber1 = strNumbers.Substring(intI2, 1)
                             Else
-                                strKko = strKko & chararr.Substring(intI2, 1)
+                                strNumber1 = strNumber1 & strNumbers.Substring(intI2, 1)
                             End If
-                        ElseIf intI3 <> 0 Then
-                            If strKko2 = Nothing Then
-                                strKko2 = chararr.Substring(intI2, 1)
+                        ElseIf intSlashFound <> 0 Then
+                            If strNumber2 = Nothing Then
+                                strNumber2 = strNumbers.Substring(intI2, 1)
                             Else
-                                strKko2 = strKko2 & chararr.Substring(intI2, 1)
+                                strNumber2 = strNumber2 & strNumbers.Substring(intI2, 1)
                             End If
                         Else
-                            intI3 = 1
+                            intSlashFound = 1
                         End If
                         intI2 = intI2 + 1
                     End While
@@ -864,9 +853,9 @@ Public Class frmUpdate3_2
                         oSqlCmd.Parameters.AddWithValue("@XAutono", CInt(X_frmMain2B.ListView1.SelectedItems(i - 1).SubItems(13).Text))
                     Else
                         oSqlCmd = New SqlCeCommand("UPDATE DeriveryData SET XNumber2=@XNumber2,XState=@XState,XShipment=@XShipment WHERE XAutono=@XAutono", oSqlCon)        '修正
-                        oSqlCmd.Parameters.AddWithValue("@XNumber2", If(strKko, ""))
+                        oSqlCmd.Parameters.AddWithValue("@XNumber2", If(strNumber1, ""))
                         oSqlCmd.Parameters.AddWithValue("@XState", ComboBox3.Text)
-                        oSqlCmd.Parameters.AddWithValue("@XShipment", If(StrNouki, ""))
+                        oSqlCmd.Parameters.AddWithValue("@XShipment", If(strShipment, ""))
                         oSqlCmd.Parameters.AddWithValue("@XAutono", CInt(X_frmMain2B.ListView1.SelectedItems(i - 1).SubItems(13).Text))
                     End If
                 End If
